@@ -1,0 +1,102 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class GuideFieldListDialog
+    Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows フォーム デザイナで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
+    'Windows フォーム デザイナを使用して変更できます。  
+    'コード エディタを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(GuideFieldListDialog))
+        Me.Button_Cancel = New System.Windows.Forms.Button()
+        Me.Button_Ok = New System.Windows.Forms.Button()
+        Me.ListView1 = New System.Windows.Forms.ListView()
+        Me.Column_Name = New System.Windows.Forms.ColumnHeader()
+        Me.Column_Type = New System.Windows.Forms.ColumnHeader()
+        Me.SuspendLayout()
+        '
+        'Button_Cancel
+        '
+        Me.Button_Cancel.AccessibleDescription = Nothing
+        Me.Button_Cancel.AccessibleName = Nothing
+        resources.ApplyResources(Me.Button_Cancel, "Button_Cancel")
+        Me.Button_Cancel.BackgroundImage = Nothing
+        Me.Button_Cancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Button_Cancel.Font = Nothing
+        Me.Button_Cancel.Name = "Button_Cancel"
+        Me.Button_Cancel.UseVisualStyleBackColor = True
+        '
+        'Button_Ok
+        '
+        Me.Button_Ok.AccessibleDescription = Nothing
+        Me.Button_Ok.AccessibleName = Nothing
+        resources.ApplyResources(Me.Button_Ok, "Button_Ok")
+        Me.Button_Ok.BackgroundImage = Nothing
+        Me.Button_Ok.Font = Nothing
+        Me.Button_Ok.Name = "Button_Ok"
+        Me.Button_Ok.UseVisualStyleBackColor = True
+        '
+        'ListView1
+        '
+        Me.ListView1.AccessibleDescription = Nothing
+        Me.ListView1.AccessibleName = Nothing
+        resources.ApplyResources(Me.ListView1, "ListView1")
+        Me.ListView1.BackgroundImage = Nothing
+        Me.ListView1.CheckBoxes = True
+        Me.ListView1.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.Column_Name, Me.Column_Type})
+        Me.ListView1.Font = Nothing
+        Me.ListView1.HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Nonclickable
+        Me.ListView1.Name = "ListView1"
+        Me.ListView1.UseCompatibleStateImageBehavior = False
+        Me.ListView1.View = System.Windows.Forms.View.Details
+        '
+        'Column_Name
+        '
+        resources.ApplyResources(Me.Column_Name, "Column_Name")
+        '
+        'Column_Type
+        '
+        resources.ApplyResources(Me.Column_Type, "Column_Type")
+        '
+        'GuideFieldListDialog
+        '
+        Me.AccessibleDescription = Nothing
+        Me.AccessibleName = Nothing
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackgroundImage = Nothing
+        Me.Controls.Add(Me.Button_Cancel)
+        Me.Controls.Add(Me.Button_Ok)
+        Me.Controls.Add(Me.ListView1)
+        Me.Icon = Nothing
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "GuideFieldListDialog"
+        Me.ShowIcon = False
+        Me.ShowInTaskbar = False
+        Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents Button_Cancel As System.Windows.Forms.Button
+    Friend WithEvents Button_Ok As System.Windows.Forms.Button
+    Friend WithEvents ListView1 As System.Windows.Forms.ListView
+    Friend WithEvents Column_Name As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Column_Type As System.Windows.Forms.ColumnHeader
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class LayoutDialog
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStrip_TabClose As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStrip_Crear As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip_Condition As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip_Filter As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip_SortTotal As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip_DrillPattern As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStrip_ExeResult As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FileMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_NewTab As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_NowTab As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_StripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents File_NewTabOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_NowTabOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_StripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents File_Close As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_AllClose As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_StripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents File_StripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents File_ImportExport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_StripASeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents File_History As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_StripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents File_DialogClose As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_SaveMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_Save As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_SaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_StripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents File_BookSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_BookSaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents File_StripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents File_ExcelSaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RunMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Run_Menu1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Run_Menu2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Edit_Rotation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Edit_StripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Edit_Crear As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Edit_Initializ As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FormatMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DisplayMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Status_DropDown_Color As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents Status_TabCount As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Status_Layout As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Status_Profile As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Format_Dev As System.Windows.Forms.ToolStripMenuItem
+End Class

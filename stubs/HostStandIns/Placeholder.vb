@@ -1,0 +1,2 @@
+Namespace Microsoft.Office.Interop.Excel
+End Namespace

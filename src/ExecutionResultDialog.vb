@@ -55,7 +55,7 @@ Public Class ExecutionResultDialog
         appclass.frmExecutionResult = Nothing
     End Sub
     '時間に対するクリック処理(時間表示の変更)
-    Private Sub TextBox_Time_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TextBox_Time_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Label_ServerTime.Click, Label_DisplayTime.Click
         If Me.Label_ServerTime.Text.Length < 1 Then
             Exit Sub
         End If

@@ -23,7 +23,6 @@ Partial Public Class LayoutDialog
     ''' </summary>
     Private File_Menu_History(9) As System.Windows.Forms.ToolStripMenuItem
 
-    Private boolConditionSave As Boolean
 
 #Region " ロードイベント "
     '/// <summary>
@@ -398,46 +397,46 @@ Partial Public Class LayoutDialog
         Call Ev_Reset()
     End Sub
 
-    Private Sub Display_ToolBar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_ToolBar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_ToolBar.Click
         Call Ev_ToolBar()
 
     End Sub
-    Private Sub Display_StatusBar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_StatusBar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_StatusBar.Click
         Call Ev_StatusBar()
 
     End Sub
 
-    Private Sub Display_ItemList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_ItemList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_ItemList.Click
         Call Ev_ItemList()
     End Sub
-    Private Sub Display_Property_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_Property_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_Property.Click
         Call Ev_Property()
     End Sub
-    Private Sub Display_Condition_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_Condition_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_Condition.Click
         Call Ev_ConditionFormula()
     End Sub
     Private Sub Display_Expansion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Call Ev_ExpansionItem()
     End Sub
 
-    Private Sub Display_Filter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_Filter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_Filter.Click
         Call Ev_Filter()
 
     End Sub
 
-    Private Sub Display_DrillPattern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_DrillPattern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_DrillPattern.Click
         Call Ev_DrillPattern()
     End Sub
 
-    Private Sub Display_SortTotal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_SortTotal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_SortTotal.Click
         Call Ev_SortTotal()
     End Sub
 
-    Private Sub Display_DetailedMode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_DetailedMode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_DetailedMode.Click
         Call Ev_DetailsMode()
     End Sub
 
-    Private Sub Display_ExeResult_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_ExeResult_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_ExeResult.Click
         Call Ev_ExecutionResult()
     End Sub
 

@@ -139,11 +139,11 @@ Partial Public Class LayoutDialog
         Call Me.SetFormatPackageFont(-3)
     End Sub
 
-    Private Sub Format_GSumTotal_Line_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Format_GSumTotal_Line_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Format_GSumTotal_Line.Click
         Call Me.SetFormatPackageLine(-3)
     End Sub
 
-    Private Sub Format_GSumTotal_Pattern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Format_GSumTotal_Pattern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Format_GSumTotal_Pattern.Click
         ' Grand totals behave like sum totals: second pattern only, and lists 1 and 2 are
         ' recoloured.
         Call Me.SetFormatPackagePattern2(-3)
@@ -152,34 +152,34 @@ Partial Public Class LayoutDialog
         Call Me.appclass.frmActiveLayoutBase.ListviewColorChanged(2)
     End Sub
 
-    Private Sub Format_GSumTotal_Width_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Format_GSumTotal_Width_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Format_GSumTotal_Width.Click
         Call Me.SetFormatPackageWidth(-3)
     End Sub
     'ツールバーのFILEメニュー
-    Private Sub ToolStripSplitButton_New_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripSplitButton_New_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStrip_New.ButtonClick
         Call Ev_NewTab()    '新しいタブで新規作成
     End Sub
-    Private Sub ToolStripMenuItem_NewTab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem_NewTab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_NewTab.Click
         Call Ev_NewTab()    '新しいタブで新規作成
     End Sub
 
-    Private Sub ToolStripMenuItem_NowTab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem_NowTab_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_NowTab.Click
         Call Ev_NowTab()    '今のタブで新規作成
     End Sub
 
-    Private Sub ToolStrip_Express_New_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStrip_Express_New_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStrip_Express_New.Click
         '   ・定義情報新規作成
         Call Ev_NowTab()    '今のタブで新規作成
     End Sub
 
-    Private Sub ToolStripSplitButton_Open_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripSplitButton_Open_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStrip_Open.ButtonClick
         Call Ev_NewTabOpen()    '新しいタブの中を開く
     End Sub
-    Private Sub ToolStripMenuItem_NewTabOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem_NewTabOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_NewTabOpen.Click
         Call Ev_NewTabOpen()    '新しいタブの中を開く
     End Sub
 
-    Private Sub ToolStripMenuItem_NowTabOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem_NowTabOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_NowTabOpen.Click
         Call Ev_NowTabOpen()    '今のタブの中を開く
     End Sub
 
@@ -188,25 +188,25 @@ Partial Public Class LayoutDialog
         Call Ev_NowTabOpen()    '今のタブの中を開く
     End Sub
 
-    Private Sub ToolStripSplitButton_Save_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripSplitButton_Save_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStrip_Save.ButtonClick
         Call Ev_Save()    '上書き保存
     End Sub
 
-    Private Sub ToolStripMenuItem_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_Save.Click
         Call Ev_Save()    '上書き保存
     End Sub
-    Private Sub ToolStripMenuItem_SaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem_SaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_SaveAs.Click
         Call Ev_SaveAs()    '名前を付けて保存
     End Sub
 
 
-    Private Sub ToolStripSplitButton_BookSave_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripSplitButton_BookSave_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStrip_BookSave.ButtonClick
         Call Ev_BookSave()    '上書き保存
     End Sub
-    Private Sub ToolStripMenuItem_BookSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem_BookSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_BookSave.Click
         Call Ev_BookSave()    '上書き保存
     End Sub
-    Private Sub ToolStripMenuItem_BookSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem_BookSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem_BookSaveAs.Click
         Call Ev_BookSaveAs()    '名前を付けて保存
     End Sub
 
@@ -258,17 +258,17 @@ Partial Public Class LayoutDialog
 #Region "DefineEvSect (定義情報の編集処理）"
 
     'ステータスバーのDisplayColor 1
-    Private Sub Status_MenuItem_Color1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Status_MenuItem_Color1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Status_MenuItem_Color1.Click
         ' Codes 0, 1 and 2 are shared with the Display menu handlers: colour 1, colour 2 and no
         ' colour.
         Call Me.DisplayColorChange(0) 'For FormatMenu
     End Sub
     'ステータスバーのDisplayColor 2
-    Private Sub Status_MenuItem_Color2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Status_MenuItem_Color2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Status_MenuItem_Color2.Click
         Call Me.DisplayColorChange(1) 'For FormatMenu
     End Sub
     'ステータスバーのDisplayColor Non
-    Private Sub Status_MenuItem_Color_non_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Status_MenuItem_Color_non_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Status_MenuItem_Color_non.Click
         Call Me.DisplayColorChange(2) 'For FormatMenu
     End Sub
 
@@ -761,15 +761,15 @@ File_Menu_History_Ev10.Click
 #End Region
 
 #Region "####################### DISPLAYメニュー  ########################"
-    Private Sub Display_Color1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_Color1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_Color1.Click
         Call Me.DisplayColorChange(0)
     End Sub
 
-    Private Sub Display_Color2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_Color2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_Color2.Click
         Call Me.DisplayColorChange(1)
     End Sub
 
-    Private Sub Display_Color_Non_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Display_Color_Non_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_Color_Non.Click
         Call Me.DisplayColorChange(2)
     End Sub
 

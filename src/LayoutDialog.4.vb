@@ -236,7 +236,7 @@ Partial Public Class LayoutDialog
         Next
     End Sub
 
-    Private Sub Context_Tab_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Context_Tab_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Context_Tab_Close.Click
 
 
         'アクティブなシートを閉じる

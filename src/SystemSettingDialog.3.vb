@@ -257,7 +257,7 @@ Partial Public Class SystemSettingDialog
     ''' <summary>
     ''' Normalises typed zoom text to "N%" with N from 10 to 400.
     ''' </summary>
-    Private Sub Display_ComboBox_Zoom_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Display_ComboBox_Zoom_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Total_ComboBox_Zoom.Leave
         Dim ck As Integer = 100
 
         ' The automatic entry is not a number and is left as it is.
@@ -303,7 +303,7 @@ Partial Public Class SystemSettingDialog
     ''' <summary>
     ''' Applies the same normalisation as the Leave handler, but only when Enter is pressed.
     ''' </summary>
-    Private Sub Display_ComboBox_Zoom_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Display_ComboBox_Zoom_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Total_ComboBox_Zoom.KeyUp
         'キーが入力された時に、数値変換をあらかじめ行なっておく
         If e.KeyCode = Keys.Enter Then
             Dim ck As Integer = 100

@@ -8,13 +8,13 @@ Partial Public Class WorkBookEvent
     Implements System.IDisposable
 
     '元に戻す
-    Private Sub Del_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Del_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Del.Click
         ' Undo makes no change to the document here. It only reports code 1 to the host.
         AppClass.cSub.OutPara1 = 1
     End Sub
 
     'プロパティ 共通 並び順序による表示列の変更 昇順
-    Private Sub Proper1_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper1_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper1.Click
         ' Only a stored value of 0 is switched to 1. Any other value is left as is, and no refresh
         ' is requested.
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 1, AppClass.cSub.InpPara2) = 0 Then
@@ -24,7 +24,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 並び順序による表示列の変更 降順
-    Private Sub Proper21_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper21_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper21.Click
         ' Each of these handlers writes its value only when the stored value differs, so choosing
         ' the current order does not trigger a refresh.
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2) <> 0 Then
@@ -34,7 +34,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 並び順序による表示列の変更 降順
-    Private Sub Proper22_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper22_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper22.Click
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2) <> 1 Then
             DocClass.SetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2, 1)
             AppClass.cSub.OutPara1 = 4
@@ -42,7 +42,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 並び順序による表示列の変更 降順
-    Private Sub Proper98_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper98_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper98.Click
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2) <> 2 Then
             DocClass.SetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2, 2)
             AppClass.cSub.OutPara1 = 4
@@ -50,7 +50,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 並び順序による表示列の変更 降順
-    Private Sub Proper99_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper99_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper99.Click
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2) <> 3 Then
             DocClass.SetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2, 3)
             AppClass.cSub.OutPara1 = 4
@@ -58,7 +58,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 並び順序による表示列の変更 降順
-    Private Sub Proper100_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper100_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper100.Click
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2) <> 4 Then
             DocClass.SetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2, 4)
             AppClass.cSub.OutPara1 = 4
@@ -66,7 +66,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 並び順序による表示列の変更 降順
-    Private Sub Proper23_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper23_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper23.Click
         ' This writes the same value 2 as Proper98_Click.
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2) <> 2 Then
             DocClass.SetSortId(AppClass.cSub.InpPara1, 2, AppClass.cSub.InpPara2, 2)
@@ -75,7 +75,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 小計　初期表示順序による表示列の変更
-    Private Sub Proper51_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper51_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper51.Click
         ' InpPara1 = 1 selects the G-side setting; any other value selects the R-side setting.
         If AppClass.cSub.InpPara1 = 1 Then
             If DocClass.GetSyuukeiGSortCId1() = 0 Then
@@ -91,7 +91,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 小計　初期表示順序による表示列の変更
-    Private Sub Proper52_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper52_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper52.Click
         If AppClass.cSub.InpPara1 = 1 Then
             If DocClass.GetSyuukeiGSortCId1() = 1 Then
                 DocClass.SetSyuukeiGSortCId1(0)
@@ -106,7 +106,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 総計　初期表示順序による表示列の変更
-    Private Sub Proper53_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper53_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper53.Click
         ' The host is told to refresh with 4 only when the total display setting actually changes.
         If DocClass.GetTotalDisp() = False Then
             DocClass.SetTotalDisp(True)
@@ -115,7 +115,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 総計　初期表示順序による表示列の変更
-    Private Sub Proper54_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper54_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper54.Click
         If DocClass.GetTotalDisp() = True Then
             DocClass.SetTotalDisp(False)
             AppClass.cSub.OutPara1 = 4
@@ -123,7 +123,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 指標　初期表示順序による表示列の変更
-    Private Sub Proper31_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper31_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper31.Click
         ' Kinds 3 and 4 accept only the values 0 and 1; again, a refresh is requested only on a
         ' change.
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 3, AppClass.cSub.InpPara2) <> 0 Then
@@ -133,7 +133,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 指標　初期表示順序による表示列の変更
-    Private Sub Proper32_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper32_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper32.Click
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 3, AppClass.cSub.InpPara2) <> 1 Then
             DocClass.SetSortId(AppClass.cSub.InpPara1, 3, AppClass.cSub.InpPara2, 1)
             AppClass.cSub.OutPara1 = 4
@@ -141,7 +141,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 指標　初期表示順序による表示列の変更
-    Private Sub Proper41_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper41_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper41.Click
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 4, AppClass.cSub.InpPara2) <> 0 Then
             DocClass.SetSortId(AppClass.cSub.InpPara1, 4, AppClass.cSub.InpPara2, 0)
             AppClass.cSub.OutPara1 = 4
@@ -149,7 +149,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'プロパティ 共通 指標　初期表示順序による表示列の変更
-    Private Sub Proper42_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Proper42_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Proper42.Click
         If DocClass.GetSortId(AppClass.cSub.InpPara1, 4, AppClass.cSub.InpPara2) <> 1 Then
             DocClass.SetSortId(AppClass.cSub.InpPara1, 4, AppClass.cSub.InpPara2, 1)
             AppClass.cSub.OutPara1 = 4
@@ -157,7 +157,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'メニュー　絞り込み--------------------------------
-    Private Sub Shibori_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Shibori_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Shibori.Click
 
         Dim DBClass As DatalizerApi
         Dim dlgShibori As ShiboriDialog
@@ -213,7 +213,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     '条件設定
-    Private Sub ShiboriSet_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub ShiboriSet_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles ShiboriSet.Click
 
         Dim DBClass As DatalizerApi
         Dim dlgShibori As ShiboriDialog
@@ -262,7 +262,7 @@ Partial Public Class WorkBookEvent
 
     '[INS No.9後 ]
     'メニュー　指標リンク-------------------------------
-    Private Sub MasterLink_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub MasterLink_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles MasterLink.Click
         Dim dlgOM As OutsideMasterDialog
         Dim Mst As String
 
@@ -292,7 +292,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     ' ランキング (表示範囲に対する上位)_Click
-    Private Sub DispRank_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub DispRank_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles DispRank.Click
         Dim GCId As Integer, Formulastr As String, DispRankFormula As String
 
         GCId = DocClass.GetJigenId(AppClass.cSub.InpPara1, AppClass.cSub.InpPara2)
@@ -311,7 +311,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     '表示切替
-    Private Sub Chenge_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Chenge_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Chenge.Click
         Dim ret As Integer
         ret = MsgBox(AppClass.cSub.GetDrsumString("MSG_043"), _
         MsgBoxStyle.YesNo Or MsgBoxStyle.Information, _
@@ -324,7 +324,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     'メニュー　ソートボタン------------------------------------------------------------------
-    Private Sub Sortc_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Sortc_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Sortc.Click
         ' The sort dialog is modeless and owned by the base dialog. Each click replaces the
         ' reference held in frmSortTotal.
         AppClass.frmSortTotal = New SortTotalDialog(AppClass, 1)
@@ -332,7 +332,7 @@ Partial Public Class WorkBookEvent
         AppClass.frmSortTotal.Show()
     End Sub
 
-    Private Sub SortcSet_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub SortcSet_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles SortcSet.Click
 
         'ソート基準（金額）の初期設定
         If DocClass.GetSyuukeiLayout() = 1 Then
@@ -429,7 +429,7 @@ Partial Public Class WorkBookEvent
     ''' Same steps as SortcSet_Click except that CId5 is set to 1 for descending order. Keep the two
     ''' handlers in step.
     ''' </summary>
-    Private Sub SortcSet2_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub SortcSet2_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles SortcSet2.Click
 
         'ソート基準（金額）の初期設定
         If DocClass.GetSyuukeiLayout() = 1 Then
@@ -514,7 +514,7 @@ Partial Public Class WorkBookEvent
 
 
     'メニュー　ランキング表示----------------------------------------------------------------
-    Private Sub Ranking_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Ranking_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Ranking.Click
         Dim SliceStr As String
         Dim DRow, GData As Integer
 
@@ -546,7 +546,7 @@ Partial Public Class WorkBookEvent
         AppClass.cSub.OutPara1 = 8
     End Sub
 
-    Private Sub Pcalc_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Pcalc_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Pcalc.Click
         Dim ID As Integer
         'UNDOは[計算項目編集]ダイアログ内で行う
         ID = DocClass.GetJigenId(AppClass.cSub.InpPara1, AppClass.cSub.InpPara2)
@@ -560,7 +560,7 @@ Partial Public Class WorkBookEvent
         End If
     End Sub
 
-    Private Sub PcalPtn_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub PcalPtn_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles PcalPtn.Click
         Dim ID As Integer
         ID = DocClass.GetJigenId(AppClass.cSub.InpPara1, AppClass.cSub.InpPara2)
         ' An existing calculation pattern item is opened for editing by its id; any other item
@@ -573,7 +573,7 @@ Partial Public Class WorkBookEvent
         AppClass.frmUtility.ItemListDialogShow()
     End Sub
 
-    Private Sub LizerCalc_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub LizerCalc_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles LizerCalc.Click
         Dim ID As Integer
         ID = DocClass.GetJigenId(AppClass.cSub.InpPara1, AppClass.cSub.InpPara2)
         ' An existing calculation item is opened by its id; any other item opens the dialog empty.
@@ -586,7 +586,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
 
-    Private Sub ExtLnk_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub ExtLnk_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles ExtLnk.Click
 
         ' ***プラグインマネージャー対応***
         ' 機能拡張ボタンアクション
@@ -601,7 +601,7 @@ Partial Public Class WorkBookEvent
 
     End Sub
 
-    Private Sub SqlCalc_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub SqlCalc_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles SqlCalc.Click
         'ItemListDialogからのセル選択上書き計算項目定義のイベントハンドラー。
         'ItemListDialog -> LoadDefinitionItemToTable() 参照
         Dim CId As String
@@ -641,7 +641,7 @@ Partial Public Class WorkBookEvent
 
 
     'フォーマット変更 データ全てをカラム区分ごとに一括変更
-    Private Sub Format1_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Format1_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Format1.Click
         ' This is a plain toggle. The property grid is refreshed every time, but no OutPara1 value
         ' is sent to the host.
         If DocClass.GetBaseEdit() Then
@@ -652,7 +652,7 @@ Partial Public Class WorkBookEvent
         AppClass.frmUtility.PropertyGridRefresh_Definition()
     End Sub
 
-    Private Sub Format2_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Format2_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Format2.Click
         If DocClass.GetJSyoshikiAll() Then
             DocClass.SetJSyoshikiAll(False)
         Else
@@ -661,7 +661,7 @@ Partial Public Class WorkBookEvent
         AppClass.frmUtility.PropertyGridRefresh_Definition()
     End Sub
 
-    Private Sub Format3_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Format3_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Format3.Click
 
         If DocClass.GetCSyoshikiAll() Then
             DocClass.SetCSyoshikiAll(False)
@@ -671,7 +671,7 @@ Partial Public Class WorkBookEvent
         AppClass.frmUtility.PropertyGridRefresh_Definition()
     End Sub
 
-    Private Sub Format4_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Format4_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Format4.Click
 
         If DocClass.GetSSyoshikiAll() Then
             DocClass.SetSSyoshikiAll(False)
@@ -682,7 +682,7 @@ Partial Public Class WorkBookEvent
 
     End Sub
 
-    Private Sub Format5_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Format5_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles Format5.Click
 
         If DocClass.GetGSyoshiki() Then
             DocClass.SetGSyoshiki(False)
@@ -702,7 +702,7 @@ Partial Public Class WorkBookEvent
 
 
     'フォーマットセット
-    Private Sub FormatSet1_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub FormatSet1_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles FormatSet1.Click
 
         Dim InpPara1 As Integer
         Dim InpPara2 As Integer
@@ -744,7 +744,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
 
-    Private Sub FormatSet2_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub FormatSet2_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles FormatSet2.Click
 
         Dim InpPara1 As Integer
         Dim InpPara2 As Integer
@@ -782,7 +782,7 @@ Partial Public Class WorkBookEvent
 
     End Sub
 
-    Private Sub FormatSet3_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub FormatSet3_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles FormatSet3.Click
 
         Dim InpPara1 As Integer
         Dim InpPara2 As Integer

@@ -28,7 +28,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定　境界線
     '-----------------------------------------------------------------------
     Private Sub FormatSet4_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSet4.Click
         Dim inpPara1 As Integer
         Dim inpPara2 As Integer
 
@@ -72,7 +72,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定  -- パターン
     '-----------------------------------------------------------------------
     Private Sub FormatSet5_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSet5.Click
 
         Dim inpPara1 As Integer
         Dim inpPara2 As Integer
@@ -107,7 +107,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定  -- パターン
     '-----------------------------------------------------------------------
     Private Sub FormatSet6_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSet6.Click
 
         Dim inpPara1 As Integer
         Dim inpPara2 As Integer
@@ -143,7 +143,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定　幅と高さ
     '-----------------------------------------------------------------------
     Private Sub FormatSet7_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSet7.Click
 
         ' Here the target is written into cSub itself rather than into locals, because
         ' CellWidthDialog is given only AppClass. The values stay in cSub after the handler
@@ -177,7 +177,7 @@ Partial Public Class WorkBookEvent
     ' プロパティ設定　集計結果レイアウト（上下）
     '-----------------------------------------------------------------------
     Private Sub Proper61_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper61.Click
 		' OutPara1 is set to 8 even when the layout already had this value; the decimal-place
 		' handlers below check first, but these do not.
 		DocClass.SetSyuukeiLayout(0)
@@ -190,7 +190,7 @@ Partial Public Class WorkBookEvent
     ' プロパティ設定　集計結果レイアウト（左右）
     '-----------------------------------------------------------------------
     Private Sub Proper62_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper62.Click
 		DocClass.SetSyuukeiLayout(1)
         AppClass.cSub.OutPara1 = 8
     End Sub
@@ -201,7 +201,7 @@ Partial Public Class WorkBookEvent
     ' プロパティ設定  -- 情報配置方向
     '-----------------------------------------------------------------------
     Private Sub Proper71_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper71.Click
 		Dim temp_LineNo As Integer
 		Dim temp_RowNo As Integer
 
@@ -226,7 +226,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定　表示形式　総計
     '-----------------------------------------------------------------------
     Private Sub FormatSetGT1_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSetGT1.Click
 
         If AppClass.cSub.CellInputEditCheck(1) = True Then
             ' Grand-total handlers always pass -3 with 0 and ignore SEvent and cSub.InpPara1 and
@@ -245,7 +245,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定  -- 配置総計
     '-----------------------------------------------------------------------
     Private Sub FormatSetGT2_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSetGT2.Click
 
         If AppClass.cSub.CellInputEditCheck(1) = True Then
             Call DocClass.SyoShikiStart1(-3, 0, "$A1:$B2")
@@ -262,7 +262,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定  -- フォント
     '-----------------------------------------------------------------------
     Private Sub FormatSetGT3_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSetGT3.Click
 
         If AppClass.cSub.CellInputEditCheck(1) = True Then
             Call DocClass.SyoShikiStart1(-3, 0, "$A1:$B2")
@@ -278,7 +278,7 @@ Partial Public Class WorkBookEvent
     '-----------------------------------------------------------------------
     ' 書式設定　境界線
     '-----------------------------------------------------------------------
-    Private Sub FormatSetGT4_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub FormatSetGT4_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean) Handles FormatSetGT4.Click
 
         If AppClass.cSub.CellInputEditCheck(1) = True Then
             Call DocClass.SyoShikiStart1(-3, 0, "$A1:$B2")
@@ -295,7 +295,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定　パターン
     '-----------------------------------------------------------------------
     Private Sub FormatSetGT5_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSetGT5.Click
 
         If AppClass.cSub.CellInputEditCheck(1) = True Then
             Call DocClass.SyoShikiStart1(-3, 0, "$A1:$B2")
@@ -314,7 +314,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定　幅（列幅と高さ）
     '-----------------------------------------------------------------------
     Private Sub FormatSetGT7_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSetGT7.Click
 
         ' These values are written into cSub before the dialog opens and are not restored
         ' afterwards, so later code that reads cSub.InpPara1 sees -3.
@@ -334,7 +334,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定　表示形式　合計
     '-----------------------------------------------------------------------
     Private Sub FormatSetT1_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSetT1.Click
 
         If AppClass.cSub.CellInputEditCheck(1) = True Then
             ' Total handlers always pass -4 with 0, in the same check, Start, dialog, End order as
@@ -353,7 +353,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定  -- 配置合計
     '-----------------------------------------------------------------------
     Private Sub FormatSetT2_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSetT2.Click
 
         If AppClass.cSub.CellInputEditCheck(1) = True Then
             Call DocClass.SyoShikiStart1(-4, 0, "$A1:$B2")
@@ -370,7 +370,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定  -- フォント
     '-----------------------------------------------------------------------
     Private Sub FormatSetT3_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSetT3.Click
 
         If AppClass.cSub.CellInputEditCheck(1) = True Then
             Call DocClass.SyoShikiStart1(-4, 0, "$A1:$B2")
@@ -386,7 +386,7 @@ Partial Public Class WorkBookEvent
     '-----------------------------------------------------------------------
     ' 書式設定　境界線
     '-----------------------------------------------------------------------
-    Private Sub FormatSetT4_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub FormatSetT4_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean) Handles FormatSetT4.Click
 
         If AppClass.cSub.CellInputEditCheck(1) = True Then
             Call DocClass.SyoShikiStart1(-4, 0, "$A1:$B2")
@@ -403,7 +403,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定　パターン
     '-----------------------------------------------------------------------
     Private Sub FormatSetT5_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSetT5.Click
 
         If AppClass.cSub.CellInputEditCheck(1) = True Then
             Call DocClass.SyoShikiStart1(-4, 0, "$A1:$B2")
@@ -421,7 +421,7 @@ Partial Public Class WorkBookEvent
     ' 書式設定　幅（列幅と高さ）
     '-----------------------------------------------------------------------
     Private Sub FormatSetT7_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles FormatSetT7.Click
 
         ' As with the grand-total width handler, -4 and 0 remain in cSub after the dialog closes.
         AppClass.cSub.InpPara1 = -4
@@ -440,7 +440,7 @@ Partial Public Class WorkBookEvent
     ' プロパティ設定　小数点以下の桁数
     '-----------------------------------------------------------------------
     Private Sub Proper81_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper81.Click
         ' Clicking the choice already in effect does nothing. For example, with the id at 2,
         ' Proper82 neither sets the id nor sets OutPara1, while Proper83 sets the id to 3 and
         ' OutPara1 to 8.
@@ -451,7 +451,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     Private Sub Proper82_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper82.Click
         If DocClass.GetSyoShikiKetaId <> 2 Then
             DocClass.SetSyoShikiKetaId(2)
             AppClass.cSub.OutPara1 = 8
@@ -459,21 +459,21 @@ Partial Public Class WorkBookEvent
     End Sub
 
     Private Sub Proper83_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper83.Click
         If DocClass.GetSyoShikiKetaId <> 3 Then
             DocClass.SetSyoShikiKetaId(3)
             AppClass.cSub.OutPara1 = 8
         End If
     End Sub
     Private Sub Proper84_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper84.Click
         If DocClass.GetSyoShikiKetaId <> 4 Then
             DocClass.SetSyoShikiKetaId(4)
             AppClass.cSub.OutPara1 = 8
         End If
     End Sub
     Private Sub Proper85_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper85.Click
         If DocClass.GetSyoShikiKetaId <> 5 Then
             DocClass.SetSyoShikiKetaId(5)
             AppClass.cSub.OutPara1 = 8
@@ -487,7 +487,7 @@ Partial Public Class WorkBookEvent
     '-----------------------------------------------------------------------
     '総計設定
     Private Sub Proper91_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper91.Click
         ' Only a real switch sets OutPara1 to 9; turning totals on when they are already on does
         ' nothing. Proper92 mirrors this for turning them off.
         If DocClass.GetTotalDispSet = False Then
@@ -497,7 +497,7 @@ Partial Public Class WorkBookEvent
     End Sub
 
     Private Sub Proper92_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper92.Click
         If DocClass.GetTotalDispSet = True Then
             Call DocClass.SetTotalDispSet(False)
             AppClass.cSub.OutPara1 = 9
@@ -506,25 +506,25 @@ Partial Public Class WorkBookEvent
 
     '条件書式設定
     Private Sub Proper93_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper93.Click
         ' Proper93 to Proper96 differ only in the last argument passed: 0, 4, 3 and 6. None of
         ' them sets OutPara1 here.
         Call ExcelApi.AddConditionFormatInfo(AppClass, DocClass, 0)
     End Sub
     Private Sub Proper94_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper94.Click
         Call ExcelApi.AddConditionFormatInfo(AppClass, DocClass, 4)
     End Sub
     Private Sub Proper95_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper95.Click
         Call ExcelApi.AddConditionFormatInfo(AppClass, DocClass, 3)
     End Sub
     Private Sub Proper96_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper96.Click
         Call ExcelApi.AddConditionFormatInfo(AppClass, DocClass, 6)
     End Sub
     Private Sub Proper97_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
-                ByRef CancelDefault As Boolean)
+                ByRef CancelDefault As Boolean) Handles Proper97.Click
         ' This resets the conditional-format data without setting OutPara1.
         Call DocClass.InitConditionFormatInfo()
     End Sub

@@ -569,6 +569,10 @@ Partial Public Class WorkBookEvent
                                 'ファイルタイトルのアクテブウィンドウ処理 
                                 AppClass.frmUtility.DefinitionChangeClose()
                                 AppClass.cNowDoc = AppClass.GetDocument(index)
+                                ' The ribbon shows the file name in its edit box; the legacy combo exists only on the command bar path.
+                                If ExcelApi.GetExcelVersion(AppClass) = 1 Then
+                                    AppClass.cmdbarCtl.DefinitionList()
+                                Else
                                 ' The combo list is 1-based, so the loop runs from 1 to ListCount.
                                 For index2 = 1 To AppClass.ExcelCommandBar.TBFileNameCombo.ListCount
 
@@ -578,6 +582,7 @@ Partial Public Class WorkBookEvent
                                     End If
 
                                 Next
+                                End If
 
                                 If Not AppClass.frmLayoutDialog Is Nothing Then
                                     For index2 = 0 To AppClass.frmUtility.GetLayoutBaseCount - 1

@@ -1,7 +1,7 @@
 Partial Public Class WorkBookEvent
     Implements IDisposable
 
-    Private Sub DCondAdd2_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub DCondAdd2_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles DCondAdd2.Click
         DCondAddSub(1)
         If DrList.Count = 0 Then
             Exit Sub
@@ -46,7 +46,7 @@ Partial Public Class WorkBookEvent
         AppClass.cSub.OutPara1 = 4
         AppClass.frmUtility.ConditionFormulaDialogReload()
     End Sub
-    Private Sub DCondDel_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub DCondDel_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles DCondDel.Click
         If DocClass.GetJigenCtl(AppClass.cSub.InpPara1, AppClass.cSub.InpPara2) = 0 Then
             DocClass.SetKSearchId(AppClass.cSub.InpPara1, AppClass.cSub.InpPara2, "")
         Else
@@ -55,7 +55,7 @@ Partial Public Class WorkBookEvent
         AppClass.cSub.OutPara1 = 4
         AppClass.frmUtility.ConditionFormulaDialogReload()
     End Sub
-    Private Sub DCondSet_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub DCondSet_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles DCondSet.Click
         DCondAddSub(2)
         If DrList.Count = 0 Then Exit Sub
         Dim ss() As String
@@ -70,7 +70,7 @@ Partial Public Class WorkBookEvent
         Next
         AppClass.frmUtility.ConditionFormulaDialogReload()
     End Sub
-    Private Sub DCondCopy_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub DCondCopy_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles DCondCopy.Click
         Dim wSt As String = ""
         Dim Id As Integer
         Dim wId As Integer
@@ -110,7 +110,7 @@ DCondCopy_Click_End:
     ''' Differs from SortcIdRun_Click only in the 0 passed to SetSyuukeiSSortCId5/6 (Run passes 1),
     ''' so the two must be changed together.
     ''' </summary>
-    Private Sub SortcIdSet_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub SortcIdSet_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles SortcIdSet.Click
         Dim ID As Integer = 1
         If AppClass.cSub.InpPara1 = 1 Then ID = 2
         DocClass.SetSyuukeiSSortCId1(ID)
@@ -159,7 +159,7 @@ DCondCopy_Click_End:
         End If
         AppClass.cSub.OutPara1 = 6
     End Sub
-    Private Sub SortcIdRun_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub SortcIdRun_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles SortcIdRun.Click
         Dim ID As Integer = 1
         If AppClass.cSub.InpPara1 = 1 Then ID = 2
         DocClass.SetSyuukeiSSortCId1(ID)

@@ -16,7 +16,7 @@ Partial Public Class WorkBookEvent
     ''' Sets OutPara1 to 9 when the filter list dialog changed which pattern is selected, or changed
     ''' any of the first three data items of the same pattern.
     ''' </summary>
-    Private Sub FilterEdit_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub FilterEdit_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean) Handles FilterEdit.Click
         Dim DimListOneSelect1th As New ArrayList
         Dim DimListOneSelect2th As New ArrayList
         Dim index As Integer
@@ -50,7 +50,7 @@ Partial Public Class WorkBookEvent
 
     End Sub
 
-    Private Sub FilterOff_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub FilterOff_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean) Handles FilterOff.Click
         ' Clearing the pattern always sets 9, even if none was selected.
         Me.DocClass.SelectFilterPattern("", 0)
         AppClass.cSub.OutPara1 = 9
@@ -665,7 +665,7 @@ App_DoubleClickMenuExit:
     ''' dimension count is below 64, the chosen item maps to a display index, and
     ''' DisplayKeyValueList leaves OutPara3 = 1.
     ''' </summary>
-    Private Sub Drdown_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Drdown_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean) Handles Drdown.Click
         Dim Aret As Integer
         Dim Ccon As Integer
         Dim Cdsp As Integer
@@ -715,7 +715,7 @@ App_DoubleClickMenuExit:
         End If
     End Sub
 
-    Private Sub Drup_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Drup_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean) Handles Drup.Click
         Me.AppClass.cSub.OutPara1 = 2
 
     End Sub
@@ -723,14 +723,14 @@ App_DoubleClickMenuExit:
     ''' <summary>
     ''' Starts drill-through from the menu without setting OutPara1 itself.
     ''' </summary>
-    Private Sub Drtru_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Drtru_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean) Handles Drtru.Click
 
         Me.DocClass.SetMeisaiSearch(Me.DocClass.DrillDownBaseShikiMake(Me.AppClass.cSub.InpPara1, Me.AppClass.cSub.InpPara2, Me.AppClass.cSub.InpPara6))
         Me.DrillThroughWait()
 
     End Sub
 
-    Private Sub Ddetails_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub Ddetails_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean) Handles Ddetails.Click
         Me.DocClass.SetFilterSearch(Me.DocClass.DrillDownBaseShikiMake(Me.AppClass.cSub.InpPara1, Me.AppClass.cSub.InpPara2, Me.AppClass.cSub.InpPara6))
         ' 5 makes the caller redraw the sheet.
         Me.AppClass.cSub.OutPara1 = 5
@@ -741,7 +741,7 @@ App_DoubleClickMenuExit:
     ''' Copies the list filled by DCondAddSub(1) into the K or D search ids. An empty list changes
     ''' nothing and leaves OutPara1 as it was.
     ''' </summary>
-    Private Sub DCondAdd1_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub DCondAdd1_Click(ByVal Ctrl As CommandBarButton, ByRef CancelDefault As Boolean) Handles DCondAdd1.Click
         Dim wStr() As String
         Dim Index As Integer
         ' This local hides the built-in UBound function inside this method.

@@ -1,2 +1,0 @@
-Namespace Microsoft.Office.Interop.Excel
-End Namespace

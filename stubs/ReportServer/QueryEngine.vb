@@ -1,0 +1,758 @@
+' Stand-in for the reporting server, written for this project: the small query engine over the CSV tables.
+Imports System.Globalization
+
+''' <summary>
+''' A table read from DATA/&lt;database&gt;/&lt;table&gt;.csv. The first line declares the
+''' columns as name:TYPE; an empty unquoted cell is NULL.
+''' </summary>
+Public Class Table
+    Public Name As String
+    Public Comment As String = ""
+    Public TimeStamp As String
+    Public Names As New List(Of String)
+    Public Types As New List(Of String)
+    Public Rows As New List(Of Object())
+End Class
+
+Public Class ListResult
+    Public Header As String
+    Public Columns As Integer
+    Public Lines As New List(Of String)
+End Class
+
+Public Class CrossResult
+    Public Rows As New List(Of String)
+    Public ColCount As Integer
+    Public FullRows As Integer
+    Public FullCols As Integer
+    Public SummedRows As Integer
+    Public RowIndex As New List(Of String)
+    Public ColIndex As New List(Of String)
+End Class
+
+''' <summary>One parsed condition: a combination (&amp;, |), a placeholder or a [NN]op value atom.</summary>
+Public Class Cond
+    Public Kind As String          ' "&", "|", "atom"
+    Public Items As New List(Of Cond)
+    Public Field As Integer
+    Public Op As String
+    Public Values As New List(Of String)   ' Nothing entry = NULL
+    Public Range As Boolean
+End Class
+
+Public Class QueryEngine
+
+    Private Shared ReadOnly Operators() As String = {"NOT IN", "!*=*", "!=*", "!*=", "*=*", "IN", "=*", "*=", "!=", ">=", "<=", "!?", "=", ">", "<", "?"}
+    Private Const Mask As String = "*-/@*"
+    Private Const Delimiter As String = "*@/-*"
+    Private Shared ReadOnly Inv As CultureInfo = CultureInfo.InvariantCulture
+
+    Private ReadOnly dataDir As String
+
+    Public Sub New(ByVal dataDir As String)
+        Me.dataDir = dataDir
+    End Sub
+
+    ' ---------------------------------------------------------------- catalogue
+
+    ''' <summary>Every sub-folder is a database, except the server's own folders (leading "_").</summary>
+    Public Function Databases() As List(Of String)
+        Dim list As New List(Of String)
+        For Each d As String In Directory.GetDirectories(dataDir)
+            Dim name As String = Path.GetFileName(d)
+            If Not name.StartsWith("_") Then list.Add(name)
+        Next
+        list.Sort(StringComparer.Ordinal)
+        Return list
+    End Function
+
+    Public Function Tables(ByVal db As String) As List(Of String)
+        Dim list As New List(Of String)
+        Dim folder As String = DbFolder(db)
+        For Each f As String In Directory.GetFiles(folder, "*.csv")
+            list.Add(Path.GetFileNameWithoutExtension(f))
+        Next
+        list.Sort(StringComparer.Ordinal)
+        Return list
+    End Function
+
+    Private Function DbFolder(ByVal db As String) As String
+        If Not Databases().Contains(db) Then Throw New QueryException("C3011", "The database " & db & " does not exist.")
+        Return Path.Combine(dataDir, db)
+    End Function
+
+    Public Function Load(ByVal db As String, ByVal name As String) As Table
+        If Not Tables(db).Contains(name) Then Throw New QueryException("C3012", "The table " & name & " does not exist in " & db & ".")
+        Dim file As String = Path.Combine(DbFolder(db), name & ".csv")
+        Dim raw As List(Of String()) = ReadCsv(file, True)
+        Dim t As New Table()
+        t.Name = name
+        t.TimeStamp = IO.File.GetLastWriteTime(file).ToString("yyyy/MM/dd HH:mm:ss", Inv)
+        Dim commentFile As String = Path.Combine(DbFolder(db), name & ".txt")
+        If IO.File.Exists(commentFile) Then t.Comment = IO.File.ReadAllText(commentFile, Encoding.UTF8).Trim()
+        For Each h As String In raw(0)
+            Dim pos As Integer = h.LastIndexOf(":"c)
+            t.Names.Add(If(pos < 0, h, h.Substring(0, pos)))
+            t.Types.Add(If(pos < 0, "VARCHAR", h.Substring(pos + 1).Trim().ToUpperInvariant()))
+        Next
+        For i As Integer = 1 To raw.Count - 1
+            Dim row(t.Names.Count - 1) As Object
+            For c As Integer = 0 To t.Names.Count - 1
+                If c < raw(i).Length AndAlso raw(i)(c) IsNot Nothing Then
+                    row(c) = Parse(raw(i)(c), t.Types(c))
+                    If row(c) Is Nothing Then Throw New QueryException("C3013", name & ".csv line " & (i + 1) & ": """ & raw(i)(c) & """ is not a " & t.Types(c) & ".")
+                End If
+            Next
+            t.Rows.Add(row)
+        Next
+        Return t
+    End Function
+
+    ' ---------------------------------------------------------------- CSV and values
+
+    ''' <summary>
+    ''' Reads an RFC 4180 CSV file (UTF-8). With markNull, an empty unquoted cell comes back as
+    ''' Nothing and a quoted empty one as "".
+    ''' </summary>
+    Public Shared Function ReadCsv(ByVal file As String, Optional ByVal markNull As Boolean = False) As List(Of String())
+        Dim text As String = IO.File.ReadAllText(file, Encoding.UTF8)
+        Dim rows As New List(Of String())
+        Dim cells As New List(Of String)
+        Dim cell As New StringBuilder()
+        Dim quoted As Boolean = False
+        Dim inQuotes As Boolean = False
+        Dim i As Integer = 0
+        Dim endCell = Sub()
+                          cells.Add(If(markNull AndAlso Not quoted AndAlso cell.Length = 0, Nothing, cell.ToString()))
+                          cell.Clear()
+                          quoted = False
+                      End Sub
+        While i < text.Length
+            Dim ch As Char = text(i)
+            If inQuotes Then
+                If ch = """"c Then
+                    If i + 1 < text.Length AndAlso text(i + 1) = """"c Then
+                        cell.Append(""""c)
+                        i += 1
+                    Else
+                        inQuotes = False
+                    End If
+                Else
+                    cell.Append(ch)
+                End If
+            ElseIf ch = """"c Then
+                inQuotes = True
+                quoted = True
+            ElseIf ch = ","c Then
+                endCell()
+            ElseIf ch = ChrW(10) OrElse ch = ChrW(13) Then
+                If ch = ChrW(13) AndAlso i + 1 < text.Length AndAlso text(i + 1) = ChrW(10) Then i += 1
+                endCell()
+                If Not (cells.Count = 1 AndAlso cells(0) Is Nothing OrElse cells.Count = 1 AndAlso cells(0).Length = 0) Then rows.Add(cells.ToArray())
+                cells.Clear()
+            ElseIf ch <> ChrW(&HFEFF) Then
+                cell.Append(ch)
+            End If
+            i += 1
+        End While
+        If cell.Length <> 0 OrElse cells.Count <> 0 OrElse quoted Then
+            endCell()
+            rows.Add(cells.ToArray())
+        End If
+        Return rows
+    End Function
+
+    Public Shared Sub WriteCsv(ByVal file As String, ByVal rows As List(Of String()))
+        Dim sb As New StringBuilder()
+        For Each row As String() In rows
+            For c As Integer = 0 To row.Length - 1
+                If c <> 0 Then sb.Append(","c)
+                Dim v As String = If(row(c), "")
+                If v.IndexOfAny(New Char() {","c, """"c, ChrW(13), ChrW(10)}) >= 0 Then v = """" & v.Replace("""", """""") & """"
+                sb.Append(v)
+            Next
+            sb.Append(vbCrLf)
+        Next
+        IO.File.WriteAllText(file, sb.ToString(), New UTF8Encoding(False))
+    End Sub
+
+    Private Shared Function IsNumeric(ByVal type As String) As Boolean
+        Return type = "INTEGER" OrElse type = "INT" OrElse type = "REAL" OrElse type = "DOUBLE" OrElse type = "NUMERIC"
+    End Function
+
+    ''' <summary>Text to a typed value: Decimal for numbers, DateTime for DATE and TIMESTAMP, text otherwise; Nothing if it does not fit.</summary>
+    Public Shared Function Parse(ByVal s As String, ByVal type As String) As Object
+        If IsNumeric(type) Then
+            Dim d As Decimal
+            If Decimal.TryParse(s.Trim(), NumberStyles.Float, Inv, d) Then Return d
+            Return Nothing
+        End If
+        If type = "DATE" OrElse type = "TIMESTAMP" Then
+            Dim dt As DateTime
+            Dim formats() As String = {"yyyy/MM/dd", "yyyy-MM-dd", "yyyy/M/d", "yyyyMMdd", "yyyy/MM/dd HH:mm:ss", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-ddTHH:mm:ss", "yyyy/MM/dd H:mm:ss"}
+            If DateTime.TryParseExact(s.Trim(), formats, Inv, DateTimeStyles.None, dt) Then Return dt
+            Return Nothing
+        End If
+        Return s
+    End Function
+
+    Public Shared Function Format(ByVal v As Object, ByVal type As String) As String
+        If v Is Nothing Then Return ""
+        If TypeOf v Is Decimal Then Return CDec(v).ToString(Inv)
+        If TypeOf v Is DateTime Then Return CDate(v).ToString(If(type = "DATE", "yyyy/MM/dd", "yyyy/MM/dd HH:mm:ss"), Inv)
+        Return CStr(v)
+    End Function
+
+    Public Shared Function Compare(ByVal a As Object, ByVal b As Object) As Integer
+        If a Is Nothing OrElse b Is Nothing Then Return If(a Is Nothing, If(b Is Nothing, 0, -1), 1)
+        If TypeOf a Is Decimal AndAlso TypeOf b Is Decimal Then Return Decimal.Compare(CDec(a), CDec(b))
+        If TypeOf a Is DateTime AndAlso TypeOf b Is DateTime Then Return DateTime.Compare(CDate(a), CDate(b))
+        Return String.CompareOrdinal(CStr(a), CStr(b))
+    End Function
+
+    ''' <summary>A grid cell: quoted when it holds TAB, CR, LF or a leading quote.</summary>
+    Public Shared Function Cell(ByVal s As String) As String
+        If s.IndexOfAny(New Char() {ChrW(9), ChrW(13), ChrW(10)}) >= 0 OrElse s.StartsWith("""") Then Return """" & s.Replace("""", """""") & """"
+        Return s
+    End Function
+
+    ''' <summary>Splits a TAB line made by Cell back into its cell texts.</summary>
+    Public Shared Function SplitCells(ByVal line As String) As List(Of String)
+        Dim cells As New List(Of String)
+        Dim sb As New StringBuilder()
+        Dim inQuotes As Boolean = False
+        Dim i As Integer = 0
+        While i < line.Length
+            Dim ch As Char = line(i)
+            If inQuotes Then
+                If ch = """"c AndAlso i + 1 < line.Length AndAlso line(i + 1) = """"c Then
+                    sb.Append(ch)
+                    i += 1
+                ElseIf ch = """"c Then
+                    inQuotes = False
+                Else
+                    sb.Append(ch)
+                End If
+            ElseIf ch = """"c AndAlso sb.Length = 0 Then
+                inQuotes = True
+            ElseIf ch = ChrW(9) Then
+                cells.Add(sb.ToString())
+                sb.Clear()
+            Else
+                sb.Append(ch)
+            End If
+            i += 1
+        End While
+        cells.Add(sb.ToString())
+        Return cells
+    End Function
+
+    ' ---------------------------------------------------------------- conditions
+
+    ''' <summary>
+    ''' Parses RS_WHERE with the terms of RS_LINK: the expression joins $[n]$ placeholders with
+    ''' &amp;, | and parentheses; RS_LINK holds "$[n]$=term" pieces split by *@/-*; a term joins
+    ''' [NN]op value atoms the same way. Nothing when there is no condition.
+    ''' </summary>
+    Public Function ParseCondition(ByVal where As String, ByVal link As String) As Cond
+        where = where.Trim()
+        If where.Length = 0 Then Return Nothing
+        Dim terms As New Dictionary(Of String, String)
+        For Each piece As String In link.Split(New String() {Delimiter}, StringSplitOptions.RemoveEmptyEntries)
+            Dim close As Integer = piece.IndexOf("]$=", StringComparison.Ordinal)
+            If piece.StartsWith("$[") AndAlso close > 0 Then terms(piece.Substring(2, close - 2)) = piece.Substring(close + 3)
+        Next
+        Dim pos As Integer = 0
+        Dim c As Cond = ParseOr(where, pos, terms)
+        If pos < where.Length Then Throw New QueryException("C4010", "The condition could not be read at: " & where.Substring(pos))
+        Return c
+    End Function
+
+    Private Function ParseOr(ByVal s As String, ByRef pos As Integer, ByVal terms As Dictionary(Of String, String)) As Cond
+        Dim first As Cond = ParseAnd(s, pos, terms)
+        Dim node As Cond = Nothing
+        While Peek(s, pos) = "|"c
+            pos += 1
+            If node Is Nothing Then
+                node = New Cond() With {.Kind = "|"}
+                node.Items.Add(first)
+            End If
+            node.Items.Add(ParseAnd(s, pos, terms))
+        End While
+        Return If(node, first)
+    End Function
+
+    Private Function ParseAnd(ByVal s As String, ByRef pos As Integer, ByVal terms As Dictionary(Of String, String)) As Cond
+        Dim first As Cond = ParsePrimary(s, pos, terms)
+        Dim node As Cond = Nothing
+        While Peek(s, pos) = "&"c
+            pos += 1
+            If node Is Nothing Then
+                node = New Cond() With {.Kind = "&"}
+                node.Items.Add(first)
+            End If
+            node.Items.Add(ParsePrimary(s, pos, terms))
+        End While
+        Return If(node, first)
+    End Function
+
+    ''' <summary>Next significant character, skipping blanks and the line-break mask.</summary>
+    Private Shared Function Peek(ByVal s As String, ByRef pos As Integer) As Char
+        Do
+            If pos < s.Length AndAlso s(pos) = " "c Then
+                pos += 1
+            ElseIf String.CompareOrdinal(s, pos, Mask, 0, Mask.Length) = 0 Then
+                pos += Mask.Length
+            Else
+                Exit Do
+            End If
+        Loop
+        Return If(pos < s.Length, s(pos), ChrW(0))
+    End Function
+
+    Private Function ParsePrimary(ByVal s As String, ByRef pos As Integer, ByVal terms As Dictionary(Of String, String)) As Cond
+        Dim ch As Char = Peek(s, pos)
+        If ch = "("c Then
+            pos += 1
+            Dim inner As Cond = ParseOr(s, pos, terms)
+            If Peek(s, pos) <> ")"c Then Throw New QueryException("C4010", "A "")"" is missing in the condition " & s)
+            pos += 1
+            Return inner
+        End If
+        If ch = "$"c AndAlso pos + 1 < s.Length AndAlso s(pos + 1) = "["c Then
+            Dim close As Integer = s.IndexOf("]$", pos, StringComparison.Ordinal)
+            Dim key As String = s.Substring(pos + 2, close - pos - 2)
+            pos = close + 2
+            Dim term As String = Nothing
+            If Not terms.TryGetValue(key, term) Then Throw New QueryException("C4011", "The condition term $[" & key & "]$ is missing from RS_LINK.")
+            Dim p As Integer = 0
+            Dim c As Cond = ParseOr(term, p, terms)
+            If p < term.Length Then Throw New QueryException("C4010", "The condition could not be read at: " & term.Substring(p))
+            Return c
+        End If
+        If ch = "["c Then Return ParseAtom(s, pos)
+        Throw New QueryException("C4010", "The condition could not be read at: " & s.Substring(pos))
+    End Function
+
+    Private Function ParseAtom(ByVal s As String, ByRef pos As Integer) As Cond
+        Dim close As Integer = s.IndexOf("]"c, pos)
+        Dim atom As New Cond() With {.Kind = "atom"}
+        atom.Field = CInt(s.Substring(pos + 1, close - pos - 1))
+        pos = close + 1
+        Peek(s, pos)
+        For Each op As String In Operators
+            If String.CompareOrdinal(s, pos, op, 0, op.Length) = 0 Then
+                atom.Op = op
+                pos += op.Length
+                Exit For
+            End If
+        Next
+        If atom.Op Is Nothing Then
+            ' A bare range "[NN]a:b" carries no operator.
+            atom.Op = "="
+        End If
+        If atom.Op = "IN" OrElse atom.Op = "NOT IN" Then
+            Dim paren As Boolean = Peek(s, pos) = "("c
+            If paren Then pos += 1
+            Do
+                atom.Values.Add(ParseValue(s, pos, paren))
+                If Peek(s, pos) <> ","c Then Exit Do
+                pos += 1
+            Loop
+            If paren AndAlso Peek(s, pos) = ")"c Then pos += 1
+        Else
+            atom.Values.Add(ParseValue(s, pos, False))
+            If pos < s.Length AndAlso s(pos) = ":"c Then
+                pos += 1
+                atom.Range = True
+                atom.Values.Add(ParseValue(s, pos, False))
+            End If
+        End If
+        Return atom
+    End Function
+
+    ''' <summary>A "..."-quoted value ("" inside), NULL, or bare text up to the next connector.</summary>
+    Private Function ParseValue(ByVal s As String, ByRef pos As Integer, ByVal inList As Boolean) As String
+        Peek(s, pos)
+        If pos < s.Length AndAlso s(pos) = """"c Then
+            Dim sb As New StringBuilder()
+            pos += 1
+            While pos < s.Length
+                If s(pos) = """"c Then
+                    If pos + 1 < s.Length AndAlso s(pos + 1) = """"c Then
+                        sb.Append(""""c)
+                        pos += 2
+                        Continue While
+                    End If
+                    pos += 1
+                    Exit While
+                End If
+                sb.Append(s(pos))
+                pos += 1
+            End While
+            Return sb.ToString()
+        End If
+        Dim start As Integer = pos
+        While pos < s.Length
+            Dim ch As Char = s(pos)
+            If (ch = "|"c OrElse ch = "&"c) AndAlso pos + 1 < s.Length AndAlso "[($*".IndexOf(s(pos + 1)) >= 0 Then Exit While
+            If ch = ")"c OrElse (inList AndAlso ch = ","c) Then Exit While
+            If String.CompareOrdinal(s, pos, Mask, 0, Mask.Length) = 0 Then Exit While
+            pos += 1
+        End While
+        Dim text As String = s.Substring(start, pos - start)
+        If text = "NULL" Then Return Nothing
+        Return text
+    End Function
+
+    Public Function Evaluate(ByVal c As Cond, ByVal t As Table, ByVal row As Object()) As Boolean
+        If c Is Nothing Then Return True
+        Select Case c.Kind
+            Case "&"
+                For Each item As Cond In c.Items
+                    If Not Evaluate(item, t, row) Then Return False
+                Next
+                Return True
+            Case "|"
+                For Each item As Cond In c.Items
+                    If Evaluate(item, t, row) Then Return True
+                Next
+                Return False
+        End Select
+        If c.Field < 1 OrElse c.Field > t.Names.Count Then Throw New QueryException("C4012", "The condition names item [" & c.Field & "], which this table does not have.")
+        Dim type As String = t.Types(c.Field - 1)
+        Dim v As Object = row(c.Field - 1)
+        Dim lit As String = c.Values(0)
+        If lit Is Nothing AndAlso Not c.Range Then
+            If c.Op = "=" OrElse c.Op = "IN" Then Return v Is Nothing
+            If c.Op = "!=" OrElse c.Op = "NOT IN" Then Return v IsNot Nothing
+        End If
+        If v Is Nothing Then Return c.Op = "NOT IN" OrElse c.Op.StartsWith("!")
+        Dim text As String = Format(v, type)
+        Select Case c.Op
+            Case "=*" : Return text.StartsWith(lit, StringComparison.Ordinal)
+            Case "*=" : Return text.EndsWith(lit, StringComparison.Ordinal)
+            Case "*=*", "?" : Return text.Contains(lit)
+            Case "!=*" : Return Not text.StartsWith(lit, StringComparison.Ordinal)
+            Case "!*=" : Return Not text.EndsWith(lit, StringComparison.Ordinal)
+            Case "!*=*", "!?" : Return Not text.Contains(lit)
+            Case "IN", "NOT IN"
+                Dim found As Boolean = False
+                For Each item As String In c.Values
+                    If item IsNot Nothing AndAlso CompareLiteral(v, item, type) = 0 Then found = True
+                Next
+                Return found = (c.Op = "IN")
+        End Select
+        If c.Range Then
+            Return (lit Is Nothing OrElse CompareLiteral(v, lit, type) >= 0) AndAlso (c.Values(1) Is Nothing OrElse CompareLiteral(v, c.Values(1), type) <= 0)
+        End If
+        Dim r As Integer = CompareLiteral(v, lit, type)
+        Select Case c.Op
+            Case "=" : Return r = 0
+            Case "!=" : Return r <> 0
+            Case ">=" : Return r >= 0
+            Case "<=" : Return r <= 0
+            Case ">" : Return r > 0
+            Case "<" : Return r < 0
+        End Select
+        Return False
+    End Function
+
+    Private Shared Function CompareLiteral(ByVal v As Object, ByVal lit As String, ByVal type As String) As Integer
+        Dim typed As Object = Parse(lit, type)
+        If typed Is Nothing Then Return String.CompareOrdinal(Format(v, type), lit)
+        Return Compare(v, typed)
+    End Function
+
+    ''' <summary>The rows that pass RS_WHERE / RS_LINK.</summary>
+    Public Function Filter(ByVal t As Table, ByVal where As String, ByVal link As String, ByVal session As Session) As List(Of Object())
+        Dim c As Cond = ParseCondition(where, link)
+        Dim rows As New List(Of Object())
+        For i As Integer = 0 To t.Rows.Count - 1
+            If (i And 1023) = 0 AndAlso session.Cancel Then Throw New QueryException("C5100", "The query was cancelled.")
+            If Evaluate(c, t, t.Rows(i)) Then rows.Add(t.Rows(i))
+        Next
+        Return rows
+    End Function
+
+    Public Function DistinctValues(ByVal t As Table, ByVal rows As List(Of Object()), ByVal col As Integer) As List(Of Object)
+        Dim list As New List(Of Object)
+        Dim seen As New HashSet(Of String)
+        For Each row As Object() In rows
+            Dim key As String = If(row(col) Is Nothing, ChrW(0), Format(row(col), t.Types(col)))
+            If seen.Add(key) Then list.Add(row(col))
+        Next
+        list.Sort(AddressOf Compare)
+        Return list
+    End Function
+
+    ' ---------------------------------------------------------------- layout
+
+    Private Shared Function IntList(ByVal s As String) As List(Of Integer)
+        Dim list As New List(Of Integer)
+        For Each part As String In s.Split(","c)
+            If part.Trim().Length <> 0 Then list.Add(CInt(part))
+        Next
+        Return list
+    End Function
+
+    Private Shared Function At(ByVal list As List(Of Integer), ByVal i As Integer) As Integer
+        Return If(i < list.Count, list(i), 0)
+    End Function
+
+    Private Shared Sub CheckField(ByVal t As Table, ByVal id As Integer)
+        If id < 1 OrElse id > t.Names.Count Then Throw New QueryException("C4020", "Item " & id & " is not a field of " & t.Name & "; computed items are not supported by this server.")
+    End Sub
+
+    ''' <summary>
+    ''' The visible ids of an axis: key 34 (axis 1) or 37 (axis 2), skipping those whose
+    ''' SortId1 (key 27, from 0 or 64) is 1.
+    ''' </summary>
+    Private Shared Function AxisIds(ByVal t As Table, ByVal req As Request, ByVal key As Integer, ByVal offset As Integer) As List(Of Integer)
+        Dim ids As List(Of Integer) = IntList(req.LayoutItem(key))
+        Dim hide As List(Of Integer) = IntList(req.LayoutItem(27))
+        Dim list As New List(Of Integer)
+        For i As Integer = 0 To ids.Count - 1
+            If At(hide, offset + i) = 1 Then Continue For
+            CheckField(t, ids(i))
+            list.Add(ids(i))
+        Next
+        Return list
+    End Function
+
+    Private Shared Function CellText(ByVal v As Object, ByVal type As String, ByVal nullText As String) As String
+        Return Cell(If(v Is Nothing, nullText, Format(v, type)))
+    End Function
+
+    ' ---------------------------------------------------------------- list (CLDBI)
+
+    ''' <summary>
+    ''' List mode: the visible axis-1 fields, or the drill-through columns of key 716 (pairs
+    ''' id\100,id mod 100, the first being the count) when key 714 is set; rows in table order.
+    ''' </summary>
+    Public Function List(ByVal t As Table, ByVal req As Request, ByVal session As Session) As ListResult
+        Dim cols As List(Of Integer)
+        Dim pairs As List(Of Integer) = IntList(req.LayoutItem(716))
+        If CInt(Val(req.LayoutItem(714))) <> 0 AndAlso pairs.Count >= 4 Then
+            cols = New List(Of Integer)
+            For i As Integer = 2 To pairs.Count - 2 Step 2
+                cols.Add(pairs(i) * 100 + pairs(i + 1))
+                CheckField(t, cols(cols.Count - 1))
+            Next
+        Else
+            cols = AxisIds(t, req, 34, 0)
+        End If
+        If cols.Count = 0 Then Throw New QueryException("C4021", "No item is set for the list.")
+        Dim rows As List(Of Object()) = Filter(t, req.Item("RS_WHERE"), req.Item("RS_LINK"), session)
+        Dim having As Cond = ParseCondition(req.Item("RS_HAVING"), req.Item("RS_HLINK"))
+        Dim nullText As String = req.Item("RS_REPLACE_NULL")
+        Dim result As New ListResult()
+        Dim header As New List(Of String)
+        For Each c As Integer In cols
+            header.Add(Cell(t.Names(c - 1)))
+        Next
+        result.Header = String.Join(vbTab, header.ToArray())
+        result.Columns = cols.Count
+        For Each row As Object() In rows
+            If Not Evaluate(having, t, row) Then Continue For
+            Dim cells As New List(Of String)
+            For Each c As Integer In cols
+                cells.Add(CellText(row(c - 1), t.Types(c - 1), nullText))
+            Next
+            result.Lines.Add(String.Join(vbTab, cells.ToArray()))
+        Next
+        Return result
+    End Function
+
+    ' ---------------------------------------------------------------- cross-tab (CLMDI)
+
+    Private Class Group
+        Public Sums() As Decimal
+        Public Counts() As Integer
+        Public Row As Object()
+    End Class
+
+    Private Shared Function KeyOf(ByVal t As Table, ByVal row As Object(), ByVal ids As List(Of Integer)) As String
+        Dim sb As New StringBuilder()
+        For Each id As Integer In ids
+            sb.Append(If(row(id - 1) Is Nothing, ChrW(0), Format(row(id - 1), t.Types(id - 1)))).Append(ChrW(1))
+        Next
+        Return sb.ToString()
+    End Function
+
+    Private Shared Function CompareKeys(ByVal a As Object(), ByVal b As Object(), ByVal ids As List(Of Integer)) As Integer
+        For Each id As Integer In ids
+            Dim r As Integer = Compare(a(id - 1), b(id - 1))
+            If r <> 0 Then Return r
+        Next
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Cross-tab: axis 1 (key 34) runs down the sheet, one header column per field; axis 2
+    ''' (key 37) runs across, one header row per field; the measures (key 43, summed) sit in a
+    ''' block of (max DX+1) rows by (max DY+1) columns (keys 46, 47) per axis-2 value. With
+    ''' key 701 = 1 the measure titles are header rows under the axis-2 rows and the axis-1
+    ''' titles share the last of them; otherwise the axis-1 titles share the last axis-2 row and
+    ''' the measure titles form a column after the axis-1 columns. Keys 21/22 cap rows/columns.
+    ''' </summary>
+    Public Function Cross(ByVal t As Table, ByVal req As Request, ByVal session As Session) As CrossResult
+        Dim gIds As List(Of Integer) = AxisIds(t, req, 34, 0)
+        Dim rIds As List(Of Integer) = AxisIds(t, req, 37, 64)
+        Dim mAll As List(Of Integer) = IntList(req.LayoutItem(43))
+        Dim mHide As List(Of Integer) = IntList(req.LayoutItem(28))
+        Dim mDX As List(Of Integer) = IntList(req.LayoutItem(46))
+        Dim mDY As List(Of Integer) = IntList(req.LayoutItem(47))
+        Dim mIds As New List(Of Integer)
+        Dim mX As New List(Of Integer)
+        Dim mY As New List(Of Integer)
+        For i As Integer = 0 To mAll.Count - 1
+            If At(mHide, 128 + i) = 1 Then Continue For
+            CheckField(t, mAll(i))
+            mIds.Add(mAll(i))
+            mX.Add(At(mDX, i))
+            mY.Add(At(mDY, i))
+        Next
+        Dim n1 As Integer = gIds.Count
+        Dim n2 As Integer = rIds.Count
+        Dim n4 As Integer = 1
+        Dim n5 As Integer = 1
+        For i As Integer = 0 To mIds.Count - 1
+            n4 = Math.Max(n4, mX(i) + 1)
+            n5 = Math.Max(n5, mY(i) + 1)
+        Next
+        Dim nullText As String = req.Item("RS_REPLACE_NULL")
+        Dim layout1 As Boolean = req.LayoutItem(701) <> "0"
+
+        ' Group the filtered rows by (axis 1, axis 2) and sum the measures.
+        Dim rows As List(Of Object()) = Filter(t, req.Item("RS_WHERE"), req.Item("RS_LINK"), session)
+        Dim having As Cond = ParseCondition(req.Item("RS_HAVING"), req.Item("RS_HLINK"))
+        Dim groups As New Dictionary(Of String, Group)
+        Dim gFirst As New Dictionary(Of String, Object())
+        Dim rFirst As New Dictionary(Of String, Object())
+        For Each row As Object() In rows
+            Dim gk As String = KeyOf(t, row, gIds)
+            Dim rk As String = KeyOf(t, row, rIds)
+            Dim g As Group = Nothing
+            If Not groups.TryGetValue(gk & ChrW(2) & rk, g) Then
+                g = New Group()
+                ReDim g.Sums(t.Names.Count - 1)
+                ReDim g.Counts(t.Names.Count - 1)
+                g.Row = row
+                groups(gk & ChrW(2) & rk) = g
+            End If
+            For c As Integer = 0 To t.Names.Count - 1
+                If row(c) Is Nothing Then Continue For
+                g.Counts(c) += 1
+                If TypeOf row(c) Is Decimal Then g.Sums(c) += CDec(row(c))
+            Next
+        Next
+
+        ' HAVING sees the group: its axis values and, for every numeric field, the sum.
+        Dim gKeys As New List(Of Object())
+        Dim rKeys As New List(Of Object())
+        Dim kept As New Dictionary(Of String, Group)
+        Dim summed As Integer = 0
+        For Each pair As KeyValuePair(Of String, Group) In groups
+            Dim g As Group = pair.Value
+            Dim view(t.Names.Count - 1) As Object
+            For c As Integer = 0 To t.Names.Count - 1
+                If gIds.Contains(c + 1) OrElse rIds.Contains(c + 1) Then
+                    view(c) = g.Row(c)
+                ElseIf IsNumeric(t.Types(c)) Then
+                    view(c) = g.Sums(c)
+                End If
+            Next
+            If Not Evaluate(having, t, view) Then Continue For
+            kept(pair.Key) = g
+            Dim parts() As String = pair.Key.Split(ChrW(2))
+            If Not gFirst.ContainsKey(parts(0)) Then gFirst(parts(0)) = g.Row : gKeys.Add(g.Row)
+            If Not rFirst.ContainsKey(parts(1)) Then rFirst(parts(1)) = g.Row : rKeys.Add(g.Row)
+        Next
+        For Each row As Object() In rows
+            If kept.ContainsKey(KeyOf(t, row, gIds) & ChrW(2) & KeyOf(t, row, rIds)) Then summed += 1
+        Next
+        gKeys.Sort(Function(a, b) CompareKeys(a, b, gIds))
+        rKeys.Sort(Function(a, b) CompareKeys(a, b, rIds))
+        If gKeys.Count = 0 AndAlso n1 = 0 AndAlso kept.Count <> 0 Then gKeys.Add(rows(0))
+
+        ' Geometry of the block.
+        Dim lead As Integer = If(layout1, Math.Max(n1, 1), n1 + n5)
+        Dim headRows As Integer = If(layout1, n2 + n4, Math.Max(n2, 1))
+        Dim perCol As Integer = If(layout1, n5, 1)
+        Dim perRow As Integer = n4
+        Dim rCount As Integer = Math.Max(rKeys.Count, If(n2 = 0, 1, 0))
+        Dim x As New CrossResult()
+        x.FullRows = headRows + gKeys.Count * perRow
+        x.FullCols = lead + rCount * perCol
+        x.SummedRows = summed
+        Dim maxRows As Integer = CInt(Val(req.LayoutItem(21)))
+        Dim maxCols As Integer = CInt(Val(req.LayoutItem(22)))
+        Dim gShown As Integer = gKeys.Count
+        Dim rShown As Integer = rCount
+        If maxRows > 0 AndAlso x.FullRows > maxRows Then gShown = Math.Max(0, (maxRows - headRows) \ perRow)
+        If maxCols > 0 AndAlso x.FullCols > maxCols Then rShown = Math.Max(0, (maxCols - lead) \ perCol)
+        Dim height As Integer = headRows + gShown * perRow
+        Dim width As Integer = lead + rShown * perCol
+        x.ColCount = width
+        Dim grid(height - 1, width - 1) As String
+        Dim mName As New List(Of String)
+        For Each id As Integer In mIds
+            mName.Add(Cell(t.Names(id - 1)))
+        Next
+
+        ' Axis-2 titles and values.
+        For i As Integer = 0 To n2 - 1
+            grid(i, lead - 1) = Cell(t.Names(rIds(i) - 1))
+            For c As Integer = 0 To rShown - 1
+                grid(i, lead + c * perCol) = CellText(rKeys(c)(rIds(i) - 1), t.Types(rIds(i) - 1), nullText)
+            Next
+        Next
+        ' Axis-1 titles.
+        Dim titleRow As Integer = If(layout1, headRows - 1, Math.Max(n2 - 1, 0))
+        For j As Integer = 0 To n1 - 1
+            grid(titleRow, j) = Cell(t.Names(gIds(j) - 1))
+        Next
+        ' Measure titles (layout 1: header rows per axis-2 value; otherwise a column in each row group).
+        If layout1 Then
+            For c As Integer = 0 To rShown - 1
+                For m As Integer = 0 To mIds.Count - 1
+                    grid(n2 + mX(m), lead + c * perCol + mY(m)) = mName(m)
+                Next
+            Next
+        End If
+        ' Row groups.
+        For g As Integer = 0 To gShown - 1
+            Dim top As Integer = headRows + g * perRow
+            Dim gk As String = KeyOf(t, gKeys(g), gIds)
+            For j As Integer = 0 To n1 - 1
+                grid(top, j) = CellText(gKeys(g)(gIds(j) - 1), t.Types(gIds(j) - 1), nullText)
+            Next
+            For m As Integer = 0 To mIds.Count - 1
+                If Not layout1 Then grid(top + mX(m), n1 + mY(m)) = mName(m)
+                For c As Integer = 0 To rShown - 1
+                    Dim grp As Group = Nothing
+                    Dim rk As String = If(rKeys.Count = 0, KeyOf(t, gKeys(g), rIds), KeyOf(t, rKeys(c), rIds))
+                    If Not kept.TryGetValue(gk & ChrW(2) & rk, grp) Then Continue For
+                    Dim col As Integer = mIds(m) - 1
+                    Dim v As String = If(IsNumeric(t.Types(col)), grp.Sums(col).ToString(Inv), CStr(grp.Counts(col)))
+                    grid(top + mX(m), lead + c * perCol + If(layout1, mY(m), 0)) = v
+                Next
+            Next
+        Next
+
+        For i As Integer = 0 To height - 1
+            Dim cells(width - 1) As String
+            For j As Integer = 0 To width - 1
+                cells(j) = If(grid(i, j), "")
+            Next
+            x.Rows.Add(String.Join(vbTab, cells))
+            x.RowIndex.Add(If(i < headRows, "0", CStr((i - headRows) \ perRow + 1)))
+        Next
+        For j As Integer = 0 To width - 1
+            x.ColIndex.Add(If(j < lead, "0", CStr((j - lead) \ perCol + 1)))
+        Next
+        Return x
+    End Function
+
+End Class

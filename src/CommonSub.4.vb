@@ -7,38 +7,29 @@ Imports System.Management
 
 Partial Public Class CommonSub : Implements IDisposable
     'ログイン関連
-    Private cmLoginStatus As Integer
     ''' <summary>
     ''' Colon-separated list, compared entry by entry in the group checks.
     ''' </summary>
-    Private cmLoginGroupList As String
     ''' <summary>
     ''' Shown after an automatic login when it is not empty.
     ''' </summary>
-    Private cmLoginMessage As String
 
     'マルチ処理関連
-    Private cmMultiRunMode As Integer
 
     'シートコントロール状態戻し用
-    Private cmRunSheetName As ArrayList
     ''' <summary>
     ''' Cleared together with cmRunSheetName at the start of every auto run.
     ''' </summary>
-    Private cmRunSheetCtl As ArrayList
 
     'アプリケーションクラス
-    Private AppClass As AddinDatalizerClass
 
     ''' <summary>
     ''' Holds the four workbook properties read in WorkBookDsiInfoRead, by index 0 to 3.
     ''' </summary>
-    Private formInfo As ArrayList
 
     ''' <summary>
     ''' Command bar name of the classic menu bar that the menu checks search.
     ''' </summary>
-    Private Const ExcelMenu = "Worksheet Menu Bar"
 
     Public Function AutoRunPro() As Boolean
 #If cDebugConst = 1 Then

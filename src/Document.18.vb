@@ -33,7 +33,7 @@ Partial Public Class Document
         ' advances for disabled dimensions, so their slots stay reserved. dcount counts only
         ' enabled ones and maps back to the dimension index.
         For ix = 0 To GetJigenSuu(1) - 1
-            If GetMdiActionStatus(CELLDISP, GetJigenSuu(1) - 1 - ix, XCOL) = CMD_ENABLED Then
+            If GetMdiActionStatus(4, GetJigenSuu(1) - 1 - ix, XCOL) = CMD_ENABLED Then
                 If GetSortId(1, XCOL, dispinfo.GJigenSuu - 1 - dcount) = 0 Then
                     If GetSyuukeiLayout() = CMD_ENABLED Then
                         ' Cells is relative to JKiten, so Cells(1, 1 - fcount) lies fcount columns
@@ -69,7 +69,7 @@ Partial Public Class Document
             fcount = 0
             dcount = 0
             For ix = 0 To GetJigenSuu(2) - 1
-                If GetMdiActionStatus(CELLPAGE, GetJigenSuu(2) - 1 - ix, XCOL) = CMD_ENABLED Then
+                If GetMdiActionStatus(5, GetJigenSuu(2) - 1 - ix, XCOL) = CMD_ENABLED Then
                     If GetSortId(2, XCOL, dispinfo.RJigenSuu - 1 - dcount) = 0 Then
                         If GetSyuukeiLayout() = CMD_ENABLED Then
                             dcell = AppClass.ThisApplication.ActiveSheet.Range(dispinfo.JKiten).Cells(1 - fcount - GetJigenJituDispSuu(CELLPAGE), 1)
@@ -109,7 +109,7 @@ Partial Public Class Document
             For ix = 0 To dispinfo.SyuukeiSuu - 1
                 ' Totals whose SortId2 entry is 1 have no cell and are skipped; index is still the
                 ' position in the full total list.
-                If dispinfo.SortId2(SYUUKEI_JIKOU + ix) <> 1 Then
+                If dispinfo.SortId2(128 + ix) <> 1 Then
                     If GetSyuukeiLayout() = CMD_ENABLED Then
                         dcell = AppClass.ThisApplication.ActiveSheet.Range(dispinfo.JKiten).Cells(1 - fcount + dispinfo.SyuukeiDX(ix), 2 + dispinfo.SyuukeiDY(ix))
                     Else

@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 Imports System.Management
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Interop.Excel
-Imports CommonTypeDef
+Imports Datalizer.CommonTypeDef
 Imports System.Security.Cryptography
 Imports System.Web
 

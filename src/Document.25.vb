@@ -624,10 +624,10 @@ Partial Public Class Document
                     For gcnt = 0 To dispinfo.JigenTotal - 1
                         dispinfo.KSearchId(gcnt) = ""
                     Next
-                    dispinfo.SearchCal() = ""
-                    dispinfo.CondSetting() = ""
-                    dispinfo.CondSettingEx() = ""
-                    dispinfo.ConditionDispItem() = ""
+                    dispinfo.SearchCal = ""
+                    dispinfo.CondSetting = ""
+                    dispinfo.CondSettingEx = ""
+                    dispinfo.ConditionDispItem = ""
                 Else
                     '※２　これもdispinfo.CondSettingMaskを作成するためしかない
                     buffer2 = AppClass.cSub.SearchCalDisplayConvert(buffer2, Me, 1, MaskBuffer)

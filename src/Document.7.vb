@@ -12,14 +12,12 @@ Partial Public Class Document
     ''' Document keeps one workbook's saved display settings in dispinfo, and its setters mark the
     ''' workbook as changed through SetDocumentSavedEx.
     ''' </summary>
-    Private AppClass As AddinDatalizerClass
     ''' <summary>
     ''' FilterPattern and FilterData hold records joined by "*@/-*", and element 0 is the record
     ''' count. Each record is tab-separated. The pattern fields read here are 0 id, 1 title, 3
     ''' "row,col" FilterData ids, 5 titles, 7 comments and 8 selection flag ("1"). FilterData
     ''' records keep their id in field 1.
     ''' </summary>
-    Private dispinfo As CommonTypeDef.DispCtlInfo
 
     'フィルタパターン選択インデックス取得
     Public Function GetSelectFilterPatternIndex() As Integer

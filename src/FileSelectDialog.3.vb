@@ -6,6 +6,21 @@ Imports Commons
 Partial Public Class FileSelectDialog
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' The dialog's type (comType): 0 open, 1 save, 2 open and run.
+    ''' </summary>
+    Public Enum enumkbn
+        kbn_kaku = 0
+        kbn_hoz = 1
+        kbn_jik = 2
+    End Enum
+
+    Private ReadOnly Property cSub() As CommonSub
+        Get
+            Return appclass.cSub
+        End Get
+    End Property
+
 #Region "TreeView Event"
 
     Private Sub TreeView_Public_DragOver(ByVal sender As System.Object, _
@@ -749,10 +764,10 @@ Partial Public Class FileSelectDialog
     Private Sub InitializeCtrl()
 
         'form 透明度设定
-        Call frmUtility.FormOpacity(Me)
+        Call appclass.frmUtility.FormOpacity(Me)
 
         '窗体的颜色设定
-        Call frmColorSetting.ColorSetting(Me)
+        Call appclass.frmColorSetting.ColorSetting(Me)
 
         ' The ColumnClick handler has no Handles clause, so it is attached here, once per
         ' initialisation.
@@ -945,28 +960,28 @@ Partial Public Class FileSelectDialog
 
                     ' Multi-edit without a file ID can only be saved as a new file, so the box is
                     ' checked and locked.
-                    If cMDoc.GetMultiInfoFileId.Length < 1 Then
+                    If appclass.cMDoc.GetMultiInfoFileId.Length < 1 Then
                         Me.CheckBox_NewSave.Checked = True
                         Me.CheckBox_NewSave.Enabled = False
                     End If
 
 
-                    Me.TextBox_DefinitionName.Text = cMDoc.GetMultiInfoFileName
-                    Me.TextBox_Explanation.Text = cMDoc.GetMultiInfoTitle
-                    Me.TextBox_FileID.Text = cMDoc.GetMultiInfoFileId
+                    Me.TextBox_DefinitionName.Text = appclass.cMDoc.GetMultiInfoFileName
+                    Me.TextBox_Explanation.Text = appclass.cMDoc.GetMultiInfoTitle
+                    Me.TextBox_FileID.Text = appclass.cMDoc.GetMultiInfoFileId
 
                 Else
 
                     '取消个人文件和保密文件保存在公用库中
-                    If InStr(cNowDoc.GetFileId, my_Separate) <> 0 Then
+                    If InStr(appclass.cNowDoc.GetFileId, my_Separate) <> 0 Then
                         ' A file ID containing my_Separate can only be saved as a new file.
                         Me.CheckBox_NewSave.Checked = True
                         Me.CheckBox_NewSave.Enabled = False
                     End If
 
-                    Me.TextBox_DefinitionName.Text = cNowDoc.GetTeiFileName
-                    Me.TextBox_Explanation.Text = cNowDoc.GetFormatFileDescription
-                    Me.TextBox_FileID.Text = cNowDoc.GetFileId
+                    Me.TextBox_DefinitionName.Text = appclass.cNowDoc.GetTeiFileName
+                    Me.TextBox_Explanation.Text = appclass.cNowDoc.GetFormatFileDescription
+                    Me.TextBox_FileID.Text = appclass.cNowDoc.GetFileId
                 End If
 
 

@@ -2461,7 +2461,7 @@ Public Class MsfDocument : Implements IDisposable
     ''' row.
     ''' </summary>
     Public Sub SheetDispRangeSelect()
-        Dim layout As MultiLayoutDialog
+        Dim layout As MultiLayoutDailog
         Dim dispsheet As String
         Dim i As Integer
         Dim b As Boolean

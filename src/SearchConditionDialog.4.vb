@@ -9,6 +9,24 @@ Imports System.Data.OleDb
 Partial Public Class SearchConditionDialog
     Inherits System.Windows.Forms.Form
 
+    Private ReadOnly Property cSub() As CommonSub
+        Get
+            Return appclass.cSub
+        End Get
+    End Property
+
+    Private ReadOnly Property cNowDoc() As Document
+        Get
+            Return appclass.cNowDoc
+        End Get
+    End Property
+
+    Private ReadOnly Property frmUtility() As FormUtility
+        Get
+            Return appclass.frmUtility
+        End Get
+    End Property
+
 #Region "抽出条件：ツリービュークリック"
 
     Private Sub TreeView_SummaryResultDataExtractionConditions_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles TreeView_SummaryResultDataExtractionConditions.MouseUp

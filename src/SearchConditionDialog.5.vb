@@ -716,7 +716,6 @@ Partial Public Class SearchConditionDialog
     End Function
 #End Region
 
-    Private Const WM_NCLBUTTONDBLCLK As Integer = &HA3
 
 
     ''' <summary>

@@ -195,7 +195,7 @@ Public Class SearchOpenExecDialog
             Else
                 ' Only the first "/@*ptn*-/" is removed, and before quoting. The other markers are
                 ' removed after quoting, every occurrence.
-                If VBA.InStr(item(1), "/@*ptn*-/") > 0 Then
+                If Strings.InStr(item(1), "/@*ptn*-/") > 0 Then
                     item(1) = Replace(item(1), "/@*ptn*-/", "", , 1, vbTextCompare)
                 End If
                 ' Codes 9 and 10 hold comma lists, and each element is quoted: a,b becomes
@@ -206,7 +206,7 @@ Public Class SearchOpenExecDialog
                     For ii = 0 To temp.Length - 1
                         ans = ans & """" & temp(ii).ToString & ""","
                     Next ii
-                    item(1) = VBA.Left(ans, ans.Length - 1)
+                    item(1) = Strings.Left(ans, ans.Length - 1)
                 Else
                     item(1) = """" & (item(1)) & """"
                 End If
@@ -231,7 +231,7 @@ Public Class SearchOpenExecDialog
             If item(2).Equals("""""") Then
                 item(2) = """"""
             Else
-                If VBA.InStr(item(2), "/@*ptn*-/") > 0 Then
+                If Strings.InStr(item(2), "/@*ptn*-/") > 0 Then
                     item(2) = Replace(item(2), "/@*ptn*-/", "", , 1, vbTextCompare)
                 End If
                 If item(0).Equals("9") Or item(0).Equals("10") Then
@@ -240,7 +240,7 @@ Public Class SearchOpenExecDialog
                     For ri = 0 To namae.Length - 1
                         ans2 = ans2 & """" & namae(ri).ToString & ""","
                     Next ri
-                    item(2) = VBA.Left(ans2, ans2.Length - 1)
+                    item(2) = Strings.Left(ans2, ans2.Length - 1)
                 Else
                     item(2) = """" & (item(2)) & """"
                 End If

@@ -344,4 +344,8 @@ Public Class VBStrings
         ' oTarget must not be Nothing.
         Return [IsNumeric](oTarget.ToString)
     End Function
+
+    Public Shared Function [Split](ByVal nTarget As String, ByVal nDelimiter As String) As String()
+        Return Microsoft.VisualBasic.Strings.Split(nTarget, nDelimiter)
+    End Function
 End Class

@@ -207,7 +207,7 @@ Partial Public Class SheetDisplay
                 rng = ThisApplication.ActiveSheet.Range(GetStartkiten()).Cells(mCount, kCount)
                 Dim mAddress As String
                 mAddress = rng.Address(False, , XlReferenceStyle.xlA1)
-                mAddress = mAddress & ":" & GetEndkiten()
+                mAddress = mAddress & ":" & DocClass.GetEndkiten()
                 DefultColorStart(1, mAddress, 6, 0, 0)
                 rng = Nothing
             Else
@@ -228,7 +228,7 @@ Partial Public Class SheetDisplay
                                 rng = ThisApplication.ActiveSheet.Range(GetStartkiten()).Cells(1 + mCount, 1 + kCount)
                                 Dim mAddress As String
                                 mAddress = rng.Address(False, , XlReferenceStyle.xlA1)
-                                mAddress = mAddress & ":" & GetEndkiten()
+                                mAddress = mAddress & ":" & DocClass.GetEndkiten()
                                 DefultColorStart(1, mAddress, 6, iLoop3, iLoop3)
                                 rng = Nothing
                             End If
@@ -708,6 +708,74 @@ Partial Public Class SheetDisplay
         End If
 
     End Sub
+#End Region
+
+#Region " 呼び出し先の転送 "
+    ' SheetDisplay.9, .10, .12 and .17 call these without their owner; they go to AppClass and
+    ' DocClass.
+    Private ReadOnly Property ThisApplication() As Microsoft.Office.Interop.Excel.Application
+        Get
+            Return AppClass.ThisApplication
+        End Get
+    End Property
+
+    Private ReadOnly Property cSub() As CommonSub
+        Get
+            Return AppClass.cSub
+        End Get
+    End Property
+
+    Private Function GetJigenJituDispSuu(ByVal id As Integer) As Integer
+        Return DocClass.GetJigenJituDispSuu(id)
+    End Function
+
+    Private Function GetSyuukeiLayout() As Integer
+        Return DocClass.GetSyuukeiLayout()
+    End Function
+
+    Private Sub DefultColorStart(ByVal Id As Integer, ByVal Cname As String, ByVal Sid As Integer, ByVal Pos As Integer, ByVal Index As Integer)
+        DocClass.DefultColorStart(Id, Cname, Sid, Pos, Index)
+    End Sub
+
+    Private Function GetStartkiten() As String
+        Return DocClass.GetStartkiten()
+    End Function
+
+    Private Function GetDspRetuSuu() As Integer
+        Return DocClass.GetDspRetuSuu()
+    End Function
+
+    Private Function GetDspGyoSuu() As Integer
+        Return DocClass.GetDspGyoSuu()
+    End Function
+
+    Private Function GetJigenSuu(ByVal id As Integer) As Integer
+        Return DocClass.GetJigenSuu(id)
+    End Function
+
+    Private Function GetDefultColorCount(ByVal Id As Integer) As Integer
+        Return DocClass.GetDefultColorCount(Id)
+    End Function
+
+    Private Function GetSortId(ByVal id As Integer, ByVal kind As Integer, ByVal pos As Integer) As Integer
+        Return DocClass.GetSortId(id, kind, pos)
+    End Function
+
+    Private Function GetSpaceRowDelete() As Integer
+        Return DocClass.GetSpaceRowDelete()
+    End Function
+
+    Private Function GetMdiActionStatus(ByVal Id As Integer, ByVal Pos As Integer, ByVal Sts As Integer) As Integer
+        Return DocClass.GetMdiActionStatus(Id, Pos, Sts)
+    End Function
+
+    Private Function GetSyuukeiDX(ByVal pos As Integer) As Integer
+        Return DocClass.GetSyuukeiDX(pos)
+    End Function
+
+    Private Function GetSyuukeiDY(ByVal pos As Integer) As Integer
+        Return DocClass.GetSyuukeiDY(pos)
+    End Function
 #End Region
 
 End Class

@@ -4,6 +4,12 @@ Imports System.Windows.Forms
 Partial Public Class SystemSettingDialog
     Inherits System.Windows.Forms.Form
 
+    Private ReadOnly Property cSub() As CommonSub
+        Get
+            Return appclass.cSub
+        End Get
+    End Property
+
 #Region " タブ７ システム その他 "
 
     ''' <summary>
@@ -504,7 +510,7 @@ Partial Public Class SystemSettingDialog
         End If
         ' The language is applied through cmdutil.Locale rather than written to cClientSettings
         ' here.
-        cmdutil.Locale(canno)
+        appclass.cmdutil.Locale(canno)
     End Sub
 
 
@@ -654,24 +660,24 @@ Partial Public Class SystemSettingDialog
         ' Nothing.
         Me.Opacity = value
         Me.Display_TextBox_Opacity.Text = CStr(Me.Display_TrackBar_Opacity.Value)
-        If Not frmLayoutDialog Is Nothing Then
-            frmLayoutDialog.Opacity = value
+        If Not appclass.frmLayoutDialog Is Nothing Then
+            appclass.frmLayoutDialog.Opacity = value
         End If
-        If Not frmItemListDialog Is Nothing Then
-            frmItemListDialog.Opacity = value
+        If Not appclass.frmItemListDialog Is Nothing Then
+            appclass.frmItemListDialog.Opacity = value
         End If
-        If Not frmPropertyDialog Is Nothing Then
-            frmPropertyDialog.Opacity = value
+        If Not appclass.frmPropertyDialog Is Nothing Then
+            appclass.frmPropertyDialog.Opacity = value
         End If
-        If Not frmSearchCondition Is Nothing Then
-            frmSearchCondition.Opacity = value
+        If Not appclass.frmSearchCondition Is Nothing Then
+            appclass.frmSearchCondition.Opacity = value
         End If
     End Sub
 
     'ユーザー色設定
     Private Sub Display_ComboBox_Color_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Display_ComboBox_Color.SelectedIndexChanged
         ' ColorSetting2 receives the selected index of the colour combo box.
-        frmColorSetting.ColorSetting2(Me, Display_ComboBox_Color.SelectedIndex)
+        appclass.frmColorSetting.ColorSetting2(Me, Display_ComboBox_Color.SelectedIndex)
         ItemChangeCheck()
     End Sub
 
@@ -825,7 +831,7 @@ Partial Public Class SystemSettingDialog
     ''' </summary>
     Private Sub InitializeCtrl()
         'コントロール初期化処理
-        frmColorSetting.ColorSetting(Me)
+        appclass.frmColorSetting.ColorSetting(Me)
 
         '表示不可項目
         If cSub.IsDatalizerExpress Then

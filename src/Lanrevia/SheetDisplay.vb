@@ -1,14 +1,8 @@
 Imports Datalizer
 Imports Microsoft.Office.Interop
 
-Namespace Global.Lanrevia
 Partial Public Class SheetDisplay
     Implements IDisposable
-
-    Private shRsInpPara4 As String
-    Private DocClass As Document
-    Private AppClass As AddinLanreviaClass
-    Private WindowFreeze As Integer
 
     'グラフメニューの作成
     Private Sub ListNameCenter(ByVal id As Integer, ByVal StartRow As Integer, ByVal StartCol As Integer, ByVal endRow As Integer, ByVal endCol As Integer)
@@ -182,4 +176,3 @@ Partial Public Class SheetDisplay
     End Sub
 
 End Class
-End Namespace

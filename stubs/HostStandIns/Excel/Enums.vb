@@ -22,6 +22,10 @@ Namespace Microsoft.Office.Interop.Excel
         xlLineStyleNone = -4142
     End Enum
 
+    Public Enum XlUnderlineStyle
+        xlUnderlineStyleDoubleAccounting = 5
+    End Enum
+
     Public Enum XlBorderWeight
         xlThin = 2
     End Enum

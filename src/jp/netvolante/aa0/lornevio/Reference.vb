@@ -27,7 +27,7 @@ Namespace jp.netvolante.aa0.lornevio
         ''' </summary>
         Public Sub New()
             MyBase.New
-            Me.Url = My.MySettings.Default.Datalizer_jp_netvolante_aa0_lornevio_V3ExcelService
+            Me.Url = My.Settings.Datalizer_jp_netvolante_aa0_lornevio_V3ExcelService
             If (Me.IsLocalFileSystemWebService(Me.Url) = true) Then
                 Me.UseDefaultCredentials = true
                 Me.useDefaultCredentialsSetExplicitly = false

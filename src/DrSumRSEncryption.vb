@@ -134,8 +134,8 @@ Public Class DrSumRSEncryption
         desp = New DESCryptoServiceProvider
         desp.Key = pass
         desp.IV = pass
-        desp.Mode = CipherMode.ECB
-        desp.Padding = PaddingMode.None
+        desp.Mode = System.Security.Cryptography.CipherMode.ECB
+        desp.Padding = System.Security.Cryptography.PaddingMode.None
 
 
         encryptor = desp.CreateEncryptor()
@@ -173,8 +173,8 @@ Public Class DrSumRSEncryption
 
         desp.Key = pass
         desp.IV = IV
-        desp.Mode = CipherMode.ECB
-        desp.Padding = PaddingMode.None
+        desp.Mode = System.Security.Cryptography.CipherMode.ECB
+        desp.Padding = System.Security.Cryptography.PaddingMode.None
         data = Convert.FromBase64String(str)
 
         ms = New MemoryStream(data)

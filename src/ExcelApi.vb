@@ -57,6 +57,24 @@ Public Class ExcelApi
         End Select
         Return c
     End Function
+    ''' <summary>
+    ''' Values of GetExcelVersion: 0 for Excel 2003 and older (version 12 and later gives 1).
+    ''' </summary>
+    Public Enum ExcelVERSION
+        EX2003 = 0
+    End Enum
+    ''' <summary>
+    ''' Number of worksheets in the active workbook
+    ''' </summary>
+    Public Shared Function GetWorkBookSheetsCount() As Integer
+        Return Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets.Count
+    End Function
+    ''' <summary>
+    ''' Name of worksheet index (1-based) in the active workbook
+    ''' </summary>
+    Public Shared Function GetWorkSheetNameA(ByVal index As Integer) As String
+        Return Globals.ThisAddIn.Application.ActiveWorkbook.Worksheets(index).Name
+    End Function
 #Region "Condition"
     ''' <summary>
     ''' Condition Format Information Detection

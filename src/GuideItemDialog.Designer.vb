@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class GuideFieldDialog
+Partial Class GuideItemDialog
     Inherits System.Windows.Forms.Form
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
@@ -19,7 +19,7 @@ Partial Class GuideFieldDialog
     'コード エディタを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(GuideFieldDialog))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(GuideItemDialog))
         Me.Button_Cancel = New System.Windows.Forms.Button()
         Me.Button_Ok = New System.Windows.Forms.Button()
         Me.ListView1 = New System.Windows.Forms.ListView()
@@ -69,7 +69,7 @@ Partial Class GuideFieldDialog
         '
         resources.ApplyResources(Me.ColumnHeader1, "ColumnHeader1")
         '
-        'GuideFieldDialog
+        'GuideItemDialog
         '
         Me.AcceptButton = Me.Button_Ok
         Me.AccessibleDescription = Nothing
@@ -85,7 +85,7 @@ Partial Class GuideFieldDialog
         Me.Icon = Nothing
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "GuideFieldDialog"
+        Me.Name = "GuideItemDialog"
         Me.ShowIcon = False
         Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
         Me.ResumeLayout(False)

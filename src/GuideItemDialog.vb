@@ -1,28 +1,31 @@
 ''' <summary>
 ''' Lists the document's fields with checkboxes and writes the checked names and ids back into
-''' comTextBox, which must be set before the form loads.
+''' comTextBox, which must be set before the form loads. Opened from an external-table dialog, it
+''' lists the fields of the table chosen there instead (see InitializeGuide).
 ''' </summary>
-Public Class GuideFieldDialog
+Public Class GuideItemDialog
     Private appclass As AddinDatalizerClass
     Private comtext As System.Windows.Forms.TextBox
     Private comtypex As Integer
+    Private comForm As Form
 
-    Public Sub New(ByVal app As AddinDatalizerClass)
+    Public Sub New(ByVal app As AddinDatalizerClass, ByVal frm As Form)
 
         ' この呼び出しは、Windows フォーム デザイナで必要です。
         InitializeComponent()
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         appclass = app
+        comForm = frm
 
         appclass.frmUtility.FormOpacity(Me)
     End Sub
 
-    Private Sub GuideFieldDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GuideItemDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call InitializeCtrl()
     End Sub
 
-    Private Sub GuideFieldDialog_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub GuideItemDialog_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ListView1.Columns(0).Width = ListView1.Width - 22
     End Sub
 
@@ -30,6 +33,15 @@ Public Class GuideFieldDialog
         Dim txts As String = ""
         Dim vals As String = ""
         Dim lv As ListViewItem
+        ' comType 2 adds the checked fields to OutsideMasterDialog's item list, each shown under
+        ' its own name.
+        If comType = 2 AndAlso TypeOf comForm Is OutsideMasterDialog Then
+            For Each lv In ListView1.CheckedItems
+                CType(comForm, OutsideMasterDialog).ListView_Item.Items.Add(New ListViewItem(New String() {lv.Text, lv.Text}))
+            Next
+            Me.Close()
+            Exit Sub
+        End If
         ' Names are joined by new lines and ids by commas, in list order. For example, checking
         ' "A" (id 3) and "B" (id 7) gives Text "A" and "B" on two lines, and Tag "3,7".
         For Each lv In ListView1.CheckedItems
@@ -66,6 +78,10 @@ Public Class GuideFieldDialog
 
     Private Sub InitializeCtrl()
         appclass.frmColorSetting.ColorSetting(Me)
+        If comForm IsNot Nothing Then
+            Call InitializeGuide()
+            Exit Sub
+        End If
 
         Dim i As Integer
         Dim kk As Integer
@@ -119,6 +135,53 @@ Public Class GuideFieldDialog
                 End If
             Next
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Lists the fields of the server, database and table chosen in the calling dialog, and points
+    ''' comTextBox at the box that takes the choice: with comType 0 the field (in
+    ''' OutsideMasterDialog the narrowing field), with 1 the sort field. These boxes take one
+    ''' field; comType 2 takes several (see Button_Ok_Click).
+    ''' </summary>
+    Private Sub InitializeGuide()
+        Dim tb() As TextBox = Nothing
+        ' The caller is recognised by its Name, as ExtlistDialog does.
+        Select Case comForm.Name
+            Case "OutsideMasterDialog"
+                With CType(comForm, OutsideMasterDialog)
+                    tb = New TextBox() {.TextBox_Server, .TextBox_DataBase, .TextBox_Table, .TextBox_Shibori, .TextBox_Shibori}
+                End With
+            Case "DataReferenceDialog"
+                With CType(comForm, DataReferenceDialog)
+                    tb = New TextBox() {.TextBox_Server, .TextBox_DataBase, .TextBox_Table, .TextBox_Field, .TextBox_SortField}
+                End With
+            Case "DataLinkDialog"
+                With CType(comForm, DataLinkDialog)
+                    tb = New TextBox() {.TextBox_Server, .TextBox_DataBase, .TextBox_Table, .TextBox_Field, .TextBox_SortField}
+                End With
+        End Select
+        If tb Is Nothing Then Exit Sub
+        If comType <> 2 Then
+            comTextBox = tb(3 + comType)
+        End If
+        ListView1.ShowGroups = False
+        Dim lst As New Extlst(appclass)
+        lst.CreateFieldList(ListView1, tb(0).Text, tb(1).Text, tb(2).Text)
+        ' Names stand in for ids here, so the field already in the box starts checked.
+        For Each lvx As ListViewItem In ListView1.Items
+            lvx.Tag = lvx.Text
+            If comTextBox IsNot Nothing AndAlso lvx.Text.Equals(comTextBox.Text) Then lvx.Checked = True
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A box that takes one field keeps a single check.
+    ''' </summary>
+    Private Sub ListView1_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListView1.ItemCheck
+        ' ItemCheck comes before the new state applies, so CheckedItems holds only the old check.
+        If comForm IsNot Nothing AndAlso comType <> 2 AndAlso e.NewValue = CheckState.Checked Then
+            If ListView1.CheckedItems.Count > 0 Then ListView1.CheckedItems(0).Checked = False
+        End If
     End Sub
 
     Private Sub ListviewAllCheck(ByVal lv As ListView)

@@ -33,6 +33,15 @@ Public Class LoginDialog
         End If
     End Sub
 
+    ''' <summary>
+    ''' Keeps the grab point, negated, for Form1_MouseMove, which drags the borderless form by it.
+    ''' </summary>
+    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If (e.Button And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left Then
+            mousePoint = New Point(-e.X, -e.Y)
+        End If
+    End Sub
+
     Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         If (e.Button And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left Then
             Me.SetDesktopLocation(Me.Left + mousePoint.X + e.X, Me.Top + mousePoint.Y + e.Y)

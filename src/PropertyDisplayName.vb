@@ -622,3 +622,69 @@ Public Class PropertyDisplayConverter
     End Function
 
 End Class
+
+''' <summary>
+''' Wraps one property for the grid. DisplayName is the text of the property's
+''' PropertyDisplayNameAttribute, or its name when it has none; everything else is the wrapped
+''' descriptor's.
+''' </summary>
+Public Class PropertyDisplayPropertyDescriptor
+    Inherits PropertyDescriptor
+
+    Private myProperty As PropertyDescriptor
+
+    Public Sub New(ByVal desc As PropertyDescriptor)
+        MyBase.New(desc)
+        myProperty = desc
+    End Sub
+
+    Public Overrides ReadOnly Property DisplayName() As String
+        Get
+            Dim attr As PropertyDisplayNameAttribute = _
+                CType(myProperty.Attributes(GetType(PropertyDisplayNameAttribute)), PropertyDisplayNameAttribute)
+            If attr Is Nothing Then
+                Return myProperty.DisplayName
+            End If
+            Return attr.PropertyDisplayName
+        End Get
+    End Property
+
+    Public Overrides Function CanResetValue(ByVal component As Object) As Boolean
+        Return myProperty.CanResetValue(component)
+    End Function
+
+    Public Overrides ReadOnly Property ComponentType() As Type
+        Get
+            Return myProperty.ComponentType
+        End Get
+    End Property
+
+    Public Overrides Function GetValue(ByVal component As Object) As Object
+        Return myProperty.GetValue(component)
+    End Function
+
+    Public Overrides ReadOnly Property IsReadOnly() As Boolean
+        Get
+            Return myProperty.IsReadOnly
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property PropertyType() As Type
+        Get
+            Return myProperty.PropertyType
+        End Get
+    End Property
+
+    Public Overrides Sub ResetValue(ByVal component As Object)
+        myProperty.ResetValue(component)
+    End Sub
+
+    Public Overrides Sub SetValue(ByVal component As Object, ByVal value As Object)
+        myProperty.SetValue(component, value)
+    End Sub
+
+    Public Overrides Function ShouldSerializeValue(ByVal component As Object) As Boolean
+        Return myProperty.ShouldSerializeValue(component)
+    End Function
+
+End Class

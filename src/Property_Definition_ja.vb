@@ -224,7 +224,7 @@ Public Class Property_Definition_ja
             If 0 < value And value <= appclass.cSub.RowCountMax Then
                 appclass.cNowDoc.SetSizeLow(value)
             Else
-                If GetExcelAppMode(appclass) Then
+                If ExcelApi.GetExcelAppMode(appclass) Then
                     MsgBox(appclass.cSub.GetDrsumString("MSG_272"), MsgBoxStyle.Information, appclass.cSub.GetDrsumString("MSG_000"))
                 Else
                     MsgBox(appclass.cSub.GetDrsumString("MSG_271"), MsgBoxStyle.Information, appclass.cSub.GetDrsumString("MSG_000"))
@@ -253,7 +253,7 @@ Public Class Property_Definition_ja
             If 0 < value And value <= appclass.cSub.ColumnCountMax Then
                 appclass.cNowDoc.SetSizeColumn(value)
             Else
-                If GetExcelAppMode(appclass) Then
+                If ExcelApi.GetExcelAppMode(appclass) Then
                     MsgBox(appclass.cSub.GetDrsumString("MSG_274"), MsgBoxStyle.Information, appclass.cSub.GetDrsumString("MSG_000"))
                 Else
                     MsgBox(appclass.cSub.GetDrsumString("MSG_273"), MsgBoxStyle.Information, appclass.cSub.GetDrsumString("MSG_000"))
@@ -277,7 +277,7 @@ Public Class Property_Definition_ja
             If 0 < value And value <= appclass.cSub.RowCountMax Then
                 appclass.cNowDoc.SetSheetDispWaitGyo(value)
             Else
-                If GetExcelAppMode(appclass) Then
+                If ExcelApi.GetExcelAppMode(appclass) Then
                     MsgBox(appclass.cSub.GetDrsumString("MSG_272"), MsgBoxStyle.Information, appclass.cSub.GetDrsumString("MSG_000"))
                 Else
                     MsgBox(appclass.cSub.GetDrsumString("MSG_271"), MsgBoxStyle.Information, appclass.cSub.GetDrsumString("MSG_000"))

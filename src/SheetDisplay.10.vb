@@ -972,4 +972,12 @@ PROCBREAK:
 PROCBREAKR:
     End Sub
 
+    ''' <summary>
+    ''' Offset of a cell relative to KitenCellAdd before it is addressed. The merge passes above
+    ''' address every cell as Cells(row, col) from the start cell and pass their row and column as
+    ''' CInt copies, so no offset is applied and nothing is changed here.
+    ''' </summary>
+    Private Sub CellOffset(ByVal row As Integer, ByVal col As Integer)
+    End Sub
+
 End Class

@@ -1028,6 +1028,17 @@ Public Class cClientSettings
         End Set
     End Property
 
+    ' データ一覧ソート制御6
+    Private Doc_SSortCId6 As Integer
+    Public Property DocSSortCId6() As Integer
+        Get
+            Return Doc_SSortCId6
+        End Get
+        Set(ByVal value As Integer)
+            Doc_SSortCId6 = value
+        End Set
+    End Property
+
     ' 収集レイアウト,集計軸(行)の数
     Private Doc_SyuukeiGyoSuu As Integer
     Public Property DocSyuukeiGyoSuu() As Integer
@@ -1726,6 +1737,7 @@ Public Class cClientSettings
         Me.DocFreezePanesCell = String.Empty
         Me.DocGSortCId1 = 0
         Me.DocRSortCId1 = 0
+        Me.DocSSortCId6 = 2
         Me.DocSyuukeiGyoSuu = 1
         Me.DocSyuukeiRetuSuu = 0
         Me.DocAllRun = 1

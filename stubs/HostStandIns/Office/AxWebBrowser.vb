@@ -1,4 +1,4 @@
-' Stand-in for the Web browser ActiveX control's wrapper (AxSHDocVw.AxWebBrowser) written for this project: it fetches the URL with WebClient, shows a page as plain text and saves a download to the user's Downloads folder.
+' Stand-in for the Web browser ActiveX control's wrapper (AxSHDocVw.AxWebBrowser) written for this project: it fetches the URL with WebClient, shows an HTML or text page as plain text and saves a download to the user's Downloads folder.
 Imports System.ComponentModel
 Imports System.Net
 Imports System.Text.RegularExpressions
@@ -31,7 +31,7 @@ Namespace AxSHDocVw
 
         ''' <summary>
         ''' Fetches URL, posting PostData when it is a byte array, with Headers when it is a
-        ''' string. A text page is shown; anything else, or a response sent as an attachment, is
+        ''' string. An HTML or plain text page is shown as text; anything else, or a response sent as an attachment, is
         ''' saved to the Downloads folder under the name the server gives (or the URL's last part).
         ''' Other arguments are ignored.
         ''' </summary>
@@ -43,6 +43,15 @@ Namespace AxSHDocVw
                 view.Text = ""
                 Return
             End If
+            Try
+                Fetch(address, PostData, Headers)
+            Catch ex As WebException
+                ' As a browser does, a page that cannot be had shows why instead of failing the caller.
+                view.Text = address & vbCrLf & ex.Message
+            End Try
+        End Sub
+
+        Private Sub Fetch(ByVal address As String, ByVal PostData As Object, ByVal Headers As Object)
             Using wc As New WebClient()
                 If TypeOf Headers Is String Then
                     For Each line As String In CStr(Headers).Split(New Char() {ChrW(13), ChrW(10)}, StringSplitOptions.RemoveEmptyEntries)
@@ -58,15 +67,16 @@ Namespace AxSHDocVw
                 End If
                 Dim contentType As String = If(wc.ResponseHeaders("Content-Type"), "")
                 Dim disposition As String = If(wc.ResponseHeaders("Content-Disposition"), "")
-                If disposition.ToLowerInvariant().Contains("attachment") OrElse Not contentType.ToLowerInvariant().StartsWith("text/") Then
+                Dim page As Boolean = contentType.ToLowerInvariant().StartsWith("text/html") OrElse contentType.ToLowerInvariant().StartsWith("text/plain")
+                If disposition.ToLowerInvariant().Contains("attachment") OrElse Not page Then
                     SaveDownload(address, disposition, body)
                 Else
                     Dim charset As Match = Regex.Match(contentType, "charset=""?([\w-]+)", RegexOptions.IgnoreCase)
                     Dim enc As System.Text.Encoding = System.Text.Encoding.UTF8
                     If charset.Success Then enc = System.Text.Encoding.GetEncoding(charset.Groups(1).Value)
-                    Dim page As String = enc.GetString(body)
-                    If contentType.ToLowerInvariant().StartsWith("text/html") Then page = PageText(page)
-                    view.Text = page
+                    Dim shown As String = enc.GetString(body)
+                    If contentType.ToLowerInvariant().StartsWith("text/html") Then shown = PageText(shown)
+                    view.Text = shown
                 End If
             End Using
         End Sub
@@ -90,6 +100,7 @@ Namespace AxSHDocVw
             Dim folder As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Downloads")
             System.IO.Directory.CreateDirectory(folder)
             System.IO.File.WriteAllBytes(System.IO.Path.Combine(folder, name), body)
+            Console.Error.WriteLine("AxWebBrowser stand-in: saved " & System.IO.Path.Combine(folder, name))
         End Sub
     End Class
 

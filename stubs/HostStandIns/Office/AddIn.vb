@@ -7,24 +7,12 @@ Namespace Microsoft.Office.Tools
     ''' IStartup members, asks for services through GetHostService and, on exit, calls OnShutdown.
     ''' </summary>
     Public Class AddIn
-        Private ReadOnly hostItemProvider As Global.Microsoft.VisualStudio.Tools.Applications.Runtime.IHostItemProvider
-        Private ReadOnly runtimeServiceProvider As Global.Microsoft.VisualStudio.Tools.Applications.Runtime.IRuntimeServiceProvider
-        Private ReadOnly primaryCookie As String
-        Private ReadOnly container As Object
-        Private ReadOnly identifier As String
-        Private initializing As Boolean
-
         Public Event Startup As EventHandler
         Public Event Shutdown As EventHandler
 
         Public Sub New(ByVal hostItemProvider As Global.Microsoft.VisualStudio.Tools.Applications.Runtime.IHostItemProvider, _
                        ByVal runtimeServiceProvider As Global.Microsoft.VisualStudio.Tools.Applications.Runtime.IRuntimeServiceProvider, _
                        ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
-            Me.hostItemProvider = hostItemProvider
-            Me.runtimeServiceProvider = runtimeServiceProvider
-            Me.primaryCookie = primaryCookie
-            Me.container = container
-            Me.identifier = identifier
         End Sub
 
         Protected Sub OnStartup()
@@ -46,11 +34,9 @@ Namespace Microsoft.Office.Tools
         End Function
 
         Public Sub BeginInit()
-            initializing = True
         End Sub
 
         Public Sub EndInit()
-            initializing = False
         End Sub
     End Class
 

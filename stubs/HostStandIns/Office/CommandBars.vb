@@ -46,19 +46,11 @@ Namespace Microsoft.Office.Core
             End Get
         End Property
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return bars.Count
-            End Get
-        End Property
-
         Public Function Add(Optional ByVal Name As Object = Nothing, Optional ByVal Position As Object = Nothing, _
                             Optional ByVal MenuBar As Object = Nothing, Optional ByVal Temporary As Object = Nothing) As CommandBar
-            Dim pos As MsoBarPosition = MsoBarPosition.msoBarTop
-            If Position IsNot Nothing AndAlso Not TypeOf Position Is System.Reflection.Missing Then pos = CType(Position, MsoBarPosition)
             Dim nm As String = ""
             If Name IsNot Nothing AndAlso Not TypeOf Name Is System.Reflection.Missing Then nm = CStr(Name)
-            Dim bar As New CommandBar(Me, nm, pos)
+            Dim bar As New CommandBar(Me, nm)
             bars.Add(bar)
             Return bar
         End Function
@@ -82,14 +74,12 @@ Namespace Microsoft.Office.Core
         ''' </summary>
         Public Shared PopupPicker As Action(Of CommandBar)
 
-        Friend Sub New(ByVal owner As CommandBars, ByVal name As String, ByVal position As MsoBarPosition)
+        Friend Sub New(ByVal owner As CommandBars, ByVal name As String)
             Me.owner = owner
             Me.Name = name
-            Me.Position = position
         End Sub
 
         Public Property Name As String
-        Public Property Position As MsoBarPosition
         Public Property Enabled As Boolean = True
         Public Property Visible As Boolean
 
@@ -177,12 +167,6 @@ Namespace Microsoft.Office.Core
             End Get
         End Property
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return items.Count
-            End Get
-        End Property
-
         Public Function Add(Optional ByVal Type As Object = Nothing, Optional ByVal Id As Object = Nothing, _
                             Optional ByVal Parameter As Object = Nothing, Optional ByVal Before As Object = Nothing, _
                             Optional ByVal Temporary As Object = Nothing) As CommandBarControl
@@ -197,10 +181,8 @@ Namespace Microsoft.Office.Core
                 Case Else
                     c = New CommandBarButton()
             End Select
-            c.Type = t
             c.owner = Me
             If Id IsNot Nothing AndAlso Not TypeOf Id Is System.Reflection.Missing Then c.Id = CInt(Id)
-            If Parameter IsNot Nothing AndAlso Not TypeOf Parameter Is System.Reflection.Missing Then c.Parameter = CStr(Parameter)
             If Before IsNot Nothing AndAlso Not TypeOf Before Is System.Reflection.Missing Then
                 items.Insert(Math.Min(Math.Max(CInt(Before) - 1, 0), items.Count), c)
             Else
@@ -228,10 +210,7 @@ Namespace Microsoft.Office.Core
         Public Property BeginGroup As Boolean
         Public Property TooltipText As String = ""
         Public Property Id As Integer = 1
-        Public Property Parameter As String = ""
-        Public Property Tag As String = ""
         Public Property Width As Integer
-        Public Property Type As MsoControlType
 
         ''' <summary>The child controls of a popup (empty for other controls).</summary>
         Public ReadOnly Property Controls() As CommandBarControls
@@ -299,13 +278,10 @@ Namespace Microsoft.Office.Core
             End Get
         End Property
 
-        Public Property List(ByVal Index As Integer) As String
+        Public ReadOnly Property List(ByVal Index As Integer) As String
             Get
                 Return entries(Index - 1)
             End Get
-            Set(ByVal value As String)
-                entries(Index - 1) = value
-            End Set
         End Property
 
         Public Property ListIndex() As Integer

@@ -3,15 +3,10 @@
 Namespace Microsoft.Office.Core
 
     Public Enum MsoDocProperties
-        msoPropertyTypeNumber = 1
-        msoPropertyTypeBoolean = 2
-        msoPropertyTypeDate = 3
         msoPropertyTypeString = 4
-        msoPropertyTypeFloat = 5
     End Enum
 
     Public Enum MsoAppLanguageID
-        msoLanguageIDInstall = 1
         msoLanguageIDUI = 2
     End Enum
 
@@ -30,12 +25,6 @@ Namespace Microsoft.Office.Core
                     Throw New ArgumentException("No document property named " & CStr(Index))
                 End If
                 Return items(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return items.Count
             End Get
         End Property
 

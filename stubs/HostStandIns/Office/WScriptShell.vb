@@ -23,12 +23,6 @@ Namespace WScript
         Public Property IconLocation As String = ""
         Public Property WorkingDirectory As String = ""
 
-        Public ReadOnly Property FullName As String
-            Get
-                Return file
-            End Get
-        End Property
-
         ''' <summary>Writes the shortcut to its file, replacing one that is there.</summary>
         Public Sub Save()
             Dim exec As String = TargetPath

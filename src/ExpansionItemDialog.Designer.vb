@@ -136,7 +136,7 @@ Partial Class ExpansionItemDialog
         '
         Me.ToolStripContainer1.TopToolStripPanel.AccessibleDescription = Nothing
         Me.ToolStripContainer1.TopToolStripPanel.AccessibleName = Nothing
-        Me.ToolStripContainer1.TopToolStripPanel.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStripContainer1.TopToolStripPanel.BackColor = System.Drawing.Color.Empty
         Me.ToolStripContainer1.TopToolStripPanel.BackgroundImage = Nothing
         resources.ApplyResources(Me.ToolStripContainer1.TopToolStripPanel, "ToolStripContainer1.TopToolStripPanel")
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.ToolStrip_Outside1)
@@ -217,7 +217,7 @@ Partial Class ExpansionItemDialog
         '
         Me.ToolStripContainer3.TopToolStripPanel.AccessibleDescription = Nothing
         Me.ToolStripContainer3.TopToolStripPanel.AccessibleName = Nothing
-        Me.ToolStripContainer3.TopToolStripPanel.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStripContainer3.TopToolStripPanel.BackColor = System.Drawing.Color.Empty
         Me.ToolStripContainer3.TopToolStripPanel.BackgroundImage = Nothing
         resources.ApplyResources(Me.ToolStripContainer3.TopToolStripPanel, "ToolStripContainer3.TopToolStripPanel")
         Me.ToolStripContainer3.TopToolStripPanel.Controls.Add(Me.ToolStrip_Calc1)

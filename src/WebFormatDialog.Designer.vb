@@ -88,7 +88,7 @@ Partial Class WebFormatDialog
         '
         Me.ToolStripContainer1.TopToolStripPanel.AccessibleDescription = Nothing
         Me.ToolStripContainer1.TopToolStripPanel.AccessibleName = Nothing
-        Me.ToolStripContainer1.TopToolStripPanel.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStripContainer1.TopToolStripPanel.BackColor = System.Drawing.Color.Empty
         Me.ToolStripContainer1.TopToolStripPanel.BackgroundImage = Nothing
         resources.ApplyResources(Me.ToolStripContainer1.TopToolStripPanel, "ToolStripContainer1.TopToolStripPanel")
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.ToolStrip1)

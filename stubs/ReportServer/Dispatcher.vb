@@ -1,6 +1,8 @@
-' Stand-in for the reporting server, written for this project: the command dispatcher (session, catalogue, queries).
+' Stand-in for the reporting server, written for this project: the command dispatcher (session, catalogue, queries, definition library, patterns, joins, rendered output and pages).
 Imports System.Globalization
 Imports System.Linq
+Imports System.Text.RegularExpressions
+Imports System.Xml
 
 ''' <summary>
 ''' One request: the "KEY:=value" lines of the requestString. RS_ keys go to Keys (the last line
@@ -42,11 +44,32 @@ Public Class Request
         If Layout.TryGetValue(key, value) Then Return value
         Return ""
     End Function
+
+    ''' <summary>The blocks framed by RS_START***** and RS_END***** lines (join and multi requests), each as a request.</summary>
+    Public Function Sections() As List(Of Request)
+        Dim list As New List(Of Request)
+        Dim block As List(Of String) = Nothing
+        For Each line As String In Lines
+            If line = "RS_START*****" Then
+                block = New List(Of String)
+            ElseIf line = "RS_END*****" AndAlso block IsNot Nothing Then
+                list.Add(New Request(Command, String.Join(vbLf, block.ToArray())))
+                block = Nothing
+            ElseIf block IsNot Nothing Then
+                block.Add(line)
+            End If
+        Next
+        Return list
+    End Function
 End Class
 
-''' <summary>The reply document the client parses: &lt;status&gt; first, then the named elements.</summary>
+''' <summary>
+''' The reply document the client parses: &lt;status&gt; first, then the named elements. Type,
+''' when set, is the root's first attribute (CLWEBRUN reads it).
+''' </summary>
 Public Class Reply
     Private ReadOnly items As New List(Of String())
+    Public Type As String
 
     Public Sub New(Optional ByVal status As String = "")
         Add("status", status)
@@ -61,9 +84,20 @@ Public Class Reply
         items.Add(New String() {name, innerXml, "1"})
     End Sub
 
+    ''' <summary>A whole element given as markup (one with attributes).</summary>
+    Public Sub AddElement(ByVal outerXml As String)
+        items.Add(New String() {"", outerXml, "2"})
+    End Sub
+
     Public Overrides Function ToString() As String
-        Dim sb As New StringBuilder("<response>")
+        Dim sb As New StringBuilder("<response")
+        If Type IsNot Nothing Then sb.Append(" type=""").Append(Program.XmlText(Type)).Append("""")
+        sb.Append(">")
         For Each item As String() In items
+            If item(2) = "2" Then
+                sb.Append(item(1))
+                Continue For
+            End If
             sb.Append("<").Append(item(0)).Append(">").Append(item(1)).Append("</").Append(item(0)).Append(">")
         Next
         Return sb.Append("</response>").ToString()
@@ -185,11 +219,13 @@ Public Class Dispatcher
                 Return NextPage(req, session)
             Case "CLDBIFILE"
                 Return CsvFile(req, session, baseUrl)
-            Case "CLMDI"
+            Case "CLMDI", "CLMDIV"
                 Return CrossQuery(req, session)
+            Case "CLDBIV"
+                Return ListQuery(req, session)
             Case "DIR"
                 Return DirList(req, session)
-            Case "SFLCTL"
+            Case "SFLCTL", "MSFCTL"
                 Return Definition(req, session)
             Case "FILEINF"
                 Return FileInfo(req, session)
@@ -197,6 +233,34 @@ Public Class Dispatcher
                 Return FileControl(req, session)
             Case "DIRCTL"
                 Return DirControl(req, session)
+            Case "DSICNV"
+                r = WithCode(session)
+                r.Add("runImage", LayoutImage(req, req.Item("RS_VERSION")))
+                Return r
+            Case "LINKCTL"
+                Return LinkControl(req, session, baseUrl)
+            Case "FAVCTL", "CHARTCTL", "USERVAR"
+                Return UserStore(req, session)
+            Case "CACHECTL"
+                Return CacheControl(req, session)
+            Case "CALCINF", "LIMITCALC"
+                Return Calculation(req, session)
+            Case "SEARCHPTN"
+                Return SearchPattern(req, session)
+            Case "MASTERPTN"
+                Return MasterPattern(req, session)
+            Case "DLPTN"
+                Return DataPattern(req, session)
+            Case "SQLPTN", "EACALCPTN", "EXTFILTER", "SYSVAR"
+                Return AdminList(req, session)
+            Case "GUIDEDATA"
+                Return GuideData(req, session)
+            Case "JOINFIELD"
+                Return JoinFields(req, session)
+            Case "CLMDIJOIN", "CLMDIJOINV", "CLMLTV"
+                Return Compound(req, session)
+            Case "CLWEBRUN"
+                Return WebRun(req, session)
         End Select
         Throw New QueryException("C9100", "The command " & req.Command & " " & mode & " is not supported by this server.")
     End Function
@@ -493,7 +557,11 @@ Public Class Dispatcher
         r.Add("rowCount", CStr(Math.Min(lines.Count, pageRows + 1)))
         r.Add("colCount", CStr(result.Columns))
         r.Add("data", JoinLines(lines, 0, pageRows + 1))
-        If lines.Count > pageRows + 1 Then
+        If req.Command = "CLDBIV" Then
+            ' View mode: every row goes into the rendered file; nothing waits for DIVFILE.
+            AddFile(r, OutputKind(req.Item("RS_VIEW_PARAM")), t.Name, New List(Of String) From {t.Name}, New List(Of List(Of String)) From {lines})
+            r.Add("next", "0")
+        ElseIf lines.Count > pageRows + 1 Then
             Dim rest As New Queue(Of String)
             For i As Integer = pageRows + 1 To lines.Count - 1
                 rest.Enqueue(lines(i))
@@ -585,7 +653,45 @@ Public Class Dispatcher
         r.Add("drsumTime", ms)
         r.Add("data", JoinLines(x.Rows, 0, x.Rows.Count))
         r.Add("next", "0")
+        If req.Command = "CLMDIV" Then AddFile(r, OutputKind(req.Item("RS_VIEW_PARAM")), t.Name, New List(Of String) From {t.Name}, New List(Of List(Of String)) From {x.Rows})
         Return r
+    End Function
+
+    ' ---------------------------------------------------------------- rendered output
+
+    ''' <summary>"pdf", "xls" or "xlsx" from a viewParam XML: outType PDF, else its excel.fileType item.</summary>
+    Private Shared Function OutputKind(ByVal viewParam As String) As String
+        If viewParam.Length = 0 Then Return "xlsx"
+        Dim doc As New XmlDocument()
+        doc.LoadXml(viewParam)
+        If doc.DocumentElement.GetAttribute("outType") = "PDF" Then Return "pdf"
+        Dim item As XmlElement = CType(doc.SelectSingleNode("//item[@key='excel.fileType']"), XmlElement)
+        Return If(item IsNot Nothing AndAlso item.GetAttribute("value") = "xls", "xls", "xlsx")
+    End Function
+
+    ''' <summary>
+    ''' fileData (base64), fileName and mimeType: the grids (TAB lines) as a plain PDF, or as a
+    ''' workbook in the Excel stand-in's own file format, one sheet per grid.
+    ''' </summary>
+    Private Shared Function AddFile(ByVal r As Reply, ByVal kind As String, ByVal name As String, ByVal titles As List(Of String), ByVal grids As List(Of List(Of String))) As Byte()
+        Dim body() As Byte
+        Dim mime As String
+        Select Case kind
+            Case "pdf"
+                body = QueryEngine.RenderPdf(titles, grids)
+                mime = "application/pdf"
+            Case "xls"
+                body = QueryEngine.RenderWorkbook(titles, grids, 56)
+                mime = "application/vnd.ms-excel"
+            Case Else
+                kind = "xlsx"
+                body = QueryEngine.RenderWorkbook(titles, grids, 51)
+                mime = "application/vnd.openxmlformats-officedocument.spreadsheetml.sheet"
+        End Select
+        r.Add("fileData", Convert.ToBase64String(body))
+        r.Add("fileName", SafeName(name) & "." & kind)
+        r.Add("mimeType", mime)
+        Return body
     End Function
 
     ' ---------------------------------------------------------------- definition library
@@ -658,7 +764,7 @@ Public Class Dispatcher
 
     Private Shared Sub WriteDef(ByVal file As String, ByVal def As Dictionary(Of String, String))
         Dim sb As New StringBuilder()
-        For Each key As String In New String() {"fileId", "name", "comment", "modifiedUser", "modifiedTimeStamp", "link", "kind", "auth"}
+        For Each key As String In New String() {"fileId", "name", "comment", "modifiedUser", "modifiedTimeStamp", "link", "kind", "auth", "view"}
             Dim value As String = Nothing
             def.TryGetValue(key, value)
             sb.Append(key).Append(":=").Append(value).Append(vbCrLf)
@@ -727,6 +833,7 @@ Public Class Dispatcher
                 Dim file As String = FindDef(id, session)
                 Dim def As Dictionary(Of String, String) = ReadDef(file)
                 r.Add("runImage", def("image"))
+                If req.Command = "MSFCTL" Then r.Add("viewImage", If(def.ContainsKey("view"), def("view"), ""))
                 r.Add("runFile", PathOf(file))
                 AddDefInfo(r, def)
             Case "WRITE"
@@ -757,17 +864,17 @@ Public Class Dispatcher
                 Else
                     def = New Dictionary(Of String, String)
                     def("fileId") = NewId()
-                    def("kind") = "0"
+                    def("kind") = If(req.Command = "MSFCTL", "1", "0")
                     def("link") = "0"
                 End If
                 If Not Directory.Exists(PlaceFolder(target)) AndAlso target.Parts.Count <> 0 Then Throw New QueryException("C6021", "The folder " & PlaceId(target) & " does not exist.")
-                Dim image As New StringBuilder()
-                For Each line As String In req.Lines
-                    Dim pos As Integer = line.IndexOf(":=", StringComparison.Ordinal)
-                    Dim n As Integer
-                    If pos > 0 AndAlso (Integer.TryParse(line.Substring(0, pos), n) OrElse line.StartsWith("RS_XML:=") OrElse line.StartsWith("RS_VIEW_PARAM:=")) Then image.Append(line).Append(vbCrLf)
-                Next
-                def("image") = image.ToString()
+                If req.Command = "MSFCTL" Then
+                    ' A multi-sheet definition: the multi XML (RS_INFO) and its view parameters.
+                    def("image") = req.Item("RS_INFO")
+                    def("view") = req.Item("RS_VIEW_PARAM")
+                Else
+                    def("image") = LayoutImage(req, "")
+                End If
                 def("name") = name
                 def("comment") = req.LayoutItem(857)
                 def("modifiedUser") = session.User
@@ -781,6 +888,23 @@ Public Class Dispatcher
                 IO.File.Delete(FindDef(id, session))
         End Select
         Return r
+    End Function
+
+    ''' <summary>
+    ''' The layout lines of a request (numbered keys, RS_XML, RS_VIEW_PARAM) as stored for a
+    ''' definition; with a version, key 00 is set to it (DSICNV, the layout in today's version).
+    ''' </summary>
+    Private Shared Function LayoutImage(ByVal req As Request, ByVal version As String) As String
+        Dim image As New StringBuilder()
+        For Each line As String In req.Lines
+            Dim pos As Integer = line.IndexOf(":=", StringComparison.Ordinal)
+            Dim n As Integer
+            If pos > 0 AndAlso (Integer.TryParse(line.Substring(0, pos), n) OrElse line.StartsWith("RS_XML:=") OrElse line.StartsWith("RS_VIEW_PARAM:=")) Then
+                If version.Length <> 0 AndAlso line.StartsWith("00:=") Then line = "00:=" & version
+                image.Append(line).Append(vbCrLf)
+            End If
+        Next
+        Return image.ToString()
     End Function
 
     Private Shared Sub AddDefInfo(ByVal r As Reply, ByVal def As Dictionary(Of String, String))
@@ -902,6 +1026,759 @@ Public Class Dispatcher
             CopyFolder(d, Path.Combine(target, Path.GetFileName(d)))
         Next
     End Sub
+
+    ' ---------------------------------------------------------------- stored lists
+
+    ''' <summary>A CSV list kept under DATA/_store, header row first (only the header when there is no file yet).</summary>
+    Private Function ReadStore(ByVal name As String, ByVal ParamArray header() As String) As List(Of String())
+        Dim file As String = Path.Combine(dataDir, "_store", SafeName(name) & ".csv")
+        If Not IO.File.Exists(file) Then Return New List(Of String()) From {header}
+        Return QueryEngine.ReadCsv(file)
+    End Function
+
+    Private Sub WriteStore(ByVal name As String, ByVal rows As List(Of String()))
+        Directory.CreateDirectory(Path.Combine(dataDir, "_store"))
+        QueryEngine.WriteCsv(Path.Combine(dataDir, "_store", SafeName(name) & ".csv"), rows)
+    End Sub
+
+    ''' <summary>A section of DATA/admin.xml, the lists the administrator keeps on the server (an empty one when absent).</summary>
+    Private Function Admin(ByVal section As String) As XmlElement
+        Dim doc As New XmlDocument()
+        Dim file As String = Path.Combine(dataDir, "admin.xml")
+        If IO.File.Exists(file) Then doc.Load(file) Else doc.LoadXml("<admin/>")
+        Dim e As XmlElement = CType(doc.DocumentElement.SelectSingleNode(section), XmlElement)
+        Return If(e, doc.CreateElement(section))
+    End Function
+
+    Private Shared Function NodeText(ByVal node As XmlNode, ByVal xpath As String) As String
+        Dim found As XmlNode = node.SelectSingleNode(xpath)
+        Return If(found Is Nothing, "", found.InnerText)
+    End Function
+
+    ''' <summary>The stored definition at a library path ("user:/A/name" or "/A/name").</summary>
+    Private Function DefAt(ByVal runFile As String, ByVal session As Session) As String
+        Dim p As Place = ParsePlace(runFile, session)
+        If p.Parts.Count = 0 Then Throw New QueryException("C6022", "No definition name was given.")
+        Dim name As String = p.Parts(p.Parts.Count - 1)
+        p.Parts.RemoveAt(p.Parts.Count - 1)
+        Dim file As String = Path.Combine(PlaceFolder(p), SafeName(name) & ".def")
+        If Not IO.File.Exists(file) Then Throw New QueryException("C6020", "The definition " & runFile & " does not exist.")
+        Return file
+    End Function
+
+    ''' <summary>
+    ''' LINKCTL CREATE: a shortcut file, one line of XML naming the definition and the job (RS_JOB),
+    ''' at the download URL it returns. GET reads such a file back (RS_INFO): fileId, fileType
+    ''' (0 definition, 1 multi-sheet definition) and job.
+    ''' </summary>
+    Private Function LinkControl(ByVal req As Request, ByVal session As Session, ByVal baseUrl As String) As Reply
+        Dim r As Reply = WithCode(session)
+        Dim doc As New XmlDocument()
+        If req.Item("RS_MODE") = "CREATE" Then
+            Dim def As Dictionary(Of String, String) = ReadDef(FindDef(req.Item("RS_FILEID"), session))
+            doc.LoadXml("<shortcut/>")
+            Dim values() As String = {"fileId", def("fileId"), "fileType", If(def("kind") = "1", "1", "0"), "job", req.Item("RS_JOB"),
+                                      "title", If(req.Item("RS_TITLE").Length <> 0, req.Item("RS_TITLE"), def("name")), "server", baseUrl}
+            For i As Integer = 0 To values.Length - 1 Step 2
+                doc.DocumentElement.AppendChild(doc.CreateElement(values(i))).InnerText = values(i + 1)
+            Next
+            Dim id As String = Guid.NewGuid().ToString("N")
+            downloads(id) = Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""UTF-8""?>" & doc.DocumentElement.OuterXml)
+            r.Add("downloadUrl", baseUrl & "/Datalizer/download/" & id & "/" & Uri.EscapeDataString(SafeName(def("name"))) & ".xml")
+        Else
+            Try
+                doc.LoadXml(req.Item("RS_INFO").Trim())
+            Catch ex As XmlException
+                Throw New QueryException("C6040", "The file is not a shortcut of this server.")
+            End Try
+            Dim def As Dictionary(Of String, String) = ReadDef(FindDef(NodeText(doc, "/shortcut/fileId"), session))
+            r.Add("fileId", def("fileId"))
+            r.Add("fileType", If(def("kind") = "1", "1", "0"))
+            r.Add("job", NodeText(doc, "/shortcut/job"))
+        End If
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' The user's own lists, "key, value" under _store: FAVCTL favourites (ADD RS_RUNFILE, DELETE
+    ''' RS_FILEID; LIST lines "name TAB fileId TAB path" of those still stored), CHARTCTL charts
+    ''' (ADD and COPY of RS_CHARYPATH give a new chartPath, DELETE) and USERVAR variables (WRITE
+    ''' and DELETE RS_VARCODE; LIST lines "code TAB value"). LIST answers "data".
+    ''' </summary>
+    Private Function UserStore(ByVal req As Request, ByVal session As Session) As Reply
+        Dim mode As String = req.Item("RS_MODE")
+        Dim name As String = req.Command.ToLowerInvariant() & "_" & session.User
+        Dim rows As List(Of String()) = ReadStore(name, "key", "value")
+        Dim key As String = ""
+        Dim value As String = ""
+        Select Case req.Command
+            Case "FAVCTL"
+                If mode = "ADD" Then
+                    Dim file As String = DefAt(req.Item("RS_RUNFILE"), session)
+                    key = ReadDef(file)("fileId")
+                    value = PathOf(file)
+                Else
+                    key = req.Item("RS_FILEID")
+                End If
+            Case "CHARTCTL"
+                key = req.Item("RS_CHARYPATH")
+                If mode = "COPY" AndAlso Not rows.Exists(Function(row) row(0) = key) Then Throw New QueryException("C6050", "The chart " & key & " does not exist.")
+                If mode = "ADD" OrElse mode = "COPY" Then
+                    key = "chart/" & session.User & "/" & NewId()
+                    value = Stamp()
+                End If
+            Case "USERVAR"
+                key = req.Item("RS_VARCODE")
+                value = req.Item("RS_VARVALUE")
+        End Select
+        Dim r As Reply = WithCode(session)
+        Dim at As Integer = rows.FindIndex(1, Function(row) row(0) = key)
+        Select Case mode
+            Case "LIST"
+                Dim sb As New StringBuilder()
+                For i As Integer = 1 To rows.Count - 1
+                    If req.Command = "FAVCTL" Then
+                        Try
+                            Dim file As String = FindDef(rows(i)(0), session)
+                            sb.Append(ReadDef(file)("name")).Append(vbTab).Append(rows(i)(0)).Append(vbTab).Append(PathOf(file)).Append(vbCrLf)
+                        Catch ex As QueryException
+                        End Try
+                    Else
+                        sb.Append(rows(i)(0)).Append(vbTab).Append(rows(i)(1)).Append(vbCrLf)
+                    End If
+                Next
+                r.Add("data", sb.ToString())
+                Return r
+            Case "ADD", "COPY", "WRITE"
+                If key.Length = 0 Then Throw New QueryException("C6051", "No name was given.")
+                If at > 0 Then rows(at)(1) = value Else rows.Add(New String() {key, value})
+                If req.Command = "CHARTCTL" Then r.Add("chartPath", key)
+            Case "DELETE"
+                If at < 1 Then Throw New QueryException("C6050", key & " does not exist.")
+                rows.RemoveAt(at)
+        End Select
+        WriteStore(name, rows)
+        Return r
+    End Function
+
+    ''' <summary>CACHECTL CHECK (cache 1 when a result of the definition is kept in _cache, by CLWEBRUN) and DELETE.</summary>
+    Private Function CacheControl(ByVal req As Request, ByVal session As Session) As Reply
+        Dim folder As String = Path.Combine(dataDir, "_cache")
+        Dim files() As String = If(Directory.Exists(folder), Directory.GetFiles(folder, SafeName(req.Item("RS_FILEID")) & ".*"), New String() {})
+        Dim r As Reply = WithCode(session)
+        If req.Item("RS_MODE") = "CHECK" Then
+            r.Add("cache", If(files.Length <> 0, "1", "0"))
+        Else
+            For Each f As String In files
+                IO.File.Delete(f)
+            Next
+        End If
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' CALCINF LIST: the calculations of admin.xml ("calc TAB title" lines in calcList). CALCINF
+    ''' CALC and LIMITCALC CALC work out RS_CALCSTRING, a run of steps UNIT=+n or UNIT=-n (move)
+    ''' and UNIT=n (set; DAY=0 is the day before the 1st) with the units YEAR, MONTH, DAY, HOUR,
+    ''' MINUTE, SECOND, from now or from RS_BASETIME, and answer returnString.
+    ''' </summary>
+    Private Function Calculation(ByVal req As Request, ByVal session As Session) As Reply
+        Dim r As Reply = WithCode(session)
+        If req.Item("RS_MODE") = "LIST" Then
+            Dim sb As New StringBuilder()
+            For Each item As XmlElement In Admin("calc").SelectNodes("item")
+                sb.Append(item.GetAttribute("calc")).Append(vbTab).Append(item.GetAttribute("title")).Append(vbCrLf)
+            Next
+            r.Add("calcList", sb.ToString())
+            Return r
+        End If
+        Dim calc As String = req.Item("RS_CALCSTRING")
+        Dim t As DateTime = DateTime.Now
+        If req.Item("RS_BASETIME").Length <> 0 Then
+            Dim b As Object = QueryEngine.Parse(req.Item("RS_BASETIME"), "TIMESTAMP")
+            If b Is Nothing Then Throw New QueryException("C4040", "The base time " & req.Item("RS_BASETIME") & " is not a date.")
+            t = CDate(b)
+        End If
+        Dim steps As MatchCollection = Regex.Matches(calc, "(YEAR|MONTH|DAY|HOUR|MINUTE|SECOND)=([+-]?)(\d*)")
+        If Regex.Replace(calc, "(YEAR|MONTH|DAY|HOUR|MINUTE|SECOND)=([+-]?)(\d*)", "").Trim().Length <> 0 OrElse steps.Count = 0 Then
+            Throw New QueryException("C4040", "The calculation " & calc & " could not be read.")
+        End If
+        Dim timeOfDay As Boolean = req.Command = "LIMITCALC"
+        For Each m As Match In steps
+            Dim n As Integer = If(m.Groups(3).Value.Length = 0, 0, CInt(m.Groups(3).Value)) * If(m.Groups(2).Value = "-", -1, 1)
+            Dim relative As Boolean = m.Groups(2).Value.Length <> 0
+            Select Case m.Groups(1).Value
+                Case "YEAR" : t = t.AddYears(If(relative, n, n - t.Year))
+                Case "MONTH" : t = t.AddMonths(If(relative, n, n - t.Month))
+                Case "DAY" : t = t.AddDays(If(relative, n, n - t.Day))
+                Case "HOUR" : t = t.AddHours(If(relative, n, n - t.Hour)) : timeOfDay = True
+                Case "MINUTE" : t = t.AddMinutes(If(relative, n, n - t.Minute)) : timeOfDay = True
+                Case "SECOND" : t = t.AddSeconds(If(relative, n, n - t.Second)) : timeOfDay = True
+            End Select
+        Next
+        r.Add("returnString", t.ToString(If(timeOfDay, "yyyy/MM/dd HH:mm:ss", "yyyy/MM/dd"), CultureInfo.InvariantCulture))
+        Return r
+    End Function
+
+    ' ---------------------------------------------------------------- patterns and lists
+
+    ''' <summary>
+    ''' SEARCHPTN: saved search conditions, shared (RS_PERSONALAREA 0) or the user's own (1), kept
+    ''' as code, title, RS_WHERE, RS_LINK. LIST (all) and DATA (RS_SEARCHID) answer lines
+    ''' "code*@/-*title*@/-*[item]*@/-*operator*@/-*value", the condition term split at its
+    ''' operator; ADD, UPDATE, DELETE, and COPY into the area RS_COPYAREA.
+    ''' </summary>
+    Private Function SearchPattern(ByVal req As Request, ByVal session As Session) As Reply
+        Dim areaName = Function(area As String) If(area = "1", "searchptn_" & session.User, "searchptn")
+        Dim name As String = areaName(req.Item("RS_PERSONALAREA"))
+        Dim rows As List(Of String()) = ReadStore(name, "code", "title", "where", "link")
+        Dim code As String = req.Item("RS_SEARCHID")
+        Dim at As Integer = rows.FindIndex(1, Function(row) row(0) = code)
+        Dim mode As String = req.Item("RS_MODE")
+        If at < 1 AndAlso (mode = "DATA" OrElse mode = "UPDATE" OrElse mode = "DELETE" OrElse mode = "COPY") Then Throw New QueryException("C6060", "The search pattern " & code & " does not exist.")
+        Dim nextCode = Function(list As List(Of String())) CStr(list.Skip(1).Select(Function(row) CInt(Val(row(0)))).DefaultIfEmpty(0).Max() + 1)
+        Dim r As Reply = WithCode(session)
+        Dim sb As New StringBuilder()
+        Select Case mode
+            Case "LIST", "DATA"
+                For i As Integer = 1 To rows.Count - 1
+                    If mode = "DATA" AndAlso i <> at Then Continue For
+                    Dim term As String = rows(i)(3)
+                    Dim cut As Integer = term.IndexOf("]$=", StringComparison.Ordinal)
+                    If cut >= 0 Then term = term.Substring(cut + 3)
+                    If term.Length = 0 Then term = rows(i)(2)
+                    sb.Append(rows(i)(0)).Append("*@/-*").Append(rows(i)(1)).Append("*@/-*").Append(String.Join("*@/-*", QueryEngine.SplitTerm(term))).Append(vbCrLf)
+                Next
+            Case "ADD"
+                rows.Add(New String() {nextCode(rows), req.Item("RS_TITLE"), req.Item("RS_WHERE"), req.Item("RS_LINK")})
+            Case "UPDATE"
+                rows(at) = New String() {code, req.Item("RS_TITLE"), req.Item("RS_WHERE"), req.Item("RS_LINK")}
+            Case "DELETE"
+                rows.RemoveAt(at)
+            Case "COPY"
+                Dim target As String = areaName(req.Item("RS_COPYAREA"))
+                Dim targetRows As List(Of String()) = If(target = name, rows, ReadStore(target, "code", "title", "where", "link"))
+                targetRows.Add(New String() {nextCode(targetRows), rows(at)(1), rows(at)(2), rows(at)(3)})
+                WriteStore(target, targetRows)
+        End Select
+        If mode <> "LIST" AndAlso mode <> "DATA" Then WriteStore(name, rows)
+        r.Add("data", sb.ToString())
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' MASTERPTN: the external-master patterns, the item elements the client writes (RS_INFO),
+    ''' kept in _store/masterptn.xml with their id and title (RS_TITLE); LIST answers them in "data".
+    ''' </summary>
+    Private Function MasterPattern(ByVal req As Request, ByVal session As Session) As Reply
+        Dim file As String = Path.Combine(dataDir, "_store", "masterptn.xml")
+        Dim doc As New XmlDocument()
+        If IO.File.Exists(file) Then doc.Load(file) Else doc.LoadXml("<data/>")
+        Dim mode As String = req.Item("RS_MODE")
+        Dim id As String = req.Item("RS_MASTERID")
+        Dim old As XmlElement = Nothing
+        For Each item As XmlElement In doc.DocumentElement.SelectNodes("item")
+            If item.GetAttribute("id") = id Then old = item
+        Next
+        If old Is Nothing AndAlso (mode = "UPDATE" OrElse mode = "DELETE") Then Throw New QueryException("C6061", "The master pattern " & id & " does not exist.")
+        Dim r As Reply = WithCode(session)
+        Select Case mode
+            Case "LIST"
+                r.AddXml("data", doc.DocumentElement.InnerXml)
+                Return r
+            Case "ADD", "UPDATE"
+                Dim info As New XmlDocument()
+                info.LoadXml(req.Item("RS_INFO"))
+                Dim sent As XmlNode = info.SelectSingleNode("//item")
+                If sent Is Nothing Then Throw New QueryException("C6062", "RS_INFO holds no master pattern.")
+                Dim item As XmlElement = CType(doc.ImportNode(sent, True), XmlElement)
+                item.SetAttribute("id", If(old Is Nothing, NewId(), id))
+                item.SetAttribute("title", req.Item("RS_TITLE"))
+                If old Is Nothing Then doc.DocumentElement.AppendChild(item) Else doc.DocumentElement.ReplaceChild(item, old)
+            Case "DELETE"
+                doc.DocumentElement.RemoveChild(old)
+        End Select
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        doc.Save(file)
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' DLPTN, the data patterns of admin.xml: value lists (list: v elements, or the values of the
+    ''' field named by source="database/table/field") and groups (rank: named groups of values;
+    ''' date and num: bands from-to). LIST and GRPLIST (RS_GROUPTYPE 1 rank, 2 date, 3 num, 0 all):
+    ''' "name*@/-*comment*@/-*kind*@/-*" lines; CHK: the line of RS_DATAPATTERNID if there is one;
+    ''' DATA: its values; PTNDATA: "name*@/-*comment*@/-*values..." for each name given;
+    ''' NORMALGRP, GRPDATA: "group*@/-**@/-*values..."; DATEGRP, NUMGRP: "name*@/-*band*@/-*from*@/-*to".
+    ''' RS_DATACOUNT caps the values.
+    ''' </summary>
+    Private Function DataPattern(ByVal req As Request, ByVal session As Session) As Reply
+        Const D As String = "*@/-*"
+        Dim kinds As New Dictionary(Of String, String) From {{"list", "0"}, {"rank", "1"}, {"date", "2"}, {"num", "3"}}
+        Dim mode As String = req.Item("RS_MODE")
+        Dim id As String = req.Item("RS_DATAPATTERNID")
+        Dim ids As New List(Of String)(id.Split(New String() {D}, StringSplitOptions.None))
+        Dim groupType As String = If(req.Item("RS_GROUPTYPE").Length = 0, "0", req.Item("RS_GROUPTYPE"))
+        Dim limit As Integer = CInt(Val(req.Item("RS_DATACOUNT")))
+        If limit <= 0 Then limit = Integer.MaxValue
+        Dim values = Function(p As XmlElement) As IEnumerable(Of String)
+                         If p.GetAttribute("source").Length = 0 Then Return p.SelectNodes("v").Cast(Of XmlNode)().Select(Function(n) n.InnerText).Take(limit)
+                         Dim src() As String = p.GetAttribute("source").Split("/"c)
+                         Dim t As Table = engine.Load(src(0), src(1))
+                         Dim col As Integer = t.Names.IndexOf(src(2))
+                         If col < 0 Then Throw New QueryException("C3020", "The field " & src(2) & " is not in the table.")
+                         Return engine.DistinctValues(t, t.Rows, col).Where(Function(v) v IsNot Nothing).Select(Function(v) QueryEngine.Format(v, t.Types(col))).Take(limit)
+                     End Function
+        Dim sb As New StringBuilder()
+        For Each p As XmlElement In Admin("dlptn").ChildNodes.OfType(Of XmlElement)()
+            If Not kinds.ContainsKey(p.Name) Then Continue For
+            Dim kind As String = kinds(p.Name)
+            Dim name As String = p.GetAttribute("name")
+            Dim head As String = name & D & p.GetAttribute("comment") & D
+            Select Case mode
+                Case "LIST"
+                    If kind = "0" Then sb.Append(head).Append(kind).Append(D).Append(vbCrLf)
+                Case "GRPLIST"
+                    If kind <> "0" AndAlso (groupType = "0" OrElse groupType = kind) Then sb.Append(head).Append(kind).Append(D).Append(vbCrLf)
+                Case "CHK"
+                    If name = id Then sb.Append(head).Append(kind).Append(D).Append(vbCrLf)
+                Case "DATA"
+                    If name = id AndAlso kind = "0" Then
+                        For Each v As String In values(p)
+                            sb.Append(v).Append(vbCrLf)
+                        Next
+                    End If
+                Case "PTNDATA"
+                    If kind = "0" AndAlso ids.Contains(name) Then sb.Append(head).Append(String.Join(D, values(p).ToArray())).Append(vbCrLf)
+                Case "NORMALGRP", "GRPDATA"
+                    If name = id AndAlso kind = "1" Then
+                        For Each g As XmlElement In p.SelectNodes("group")
+                            sb.Append(g.GetAttribute("name")).Append(D).Append(D).Append(String.Join(D, values(g).ToArray())).Append(vbCrLf)
+                        Next
+                    End If
+                Case "DATEGRP", "NUMGRP"
+                    If name = id AndAlso kind = If(mode = "DATEGRP", "2", "3") Then
+                        For Each b As XmlElement In p.SelectNodes("band")
+                            sb.Append(name).Append(D).Append(b.GetAttribute("name")).Append(D).Append(b.GetAttribute("from")).Append(D).Append(b.GetAttribute("to")).Append(vbCrLf)
+                        Next
+                    End If
+            End Select
+        Next
+        Dim r As Reply = WithCode(session)
+        r.Add("data", sb.ToString())
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' Lists the server keeps, from admin.xml: SQLPTN LIST ("id TAB title" lines) and PARAMETER
+    ''' (title, calc, param, returnType of RS_PTNID); EACALCPTN ("id*@/-*title*@/-*row*@/-*column"
+    ''' lines); EXTFILTER (the filters of RS_FILTER_MODE, "id TAB title"). SYSVAR: the system
+    ''' variables of the session ("name TAB value").
+    ''' </summary>
+    Private Function AdminList(ByVal req As Request, ByVal session As Session) As Reply
+        Dim r As Reply = WithCode(session)
+        Dim sb As New StringBuilder()
+        Select Case req.Command
+            Case "SQLPTN"
+                For Each item As XmlElement In Admin("sqlptn").SelectNodes("item")
+                    If req.Item("RS_MODE") <> "PARAMETER" Then
+                        sb.Append(item.GetAttribute("id")).Append(vbTab).Append(item.GetAttribute("title")).Append(vbCrLf)
+                    ElseIf item.GetAttribute("id") = req.Item("RS_PTNID") Then
+                        For Each key As String In New String() {"title", "calc", "param", "returnType"}
+                            r.Add(key, item.GetAttribute(key))
+                        Next
+                        Return r
+                    End If
+                Next
+                If req.Item("RS_MODE") = "PARAMETER" Then Throw New QueryException("C6070", "The SQL pattern " & req.Item("RS_PTNID") & " does not exist.")
+            Case "EACALCPTN"
+                For Each item As XmlElement In Admin("eacalc").SelectNodes("item")
+                    sb.Append(String.Join("*@/-*", New String() {item.GetAttribute("id"), item.GetAttribute("title"), item.GetAttribute("row"), item.GetAttribute("column")})).Append(vbCrLf)
+                Next
+            Case "EXTFILTER"
+                For Each item As XmlElement In Admin("extfilter").SelectNodes("item")
+                    If item.GetAttribute("mode") = req.Item("RS_FILTER_MODE") Then sb.Append(item.GetAttribute("id")).Append(vbTab).Append(item.GetAttribute("title")).Append(vbCrLf)
+                Next
+            Case "SYSVAR"
+                Dim now As DateTime = DateTime.Now
+                Dim vars() As String = {"USER", session.User, "GROUP", session.Groups, "DATE", now.ToString("yyyy/MM/dd", CultureInfo.InvariantCulture),
+                                        "TIME", now.ToString("HH:mm:ss", CultureInfo.InvariantCulture), "LOCALE", req.Item("RS_LOCALE"), "SERVER", ServerName}
+                For i As Integer = 0 To vars.Length - 1 Step 2
+                    sb.Append(vars(i)).Append(vbTab).Append(vars(i + 1)).Append(vbCrLf)
+                Next
+        End Select
+        r.Add("data", sb.ToString())
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' GUIDEDATA from the guide section of admin.xml: COMMENT (a data element of items with
+    ''' description and comment), FORMAT (guide: its category and data; init: the default formats
+    ''' per type), PTN (one data element per type of RS_PTNTYPES or RS_PTNTYPE, items with id and
+    ''' title) and PTNDETAIL (data: the detail page of pattern RS_PTNID of type RS_PTNTYPE, or of all its patterns).
+    ''' </summary>
+    Private Function GuideData(ByVal req As Request, ByVal session As Session) As Reply
+        Dim guide As XmlElement = Admin("guide")
+        Dim r As Reply = WithCode(session)
+        Select Case req.Item("RS_MODE")
+            Case "COMMENT"
+                Dim comment As XmlNode = guide.SelectSingleNode("comment")
+                r.AddElement("<data type=""COMMENT"">" & If(comment Is Nothing, "", comment.InnerXml) & "</data>")
+            Case "FORMAT"
+                Dim sb As New StringBuilder()
+                For Each part As XmlNode In guide.SelectNodes("format/category | format/data")
+                    sb.Append(part.OuterXml)
+                Next
+                r.AddXml("guide", sb.ToString())
+                Dim init As XmlNode = guide.SelectSingleNode("format/init")
+                r.AddXml("init", If(init Is Nothing, "", init.InnerXml))
+            Case "PTN"
+                Dim types As String = If(req.Item("RS_PTNTYPES").Length <> 0, req.Item("RS_PTNTYPES"), req.Item("RS_PTNTYPE"))
+                For Each type As String In types.Split(","c)
+                    Dim doc As New XmlDocument()
+                    Dim data As XmlElement = doc.CreateElement("data")
+                    data.SetAttribute("type", type)
+                    For Each item As XmlElement In guide.SelectNodes("patterns/data/item")
+                        If CType(item.ParentNode, XmlElement).GetAttribute("type") <> type Then Continue For
+                        Dim e As XmlElement = doc.CreateElement("item")
+                        e.SetAttribute("id", item.GetAttribute("id"))
+                        e.SetAttribute("title", item.GetAttribute("title"))
+                        data.AppendChild(e)
+                    Next
+                    r.AddElement(data.OuterXml)
+                Next
+            Case "PTNDETAIL"
+                ' The client names the pattern for the PDF types only; without RS_PTNID every pattern of the type is described.
+                Dim sb As New StringBuilder()
+                For Each item As XmlElement In guide.SelectNodes("patterns/data/item")
+                    If CType(item.ParentNode, XmlElement).GetAttribute("type") = req.Item("RS_PTNTYPE") AndAlso (req.Item("RS_PTNID").Length = 0 OrElse item.GetAttribute("id") = req.Item("RS_PTNID")) Then sb.Append(item.InnerText)
+                Next
+                If sb.Length = 0 AndAlso req.Item("RS_PTNID").Length <> 0 Then Throw New QueryException("C6071", "The pattern " & req.Item("RS_PTNID") & " does not exist.")
+                r.Add("data", sb.ToString())
+        End Select
+        Return r
+    End Function
+
+    ' ---------------------------------------------------------------- joins and compound reports
+
+    ''' <summary>The 1-based file-list positions of the files run (execute 1), in order: the layout blocks follow them.</summary>
+    Private Shared Function ExecutedPositions(ByVal info As XmlDocument) As List(Of Integer)
+        Dim list As New List(Of Integer)
+        Dim i As Integer = 0
+        For Each item As XmlElement In info.SelectNodes("/drsumWeb/fileList/item")
+            i += 1
+            If item.GetAttribute("execute") = "1" OrElse Not item.HasAttribute("execute") Then list.Add(i)
+        Next
+        Return list
+    End Function
+
+    ''' <summary>
+    ''' The join fields: per file run, one SUM field for each visible measure (id "position_fieldId",
+    ''' srcField the field id), as the stored list has it when it holds that id (title, enabled,
+    ''' format); then the stored calculated fields.
+    ''' </summary>
+    Private Function JoinFieldList(ByVal info As XmlDocument, ByVal docs As List(Of Request), ByVal positions As List(Of Integer)) As List(Of XmlElement)
+        Dim stored As New Dictionary(Of String, XmlElement)
+        For Each jf As XmlElement In info.SelectNodes("/drsumWeb/joinFieldList/joinField")
+            stored(jf.GetAttribute("id")) = jf
+        Next
+        Dim list As New List(Of XmlElement)
+        For k As Integer = 0 To Math.Min(docs.Count, positions.Count) - 1
+            Dim t As Table = LayoutTable(docs(k))
+            For Each f As Integer In QueryEngine.MeasureIds(t, docs(k))
+                Dim id As String = positions(k) & "_" & f
+                Dim jf As XmlElement = Nothing
+                If Not stored.TryGetValue(id, jf) Then
+                    jf = info.CreateElement("joinField")
+                    Dim attrs() As String = {"bgcolor", "", "enabled", "1", "id", id, "sumtype", "", "type", "SUM"}
+                    For a As Integer = 0 To attrs.Length - 1 Step 2
+                        jf.SetAttribute(attrs(a), attrs(a + 1))
+                    Next
+                    jf.AppendChild(info.CreateElement("title")).InnerText = t.Names(f - 1)
+                    jf.AppendChild(info.CreateElement("comment"))
+                    Dim src As XmlElement = CType(jf.AppendChild(info.CreateElement("srcField")), XmlElement)
+                    src.SetAttribute("external", "")
+                    src.SetAttribute("srcTitle", t.Names(f - 1))
+                    src.SetAttribute("sumtype", "")
+                    src.SetAttribute("type", t.Types(f - 1))
+                    src.InnerText = CStr(f)
+                    jf.AppendChild(info.CreateElement("format"))
+                End If
+                list.Add(jf)
+            Next
+        Next
+        For Each jf As XmlElement In stored.Values
+            If IsCalculated(jf) Then list.Add(jf)
+        Next
+        Return list
+    End Function
+
+    ''' <summary>A calculated join field: sumtype postCalcEx (as the client makes them), or a type other than SUM.</summary>
+    Private Shared Function IsCalculated(ByVal jf As XmlElement) As Boolean
+        Return jf.GetAttribute("sumtype") = "postCalcEx" OrElse jf.GetAttribute("type") <> "SUM"
+    End Function
+
+    ''' <summary>JOINFIELD: the join fields of the files sent (joinFieldList) and the stored calculations (postCalc).</summary>
+    Private Function JoinFields(ByVal req As Request, ByVal session As Session) As Reply
+        Dim sections As List(Of Request) = req.Sections()
+        If sections.Count < 2 Then Throw New QueryException("C4050", "The request holds no definition.")
+        Dim info As New XmlDocument()
+        info.LoadXml(sections(0).Item("RS_INFO"))
+        Dim sb As New StringBuilder()
+        For Each jf As XmlElement In JoinFieldList(info, sections.GetRange(1, sections.Count - 1), ExecutedPositions(info))
+            sb.Append(jf.OuterXml)
+        Next
+        Dim r As Reply = WithCode(session)
+        r.AddXml("joinFieldList", sb.ToString())
+        Dim post As XmlNode = info.SelectSingleNode("/drsumWeb/postCalc")
+        r.AddXml("postCalc", If(post Is Nothing, "", post.InnerXml))
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' The join of the files' cross-tabs (QueryEngine.Join) with the join fields as columns, the enabled ones shown:
+    ''' a SUM field sums its field in the file at its position; a calculated field (srcField = the
+    ''' postCalc id) works out the postCalc formula, whose param n names a join field by id.
+    ''' Appends one result element per file.
+    ''' </summary>
+    Private Function JoinRun(ByVal info As XmlDocument, ByVal docs As List(Of Request), ByVal positions As List(Of Integer), ByVal session As Session, ByVal results As StringBuilder) As CrossResult
+        Dim started As DateTime = DateTime.Now
+        Dim cols As New List(Of JoinColumn)
+        Dim ids As New List(Of String)
+        Dim calcs As New List(Of XmlElement)
+        For Each jf As XmlElement In JoinFieldList(info, docs, positions)
+            Dim c As New JoinColumn With {.Title = NodeText(jf, "title"), .Shown = jf.GetAttribute("enabled") <> "0"}
+            Dim src As String = NodeText(jf, "srcField")
+            If Not IsCalculated(jf) Then
+                Dim parts() As String = jf.GetAttribute("id").Split("_"c)
+                c.Doc = positions.IndexOf(CInt(Val(parts(0))))
+                c.Field = CInt(Val(If(src.Length <> 0, src, parts(parts.Length - 1))))
+                If c.Doc < 0 OrElse c.Doc >= docs.Count Then Continue For
+                calcs.Add(Nothing)
+            Else
+                Dim post As XmlElement = Nothing
+                For Each item As XmlElement In info.SelectNodes("/drsumWeb/postCalc/item")
+                    If item.GetAttribute("id") = src Then post = item
+                Next
+                If post Is Nothing Then Continue For
+                c.Calc = NodeText(post, "calc")
+                calcs.Add(post)
+            End If
+            If c.Title.Length = 0 Then c.Title = jf.GetAttribute("id")
+            ids.Add(jf.GetAttribute("id"))
+            cols.Add(c)
+        Next
+        For i As Integer = 0 To cols.Count - 1
+            If calcs(i) Is Nothing Then Continue For
+            For Each param As XmlElement In calcs(i).SelectNodes("param")
+                cols(i).Params(param.GetAttribute("id")) = ids.IndexOf(param.InnerText)
+            Next
+        Next
+        Dim tables As New List(Of Table)
+        For Each doc As Request In docs
+            tables.Add(LayoutTable(doc))
+        Next
+        Dim counts As New List(Of Integer())
+        Dim x As CrossResult = engine.Join(tables, docs, cols, session, counts)
+        For k As Integer = 0 To docs.Count - 1
+            results.Append(ResultElement(positions(k), counts(k), started))
+        Next
+        Return x
+    End Function
+
+    ''' <summary>Runs one layout, a cross-tab when it has measures, else a list; appends its result element and returns its grid.</summary>
+    Private Function RunLayout(ByVal doc As Request, ByVal session As Session, ByVal results As StringBuilder, ByVal position As Integer) As List(Of String)
+        Dim started As DateTime = DateTime.Now
+        Dim t As Table = LayoutTable(doc)
+        If QueryEngine.MeasureIds(t, doc).Count <> 0 Then
+            Dim x As CrossResult = engine.Cross(t, doc, session)
+            results.Append(ResultElement(position, New Integer() {x.FullRows, x.FullCols, x.FullRows, x.FullCols, t.Rows.Count, x.SummedRows}, started))
+            Return x.Rows
+        End If
+        Dim l As ListResult = engine.List(t, doc, session)
+        Dim grid As New List(Of String) From {l.Header}
+        grid.AddRange(l.Lines)
+        results.Append(ResultElement(position, New Integer() {grid.Count, l.Columns, grid.Count, l.Columns, t.Rows.Count, l.Lines.Count}, started))
+        Return grid
+    End Function
+
+    ''' <summary>The result element of one file: its position (first attribute) and its counters.</summary>
+    Private Shared Function ResultElement(ByVal position As Integer, ByVal counts() As Integer, ByVal started As DateTime) As String
+        Dim names() As String = {"EARows", "EACols", "RSRows", "RSCols", "CRSTotalRows", "CRSSumedRows"}
+        Dim sb As New StringBuilder("<result id=""" & position & """>")
+        For i As Integer = 0 To names.Length - 1
+            sb.Append("<").Append(names(i)).Append(">").Append(counts(i)).Append("</").Append(names(i)).Append(">")
+        Next
+        Dim ms As String = CStr(CInt((DateTime.Now - started).TotalMilliseconds))
+        Return sb.Append("<totalTime>").Append(ms).Append("</totalTime><drsumTime>").Append(ms).Append("</drsumTime></result>").ToString()
+    End Function
+
+    ''' <summary>
+    ''' CLMDIJOIN / CLMDIJOINV: the files joined (JoinRun) into one grid, with the cross-tab
+    ''' elements of CLMDI; CLMLTV: each file's own result, one sheet each. The first block holds
+    ''' the multi XML (RS_INFO), RS_RUNFILE and RS_VIEW_PARAM; the V commands and CLMLTV reply with
+    ''' the rendered file. Results come after the other elements, one per file.
+    ''' </summary>
+    Private Function Compound(ByVal req As Request, ByVal session As Session) As Reply
+        Dim sections As List(Of Request) = req.Sections()
+        If sections.Count < 2 Then Throw New QueryException("C4050", "The request holds no definition to run.")
+        Dim head As Request = sections(0)
+        Dim info As New XmlDocument()
+        info.LoadXml(head.Item("RS_INFO"))
+        Dim docs As List(Of Request) = sections.GetRange(1, sections.Count - 1)
+        Dim positions As List(Of Integer) = ExecutedPositions(info)
+        If positions.Count < docs.Count Then Throw New QueryException("C4051", "More definitions were sent than the multi-sheet definition runs.")
+        Dim title As String = If(head.Item("RS_RUNFILE").Length <> 0, head.Item("RS_RUNFILE"), NodeText(info, "/drsumWeb/common/title"))
+        If title.Length = 0 Then title = "Datalizer"
+        Dim titles As New List(Of String)
+        Dim grids As New List(Of List(Of String))
+        Dim results As New StringBuilder()
+        Dim r As Reply = WithCode(session)
+        If req.Command = "CLMLTV" Then
+            For k As Integer = 0 To docs.Count - 1
+                grids.Add(RunLayout(docs(k), session, results, positions(k)))
+                titles.Add(If(docs(k).LayoutItem(729).Length <> 0, docs(k).LayoutItem(729), docs(k).LayoutItem(17)))
+            Next
+            r.Add("rowCount", CStr(grids(0).Count))
+            r.Add("colCount", CStr(QueryEngine.SplitCells(grids(0)(0)).Count))
+        Else
+            Dim x As CrossResult = JoinRun(info, docs, positions, session, results)
+            r.Add("rowCount", CStr(x.Rows.Count))
+            r.Add("colCount", CStr(x.ColCount))
+            r.Add("colIndex", "0," & String.Join(",", x.ColIndex.ToArray()))
+            r.Add("rowIndex", "0," & String.Join(",", x.RowIndex.ToArray()))
+            r.Add("data", JoinLines(x.Rows, 0, x.Rows.Count))
+            r.Add("next", "0")
+            titles.Add(title)
+            grids.Add(x.Rows)
+        End If
+        If req.Command <> "CLMDIJOIN" Then AddFile(r, OutputKind(head.Item("RS_VIEW_PARAM")), title.Substring(title.LastIndexOf("/"c) + 1), titles, grids)
+        r.AddElement(results.ToString())
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' CLWEBRUN: runs the stored definition named in RS_QUERYXML (the web condition page's query)
+    ''' and replies with the file in its outType (pdf, xls, xlsx): a definition (type DSI), or the
+    ''' files of a multi-sheet definition, each on its own (MSF) or joined (JOIN, action JOIN_SUM).
+    ''' The file is also kept in _cache under the definition's id, for CACHECTL.
+    ''' </summary>
+    Private Function WebRun(ByVal req As Request, ByVal session As Session) As Reply
+        Dim query As New XmlDocument()
+        query.LoadXml(req.Item("RS_QUERYXML"))
+        Dim id As String = NodeText(query, "//fileId")
+        Dim kind As String = NodeText(query, "//outType").ToLowerInvariant()
+        Dim def As Dictionary(Of String, String) = ReadDef(FindDef(id, session))
+        Dim titles As New List(Of String)
+        Dim grids As New List(Of List(Of String))
+        Dim results As New StringBuilder()
+        Dim r As Reply = WithCode(session)
+        If def("kind") = "1" Then
+            Dim info As New XmlDocument()
+            info.LoadXml(def("image"))
+            Dim positions As List(Of Integer) = ExecutedPositions(info)
+            Dim items As XmlNodeList = info.SelectNodes("/drsumWeb/fileList/item")
+            Dim docs As New List(Of Request)
+            For Each p As Integer In positions
+                Dim part As Dictionary(Of String, String) = ReadDef(FindDef(items(p - 1).InnerText, session))
+                docs.Add(New Request(req.Command, part("image")))
+                titles.Add(part("name"))
+            Next
+            If NodeText(info, "/drsumWeb/common/actionType") = "JOIN_SUM" Then
+                r.Type = "JOIN"
+                grids.Add(JoinRun(info, docs, positions, session, results).Rows)
+                titles = New List(Of String) From {def("name")}
+            Else
+                r.Type = "MSF"
+                For k As Integer = 0 To docs.Count - 1
+                    grids.Add(RunLayout(docs(k), session, results, positions(k)))
+                Next
+            End If
+        Else
+            r.Type = "DSI"
+            grids.Add(RunLayout(New Request(req.Command, def("image")), session, results, 1))
+            titles.Add(def("name"))
+        End If
+        If kind <> "pdf" AndAlso kind <> "xls" Then kind = "xlsx"
+        Dim body() As Byte = AddFile(r, kind, def("name"), titles, grids)
+        r.AddElement(results.ToString())
+        Dim cache As String = Path.Combine(dataDir, "_cache")
+        Directory.CreateDirectory(cache)
+        IO.File.WriteAllBytes(Path.Combine(cache, SafeName(id) & "." & kind), body)
+        Return r
+    End Function
+
+    ' ---------------------------------------------------------------- pages
+
+    ''' <summary>
+    ''' The plain pages on the server, Nothing for any other path: .../pcon/ExcResolver, the web
+    ''' condition page (form _aCode, _f, _outputType, _locale: the query XML for CLWEBRUN, or
+    ''' data/status and message); .../Help.rse, the help page; .../Datalizer/GetDeployFile, the
+    ''' package DATA/deploy/VERSION.* of an update DPVER lists; .../Datalizer, the management page.
+    ''' </summary>
+    Public Function Page(ByVal urlPath As String, ByVal args As Dictionary(Of String, String), ByRef contentType As String) As Byte()
+        Dim arg = Function(name As String) If(args.ContainsKey(name), args(name), "")
+        Dim html = Function(s As String) Net.WebUtility.HtmlEncode(s)
+        Dim sb As New StringBuilder()
+        contentType = "text/html; charset=utf-8"
+        If urlPath.EndsWith("/pcon/ExcResolver", StringComparison.Ordinal) Then
+            contentType = "text/xml; charset=utf-8"
+            Dim doc As New XmlDocument()
+            Try
+                Dim session As Session = FindSession(New Request("", "RS_ACD:=" & arg("_aCode")))
+                If session Is Nothing Then Throw New QueryException("P0040", "The session has timed out.")
+                Dim def As Dictionary(Of String, String)
+                SyncLock lockObj
+                    def = ReadDef(FindDef(arg("_f"), session))
+                End SyncLock
+                doc.LoadXml("<query/>")
+                Dim values() As String = {"fileId", def("fileId"), "title", def("name"), "outType", arg("_outputType").ToLowerInvariant(), "locale", arg("_locale")}
+                For i As Integer = 0 To values.Length - 1 Step 2
+                    doc.DocumentElement.AppendChild(doc.CreateElement(values(i))).InnerText = values(i + 1)
+                Next
+            Catch ex As QueryException
+                doc.LoadXml("<data><status/><message/></data>")
+                doc.SelectSingleNode("/data/status").InnerText = ex.Code
+                doc.SelectSingleNode("/data/message").InnerText = ex.Message
+            End Try
+            Return Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""UTF-8""?>" & doc.DocumentElement.OuterXml)
+        ElseIf urlPath.EndsWith("/Help.rse", StringComparison.Ordinal) Then
+            sb.Append("<html><head><title>Datalizer help</title></head><body><h1>Datalizer for Excel</h1>")
+            sb.Append("<p>Help for version ").Append(html(arg("version"))).Append(" (").Append(html(arg("system"))).Append(", locale ").Append(html(arg("locale"))).Append(").</p>")
+            sb.Append("<p>Log in, pick a table in the new-definition dialog, place its fields on the axes and run the definition into the sheet. ")
+            sb.Append("Definitions are kept in the server's library: your own folder and the public folders.</p></body></html>")
+        ElseIf urlPath.EndsWith("/Datalizer/GetDeployFile", StringComparison.Ordinal) Then
+            Dim folder As String = Path.Combine(dataDir, "deploy")
+            Dim files() As String = If(Directory.Exists(folder), Directory.GetFiles(folder, SafeName(arg("version")) & ".*"), New String() {})
+            If files.Length = 0 Then Return Nothing
+            contentType = "application/octet-stream"
+            Return IO.File.ReadAllBytes(files(0))
+        ElseIf urlPath.TrimEnd("/"c).EndsWith("/Datalizer", StringComparison.Ordinal) Then
+            Dim session As Session = FindSession(New Request("", "RS_ACD:=" & arg("_acd")))
+            sb.Append("<html><head><title>Datalizer server management</title></head><body><h1>Datalizer server management</h1>")
+            If session Is Nothing Then
+                sb.Append("<p>Log in from the add-in to open this page.</p>")
+            Else
+                sb.Append("<p>User ").Append(html(session.User)).Append(", groups ").Append(html(session.Groups)).Append(".</p><h2>Databases</h2><ul>")
+                For Each db As String In engine.Databases()
+                    sb.Append("<li>").Append(html(db)).Append(": ").Append(html(String.Join(", ", engine.Tables(db).ToArray()))).Append("</li>")
+                Next
+                sb.Append("</ul>")
+                If session.Admin = "1" Then
+                    sb.Append("<h2>Users</h2><table><tr><th>user</th><th>groups</th><th>edition</th><th>admin</th></tr>")
+                    Dim users As List(Of String()) = ReadUsers()
+                    For i As Integer = 1 To users.Count - 1
+                        sb.Append("<tr><td>").Append(html(users(i)(0))).Append("</td><td>").Append(html(users(i)(2))).Append("</td><td>").Append(html(users(i)(3))).Append("</td><td>").Append(html(users(i)(4))).Append("</td></tr>")
+                    Next
+                    sb.Append("</table>")
+                End If
+            End If
+            sb.Append("</body></html>")
+        Else
+            Return Nothing
+        End If
+        Return Encoding.UTF8.GetBytes(sb.ToString())
+    End Function
 
 End Class
 

@@ -7,7 +7,9 @@ Imports System.Xml
 ''' <summary>
 ''' Listens on 127.0.0.1 and answers the add-in's "execute" calls: the RPC/encoded proxy
 ''' (gzip both ways, Content-Encoding: gzip on every reply) and the document/literal proxy
-''' (plain, unqualified &lt;return&gt;). GET requests serve the CSV files that CLDBIFILE hands out.
+''' (plain, unqualified &lt;return&gt;). GET requests serve the files that CLDBIFILE and LINKCTL
+''' hand out and the plain pages the add-in opens (help, update file, management page); a POST
+''' to .../pcon/ExcResolver is the web condition page.
 ''' </summary>
 Public Module Program
 
@@ -49,7 +51,7 @@ Public Module Program
     Private Sub Handle(ByVal state As Object)
         Dim ctx As HttpListenerContext = CType(state, HttpListenerContext)
         Try
-            If ctx.Request.HttpMethod = "GET" Then
+            If ctx.Request.HttpMethod = "GET" OrElse ctx.Request.Url.AbsolutePath.EndsWith("/pcon/ExcResolver", StringComparison.Ordinal) Then
                 HandleGet(ctx)
             Else
                 HandlePost(ctx)
@@ -64,19 +66,38 @@ Public Module Program
         End Try
     End Sub
 
-    ''' <summary>The download URLs handed out by CLDBIFILE: .../Datalizer/download/ID/NAME.csv</summary>
+    ''' <summary>
+    ''' The download URLs handed out by CLDBIFILE and LINKCTL (.../Datalizer/download/ID/NAME.csv
+    ''' or .xml), else a page: the query string, or the form of a POST, goes to Dispatcher.Page.
+    ''' </summary>
     Private Sub HandleGet(ByVal ctx As HttpListenerContext)
         Dim parts() As String = ctx.Request.Url.AbsolutePath.Split("/"c)
         Dim pos As Integer = Array.IndexOf(parts, "download")
         Dim body() As Byte = Nothing
-        If pos >= 0 AndAlso pos + 1 < parts.Length Then body = dispatcher.GetDownload(parts(pos + 1))
+        Dim contentType As String = If(parts(parts.Length - 1).EndsWith(".xml"), "text/xml; charset=utf-8", "text/csv; charset=utf-8")
+        If pos >= 0 AndAlso pos + 1 < parts.Length Then
+            body = dispatcher.GetDownload(parts(pos + 1))
+            If body IsNot Nothing Then ctx.Response.AddHeader("Content-Disposition", "attachment; filename=""" & parts(parts.Length - 1) & """")
+        Else
+            Dim query As String = ctx.Request.Url.Query.TrimStart("?"c)
+            If ctx.Request.HttpMethod = "POST" Then
+                Using reader As New StreamReader(ctx.Request.InputStream, Encoding.UTF8)
+                    query = reader.ReadToEnd()
+                End Using
+            End If
+            Dim args As New Dictionary(Of String, String)
+            For Each pair As String In query.Split("&"c)
+                Dim eq As Integer = pair.IndexOf("="c)
+                If eq > 0 Then args(Uri.UnescapeDataString(pair.Substring(0, eq).Replace("+", " "))) = Uri.UnescapeDataString(pair.Substring(eq + 1).Replace("+", " "))
+            Next
+            body = dispatcher.Page(ctx.Request.Url.AbsolutePath, args, contentType)
+        End If
         If body Is Nothing Then
             ctx.Response.StatusCode = 404
             ctx.Response.Close()
             Return
         End If
-        ctx.Response.ContentType = "text/csv; charset=utf-8"
-        ctx.Response.AddHeader("Content-Disposition", "attachment; filename=""" & parts(parts.Length - 1) & """")
+        ctx.Response.ContentType = contentType
         ctx.Response.ContentLength64 = body.Length
         ctx.Response.OutputStream.Write(body, 0, body.Length)
         ctx.Response.Close()

@@ -1,5 +1,6 @@
-' Stand-in for the reporting server, written for this project: the small query engine over the CSV tables.
+' Stand-in for the reporting server, written for this project: the small query engine over the CSV tables, and the plain PDF and workbook files of rendered output.
 Imports System.Globalization
+Imports System.Linq
 
 ''' <summary>
 ''' A table read from DATA/&lt;database&gt;/&lt;table&gt;.csv. The first line declares the
@@ -38,6 +39,20 @@ Public Class Cond
     Public Op As String
     Public Values As New List(Of String)   ' Nothing entry = NULL
     Public Range As Boolean
+End Class
+
+''' <summary>
+''' A column of a join: the sum of field Field of layout Doc (0-based), or, with Calc set, a
+''' formula whose [n] terms name other columns (Params: n to column index, -1 = none). A column
+''' not Shown is only worked out for the formulas.
+''' </summary>
+Public Class JoinColumn
+    Public Title As String
+    Public Shown As Boolean = True
+    Public Doc As Integer = -1
+    Public Field As Integer
+    Public Calc As String
+    Public Params As New Dictionary(Of String, Integer)
 End Class
 
 Public Class QueryEngine
@@ -508,12 +523,25 @@ Public Class QueryEngine
     ''' The visible ids of an axis: key 34 (axis 1) or 37 (axis 2), skipping those whose
     ''' SortId1 (key 27, from 0 or 64) is 1.
     ''' </summary>
-    Private Shared Function AxisIds(ByVal t As Table, ByVal req As Request, ByVal key As Integer, ByVal offset As Integer) As List(Of Integer)
+    Public Shared Function AxisIds(ByVal t As Table, ByVal req As Request, ByVal key As Integer, ByVal offset As Integer) As List(Of Integer)
         Dim ids As List(Of Integer) = IntList(req.LayoutItem(key))
         Dim hide As List(Of Integer) = IntList(req.LayoutItem(27))
         Dim list As New List(Of Integer)
         For i As Integer = 0 To ids.Count - 1
             If At(hide, offset + i) = 1 Then Continue For
+            CheckField(t, ids(i))
+            list.Add(ids(i))
+        Next
+        Return list
+    End Function
+
+    ''' <summary>The visible measure ids: key 43, skipping those whose SortId2 (key 28, from 128) is 1.</summary>
+    Public Shared Function MeasureIds(ByVal t As Table, ByVal req As Request) As List(Of Integer)
+        Dim ids As List(Of Integer) = IntList(req.LayoutItem(43))
+        Dim hide As List(Of Integer) = IntList(req.LayoutItem(28))
+        Dim list As New List(Of Integer)
+        For i As Integer = 0 To ids.Count - 1
+            If At(hide, 128 + i) = 1 Then Continue For
             CheckField(t, ids(i))
             list.Add(ids(i))
         Next
@@ -753,6 +781,287 @@ Public Class QueryEngine
             x.ColIndex.Add(If(j < lead, "0", CStr((j - lead) \ perCol + 1)))
         Next
         Return x
+    End Function
+
+    ' ---------------------------------------------------------------- joins (CLMDIJOIN)
+
+    ''' <summary>
+    ''' Joins several layouts: each layout's filtered rows are grouped by its visible axis fields
+    ''' (axis 1, then axis 2, matched by position to the first layout's) and summed into the
+    ''' columns; every group of any layout is one row of a table whose columns are the first
+    ''' layout's axis fields and the join columns, calculated columns worked out per group. That
+    ''' table is laid out with Cross in the first layout's geometry, the columns as its measures.
+    ''' Counts gets, per layout: groups, columns, groups, columns, table rows, filtered rows.
+    ''' </summary>
+    Public Function Join(ByVal tables As List(Of Table), ByVal docs As List(Of Request), ByVal cols As List(Of JoinColumn), ByVal session As Session, ByVal counts As List(Of Integer())) As CrossResult
+        Dim main As Table = tables(0)
+        Dim gIds As List(Of Integer) = AxisIds(main, docs(0), 34, 0)
+        Dim rIds As List(Of Integer) = AxisIds(main, docs(0), 37, 64)
+        Dim axis As New List(Of Integer)(gIds)
+        axis.AddRange(rIds)
+        Dim v As New Table() With {.Name = main.Name}
+        For Each id As Integer In axis
+            v.Names.Add(main.Names(id - 1))
+            v.Types.Add(main.Types(id - 1))
+        Next
+        For Each c As JoinColumn In cols
+            v.Names.Add(c.Title)
+            v.Types.Add("NUMERIC")
+        Next
+        Dim groups As New Dictionary(Of String, Object())
+        For k As Integer = 0 To docs.Count - 1
+            Dim t As Table = tables(k)
+            Dim ids As List(Of Integer) = AxisIds(t, docs(k), 34, 0)
+            ids.AddRange(AxisIds(t, docs(k), 37, 64))
+            Dim rows As List(Of Object()) = Filter(t, docs(k).Item("RS_WHERE"), docs(k).Item("RS_LINK"), session)
+            Dim own As New HashSet(Of String)
+            For Each row As Object() In rows
+                Dim key As String = KeyOf(t, row, ids.GetRange(0, Math.Min(ids.Count, axis.Count)))
+                own.Add(key)
+                Dim g As Object() = Nothing
+                If Not groups.TryGetValue(key, g) Then
+                    g = New Object(v.Names.Count - 1) {}
+                    For a As Integer = 0 To Math.Min(ids.Count, axis.Count) - 1
+                        If row(ids(a) - 1) IsNot Nothing Then g(a) = Parse(Format(row(ids(a) - 1), t.Types(ids(a) - 1)), v.Types(a))
+                    Next
+                    groups(key) = g
+                End If
+                For c As Integer = 0 To cols.Count - 1
+                    If cols(c).Doc <> k OrElse cols(c).Field < 1 OrElse cols(c).Field > t.Names.Count Then Continue For
+                    Dim value As Object = row(cols(c).Field - 1)
+                    If value IsNot Nothing Then g(axis.Count + c) = CDec(If(g(axis.Count + c), 0D)) + If(TypeOf value Is Decimal, CDec(value), 1D)
+                Next
+            Next
+            counts.Add(New Integer() {own.Count, cols.Count, own.Count, cols.Count, t.Rows.Count, rows.Count})
+        Next
+        For Each g As Object() In groups.Values
+            For c As Integer = 0 To cols.Count - 1
+                If cols(c).Calc IsNot Nothing Then g(axis.Count + c) = Calculate(cols(c), g, axis.Count)
+            Next
+            v.Rows.Add(g)
+        Next
+
+        ' The columns are placed side by side (key 701 layout) or one under another.
+        Dim layout1 As Boolean = docs(0).LayoutItem(701) <> "0"
+        Dim seq = Function(first As Integer, count As Integer) String.Join(",", Enumerable.Range(first, count).Select(Function(i) CStr(i)).ToArray())
+        Dim shown As Integer() = Enumerable.Range(0, cols.Count).Where(Function(i) cols(i).Shown).ToArray()
+        Dim place = Function(side As Boolean) String.Join(",", Enumerable.Range(0, shown.Length).Select(Function(i) If(side, CStr(i), "0")).ToArray())
+        Dim layout As String = "34:=" & seq(1, gIds.Count) & vbLf & "37:=" & seq(gIds.Count + 1, rIds.Count) & vbLf &
+            "43:=" & String.Join(",", shown.Select(Function(i) CStr(axis.Count + 1 + i)).ToArray()) & vbLf & "46:=" & place(Not layout1) & vbLf & "47:=" & place(layout1) & vbLf &
+            "701:=" & docs(0).LayoutItem(701) & vbLf & "21:=" & docs(0).LayoutItem(21) & vbLf & "22:=" & docs(0).LayoutItem(22)
+        Return Cross(v, New Request("CLMDIJOIN", layout), session)
+    End Function
+
+    ''' <summary>
+    ''' A calculated join column for one group: + - * / and parentheses over numbers and [n...]
+    ''' terms (the column of parameter n; a sign or letter after n is ignored). Nothing when a
+    ''' term is empty or a division is by zero.
+    ''' </summary>
+    Private Shared Function Calculate(ByVal c As JoinColumn, ByVal g As Object(), ByVal offset As Integer) As Object
+        Dim pos As Integer = 0
+        Dim v As Decimal? = CalcSum(c, g, offset, pos)
+        If Peek(c.Calc, pos) <> ChrW(0) Then Throw New QueryException("C4030", "The calculation " & c.Calc & " could not be read at: " & c.Calc.Substring(pos))
+        If v.HasValue Then Return v.Value
+        Return Nothing
+    End Function
+
+    Private Shared Function CalcSum(ByVal c As JoinColumn, ByVal g As Object(), ByVal offset As Integer, ByRef pos As Integer) As Decimal?
+        Dim v As Decimal? = CalcProduct(c, g, offset, pos)
+        Do
+            Dim op As Char = Peek(c.Calc, pos)
+            If op <> "+"c AndAlso op <> "-"c Then Return v
+            pos += 1
+            Dim w As Decimal? = CalcProduct(c, g, offset, pos)
+            v = If(op = "+"c, v + w, v - w)
+        Loop
+    End Function
+
+    Private Shared Function CalcProduct(ByVal c As JoinColumn, ByVal g As Object(), ByVal offset As Integer, ByRef pos As Integer) As Decimal?
+        Dim v As Decimal? = CalcTerm(c, g, offset, pos)
+        Do
+            Dim op As Char = Peek(c.Calc, pos)
+            If op <> "*"c AndAlso op <> "/"c Then Return v
+            pos += 1
+            Dim w As Decimal? = CalcTerm(c, g, offset, pos)
+            If op = "*"c Then
+                v = v * w
+            ElseIf w.HasValue AndAlso w.Value = 0 Then
+                v = Nothing
+            Else
+                v = v / w
+            End If
+        Loop
+    End Function
+
+    Private Shared Function CalcTerm(ByVal c As JoinColumn, ByVal g As Object(), ByVal offset As Integer, ByRef pos As Integer) As Decimal?
+        Dim s As String = c.Calc
+        Dim ch As Char = Peek(s, pos)
+        If ch = "("c Then
+            pos += 1
+            Dim inner As Decimal? = CalcSum(c, g, offset, pos)
+            If Peek(s, pos) <> ")"c Then Throw New QueryException("C4030", "A "")"" is missing in the calculation " & s)
+            pos += 1
+            Return inner
+        End If
+        If ch = "-"c Then
+            pos += 1
+            Return -CalcTerm(c, g, offset, pos)
+        End If
+        If ch = "["c Then
+            Dim close As Integer = s.IndexOf("]"c, pos)
+            If close < 0 Then Throw New QueryException("C4030", "A ""]"" is missing in the calculation " & s)
+            Dim n As String = New String(s.Substring(pos + 1, close - pos - 1).TakeWhile(Function(x) Char.IsDigit(x)).ToArray())
+            pos = close + 1
+            Dim col As Integer = -1
+            If Not c.Params.TryGetValue(n, col) OrElse col < 0 OrElse g(offset + col) Is Nothing Then Return Nothing
+            Return CDec(g(offset + col))
+        End If
+        Dim start As Integer = pos
+        While pos < s.Length AndAlso (Char.IsDigit(s(pos)) OrElse s(pos) = "."c)
+            pos += 1
+        End While
+        If pos = start Then Throw New QueryException("C4030", "The calculation " & s & " could not be read at: " & s.Substring(pos))
+        Return Decimal.Parse(s.Substring(start, pos - start), Inv)
+    End Function
+
+    ''' <summary>A condition term "[item]op value" as item, operator and the rest; {term, "", ""} when it has no operator.</summary>
+    Public Shared Function SplitTerm(ByVal term As String) As String()
+        Dim close As Integer = term.IndexOf("]"c)
+        If term.StartsWith("[") AndAlso close > 0 Then
+            For Each op As String In Operators
+                If String.CompareOrdinal(term, close + 1, op, 0, op.Length) = 0 Then Return New String() {term.Substring(0, close + 1), op, term.Substring(close + 1 + op.Length)}
+            Next
+        End If
+        Return New String() {term, "", ""}
+    End Function
+
+    ' ---------------------------------------------------------------- rendered files
+
+    ''' <summary>
+    ''' A plain PDF (Courier 8 pt, A4 landscape, 50 lines a page) holding each grid under its title
+    ''' as text lines, the columns padded to a common width of at most 24 characters, numbers to the
+    ''' right. Characters outside printable ASCII show as "?".
+    ''' </summary>
+    Public Shared Function RenderPdf(ByVal titles As List(Of String), ByVal grids As List(Of List(Of String))) As Byte()
+        Dim lines As New List(Of String)
+        For g As Integer = 0 To grids.Count - 1
+            If g > 0 Then lines.Add("")
+            lines.Add(titles(g))
+            lines.Add("")
+            Dim rows As New List(Of List(Of String))
+            Dim widths As New List(Of Integer)
+            For Each line As String In grids(g)
+                Dim cells As List(Of String) = SplitCells(line)
+                For c As Integer = 0 To cells.Count - 1
+                    cells(c) = cells(c).Replace(vbCr, " ").Replace(vbLf, " ")
+                    If c >= widths.Count Then widths.Add(0)
+                    widths(c) = Math.Min(24, Math.Max(widths(c), cells(c).Length))
+                Next
+                rows.Add(cells)
+            Next
+            For Each cells As List(Of String) In rows
+                Dim sb As New StringBuilder()
+                For c As Integer = 0 To cells.Count - 1
+                    Dim text As String = If(cells(c).Length > widths(c), cells(c).Substring(0, widths(c)), cells(c))
+                    Dim d As Decimal
+                    sb.Append(If(Decimal.TryParse(text, NumberStyles.Float, Inv, d), text.PadLeft(widths(c)), text.PadRight(widths(c)))).Append("  ")
+                Next
+                lines.Add(sb.ToString().TrimEnd())
+            Next
+        Next
+        Const perPage As Integer = 50
+        Dim pages As Integer = Math.Max(1, (lines.Count + perPage - 1) \ perPage)
+        Dim objects As New List(Of String)
+        Dim kids As New StringBuilder()
+        For p As Integer = 0 To pages - 1
+            kids.Append(" ").Append(4 + 2 * p).Append(" 0 R")
+        Next
+        objects.Add("<< /Type /Catalog /Pages 2 0 R >>")
+        objects.Add("<< /Type /Pages /Kids [" & kids.ToString().Trim() & "] /Count " & pages & " >>")
+        objects.Add("<< /Type /Font /Subtype /Type1 /BaseFont /Courier /Encoding /WinAnsiEncoding >>")
+        For p As Integer = 0 To pages - 1
+            Dim content As New StringBuilder("BT /F1 8 Tf 10 TL 30 565 Td" & vbLf)
+            For i As Integer = p * perPage To Math.Min(lines.Count, (p + 1) * perPage) - 1
+                content.Append("(")
+                For Each ch As Char In lines(i)
+                    If ch = "("c OrElse ch = ")"c OrElse ch = "\"c Then content.Append("\"c)
+                    content.Append(If(ch < " "c OrElse ch > "~"c, "?"c, ch))
+                Next
+                content.Append(") Tj T*").Append(vbLf)
+            Next
+            content.Append("ET")
+            objects.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 842 595] /Resources << /Font << /F1 3 0 R >> >> /Contents " & (5 + 2 * p) & " 0 R >>")
+            objects.Add("<< /Length " & content.Length & " >>" & vbLf & "stream" & vbLf & content.ToString() & vbLf & "endstream")
+        Next
+        Dim pdf As New StringBuilder("%PDF-1.4" & vbLf)
+        Dim offsets As New List(Of Integer)
+        For i As Integer = 0 To objects.Count - 1
+            offsets.Add(pdf.Length)
+            pdf.Append(i + 1).Append(" 0 obj").Append(vbLf).Append(objects(i)).Append(vbLf).Append("endobj").Append(vbLf)
+        Next
+        Dim xref As Integer = pdf.Length
+        pdf.Append("xref").Append(vbLf).Append("0 ").Append(objects.Count + 1).Append(vbLf).Append("0000000000 65535 f ").Append(vbLf)
+        For Each offset As Integer In offsets
+            pdf.Append(offset.ToString("D10", Inv)).Append(" 00000 n ").Append(vbLf)
+        Next
+        pdf.Append("trailer").Append(vbLf).Append("<< /Size ").Append(objects.Count + 1).Append(" /Root 1 0 R >>").Append(vbLf)
+        pdf.Append("startxref").Append(vbLf).Append(xref).Append(vbLf).Append("%%EOF").Append(vbLf)
+        Return Encoding.ASCII.GetBytes(pdf.ToString())
+    End Function
+
+    ''' <summary>
+    ''' A workbook in the file format of the Excel stand-in (stubs/HostStandIns/Excel/Workbook.vb,
+    ''' which opens it): one sheet per grid named after its title, numbers stored as numbers.
+    ''' fileFormat is the XlFileFormat it records (51 xlsx, 56 xls).
+    ''' </summary>
+    Public Shared Function RenderWorkbook(ByVal titles As List(Of String), ByVal grids As List(Of List(Of String)), ByVal fileFormat As Integer) As Byte()
+        Using buffer As New MemoryStream()
+            Using x As Xml.XmlWriter = Xml.XmlWriter.Create(buffer, New Xml.XmlWriterSettings With {.Encoding = New UTF8Encoding(False)})
+                x.WriteStartElement("workbook")
+                x.WriteAttributeString("format", CStr(fileFormat))
+                x.WriteAttributeString("active", "1")
+                Dim used As New List(Of String)
+                For g As Integer = 0 To grids.Count - 1
+                    Dim name As String = titles(g)
+                    For Each bad As Char In "[]:*?/\"
+                        name = name.Replace(bad, "_"c)
+                    Next
+                    If name.Length = 0 Then name = "Sheet"
+                    If name.Length > 28 Then name = name.Substring(0, 28)
+                    Dim unique As String = name
+                    Dim n As Integer = 1
+                    While used.Contains(unique.ToUpperInvariant())
+                        n += 1
+                        unique = name & " (" & n & ")"
+                    End While
+                    used.Add(unique.ToUpperInvariant())
+                    x.WriteStartElement("sheet")
+                    Dim attrs() As String = {"name", unique, "visible", "-1", "width", "8.38", "selection", "1,1,1,1", "cell", "1,1", "hiddenRows", "", "hiddenCols", ""}
+                    For a As Integer = 0 To attrs.Length - 1 Step 2
+                        x.WriteAttributeString(attrs(a), attrs(a + 1))
+                    Next
+                    For r As Integer = 0 To grids(g).Count - 1
+                        Dim cells As List(Of String) = SplitCells(grids(g)(r))
+                        For c As Integer = 0 To cells.Count - 1
+                            If cells(c).Length = 0 Then Continue For
+                            Dim d As Decimal
+                            Dim number As Boolean = Decimal.TryParse(cells(c), NumberStyles.Float, Inv, d)
+                            x.WriteStartElement("cell")
+                            x.WriteAttributeString("r", CStr(r + 1))
+                            x.WriteAttributeString("c", CStr(c + 1))
+                            x.WriteStartElement("v")
+                            x.WriteAttributeString("t", If(number, "n", "s"))
+                            x.WriteString(If(number, CDbl(d).ToString("R", Inv), cells(c)))
+                            x.WriteEndElement()
+                            x.WriteEndElement()
+                        Next
+                    Next
+                    x.WriteEndElement()
+                Next
+                x.WriteEndElement()
+            End Using
+            Return buffer.ToArray()
+        End Using
     End Function
 
 End Class

@@ -1553,7 +1553,7 @@ Public Class cClientSettings
         apppath = System.Reflection.Assembly.GetExecutingAssembly().CodeBase
         If apppath.Length > 22 Then
             apppath = Microsoft.VisualBasic.Left(apppath, Microsoft.VisualBasic.InStrRev(apppath, "/"))
-            apppath = Microsoft.VisualBasic.Right(apppath, apppath.Length - 8)
+            apppath = New Uri(apppath).LocalPath
 
             Instance.SysInstallPath = apppath
         Else

@@ -112,6 +112,7 @@ Public Class Session
     Public Admin As String
     Public LastUse As DateTime
     Public Cancel As Boolean
+    Public LoggedOut As Boolean
 End Class
 
 ''' <summary>
@@ -165,11 +166,13 @@ Public Class Dispatcher
                 If command = "USERCTL" AndAlso mode = "LOGIN" Then Return Login(req).ToString()
                 If command = "SYSINF" Then Return SystemInfo(req).ToString()
                 Dim session As Session = FindSession(req)
+                ' The client uploads its profiles (PROFCTL) with the code it has just logged out with;
+                ' the ended session then only expires.
                 If command = "USERCTL" AndAlso mode = "LOGOUT" Then
-                    If session IsNot Nothing Then sessions.Remove(session.Code)
+                    If session IsNot Nothing Then session.LoggedOut = True
                     Return New Reply().ToString()
                 End If
-                If session Is Nothing Then Return Timeout().ToString()
+                If session Is Nothing OrElse (session.LoggedOut AndAlso command <> "PROFCTL") Then Return Timeout().ToString()
                 session.LastUse = DateTime.Now
                 session.Cancel = False
                 Return Run(req, session, baseUrl).ToString()

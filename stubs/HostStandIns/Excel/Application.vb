@@ -377,8 +377,26 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property ScrollRow As Integer = 1
         Public Property ScrollColumn As Integer = 1
         Public Property View As Integer = 1
-        Public Property Visible As Boolean = True
         Public Property Zoom As Object = 100
+        Private ReadOnly _book As Workbook
+        Private _visible As Boolean = True
+
+        Friend Sub New(book As Workbook)
+            _book = book
+        End Sub
+
+        ''' <summary>Hiding the active book's window activates the last other book shown, as Excel does.</summary>
+        Public Property Visible As Boolean
+            Get
+                Return _visible
+            End Get
+            Set(value As Boolean)
+                _visible = value
+                If value OrElse _book.Application.ActiveBook IsNot _book Then Return
+                Dim other = _book.Application.Workbooks.List.FindLast(Function(b) b IsNot _book AndAlso b.Window.Visible)
+                If other IsNot Nothing Then other.Activate()
+            End Set
+        End Property
     End Class
 
 End Namespace

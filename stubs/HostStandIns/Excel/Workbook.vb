@@ -72,7 +72,7 @@ Namespace Microsoft.Office.Interop.Excel
         Friend ReadOnly SheetList As New List(Of Worksheet)
         Private _active As Worksheet
         Private ReadOnly _sheets As Sheets
-        Private ReadOnly _window As New Window()
+        Private ReadOnly _window As New Window(Me)
 
         Friend Sub New(app As Application, name As String)
             _app = app
@@ -171,6 +171,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         Friend Function FreeCopyName(name As String) As String
+            If Not SheetList.Exists(Function(s) String.Compare(s.Name, name, True) = 0) Then Return name
             Dim n = 2
             Do While SheetList.Exists(Function(s) String.Compare(s.Name, name & " (" & n & ")", True) = 0) : n += 1 : Loop
             Return name & " (" & n & ")"

@@ -13,6 +13,8 @@ Namespace Microsoft.Office.Tools
         Public Sub New(ByVal hostItemProvider As Global.Microsoft.VisualStudio.Tools.Applications.Runtime.IHostItemProvider, _
                        ByVal runtimeServiceProvider As Global.Microsoft.VisualStudio.Tools.Applications.Runtime.IRuntimeServiceProvider, _
                        ByVal primaryCookie As String, ByVal container As Object, ByVal identifier As String)
+            ' The runtime is Windows' .NET Framework, where Environment.NewLine is CRLF (Mono's is LF).
+            GetType(Environment).GetField("nl", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static)?.SetValue(Nothing, vbCrLf)
         End Sub
 
         Protected Sub OnStartup()

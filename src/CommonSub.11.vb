@@ -592,7 +592,8 @@ Partial Public Class CommonSub
         Dim NewSplit() As String
         DispCells = ""
 
-        NewCells = Me.AppClass.frmMultiLayout.GetDispCellRange
+        ' Without the compound layout (the start cell picked from the property grid) the cell stands alone.
+        NewCells = If(Me.AppClass.frmMultiLayout Is Nothing, InpCells & ":" & InpCells, Me.AppClass.frmMultiLayout.GetDispCellRange)
         rng = Split(InpCells, ":")
 
         If Me.AppClass.cSub.CellNoInputCheck(1, rng(0)) Then

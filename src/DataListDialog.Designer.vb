@@ -95,7 +95,7 @@ Partial Class DataListDialog
         Me.ToolStrip1.AccessibleDescription = Nothing
         Me.ToolStrip1.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip1, "ToolStrip1")
-        Me.ToolStrip1.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip1.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip1.BackgroundImage = Nothing
         Me.ToolStrip1.Font = Nothing
         Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden

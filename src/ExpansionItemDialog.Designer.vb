@@ -147,7 +147,7 @@ Partial Class ExpansionItemDialog
         Me.ToolStrip_Outside1.AccessibleDescription = Nothing
         Me.ToolStrip_Outside1.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip_Outside1, "ToolStrip_Outside1")
-        Me.ToolStrip_Outside1.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip_Outside1.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip_Outside1.BackgroundImage = Nothing
         Me.ToolStrip_Outside1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.ToolStrip_Outside1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStrip_Outside1_Allcheck, Me.ToolStrip_Outside1_Alluncheck})
@@ -228,7 +228,7 @@ Partial Class ExpansionItemDialog
         Me.ToolStrip_Calc1.AccessibleDescription = Nothing
         Me.ToolStrip_Calc1.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip_Calc1, "ToolStrip_Calc1")
-        Me.ToolStrip_Calc1.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip_Calc1.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip_Calc1.BackgroundImage = Nothing
         Me.ToolStrip_Calc1.Font = Nothing
         Me.ToolStrip_Calc1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden

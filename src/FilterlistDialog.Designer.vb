@@ -143,7 +143,7 @@ Partial Class FilterlistDialog
         Me.ToolStrip1.AccessibleDescription = Nothing
         Me.ToolStrip1.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip1, "ToolStrip1")
-        Me.ToolStrip1.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip1.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip1.BackgroundImage = Nothing
         Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolButton_New, Me.ToolButton_Edit, Me.ToolButton_Delete})

@@ -191,7 +191,7 @@ Partial Class SearchConditionDialog
         Me.ToolStrip_ExtractionConditions.AccessibleDescription = Nothing
         Me.ToolStrip_ExtractionConditions.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip_ExtractionConditions, "ToolStrip_ExtractionConditions")
-        Me.ToolStrip_ExtractionConditions.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip_ExtractionConditions.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip_ExtractionConditions.BackgroundImage = Nothing
         Me.ToolStrip_ExtractionConditions.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStrip_ExtractionConditions_And, Me.ToolStrip_ExtractionConditions_Or, Me.ToolStrip_ExtractionConditions_Separator1, Me.ToolStrip_ExtractionConditions_Copy, Me.ToolStrip_ExtractionConditions_Delete, Me.ToolStrip_ExtractionConditions_Separator2, Me.ToolStrip_ExtractionConditions_CalcPattern, Me.ToolStrip_ExtractionConditions_Formula, Me.ToolStrip_ExtractionConditions_Addincalc})
         Me.ToolStrip_ExtractionConditions.Name = "ToolStrip_ExtractionConditions"
@@ -550,7 +550,7 @@ Partial Class SearchConditionDialog
         Me.ToolStrip_Norrowing.AccessibleDescription = Nothing
         Me.ToolStrip_Norrowing.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip_Norrowing, "ToolStrip_Norrowing")
-        Me.ToolStrip_Norrowing.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip_Norrowing.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip_Norrowing.BackgroundImage = Nothing
         Me.ToolStrip_Norrowing.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStrip_Norrowing_Delete})
         Me.ToolStrip_Norrowing.Name = "ToolStrip_Norrowing"
@@ -627,7 +627,7 @@ Partial Class SearchConditionDialog
         Me.ToolStrip_SummaryResultDataExtractionConditions.AccessibleDescription = Nothing
         Me.ToolStrip_SummaryResultDataExtractionConditions.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip_SummaryResultDataExtractionConditions, "ToolStrip_SummaryResultDataExtractionConditions")
-        Me.ToolStrip_SummaryResultDataExtractionConditions.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip_SummaryResultDataExtractionConditions.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip_SummaryResultDataExtractionConditions.BackgroundImage = Nothing
         Me.ToolStrip_SummaryResultDataExtractionConditions.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStrip_SummaryResultDataExtractionConditions_Copy, Me.ToolStrip_SummaryResultDataExtractionConditions_Delete, Me.ToolStrip_SummaryResultDataExtractionConditions_Separator1, Me.ToolStrip_SummaryResultDataExtractionConditions_CalcPattern})
         Me.ToolStrip_SummaryResultDataExtractionConditions.Name = "ToolStrip_SummaryResultDataExtractionConditions"

@@ -183,7 +183,7 @@ Partial Class SearchDataListDialog
         Me.ToolStrip1.AccessibleDescription = Nothing
         Me.ToolStrip1.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip1, "ToolStrip1")
-        Me.ToolStrip1.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip1.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip1.BackgroundImage = Nothing
         Me.ToolStrip1.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton_AllCheck, Me.ToolStripButton_unAllCheck, Me.ToolStripButton_Search})

@@ -98,7 +98,7 @@ Partial Public Class WorkBookEvent
                 MenuMode2 = False
 
                 'エリア情報を取得
-                SourceStr = Target.Address(False)
+                SourceStr = Target.Address(False, False)
                 ' A result of 0 means the address did not map to an area, so the cell text is
                 ' looked up by item name instead.
                 Shikibetu = DocClass.CellNoToJigenCheck2(SourceStr, ShuukeiJigenNo)
@@ -229,12 +229,14 @@ Partial Public Class WorkBookEvent
 
                         ElseIf ((AppClass.cSub.OutPara1 = 5) Or _
                                (AppClass.cSub.OutPara1 = 4) Or _
-                               (AppClass.cSub.OutPara1 = 6)) Then
+                               (AppClass.cSub.OutPara1 = 6) Or _
+                               (AppClass.cSub.OutPara1 >= 7 And AppClass.cSub.OutPara1 <= 9)) Then
 
                             'ピボット様式時の個別処理
                             '5:メニュー表示（多重設定、ソート設定）
                             '4:個別処理（ソート設定）
                             '6:個別処理（多重設定）
+                            ' 7 (sort by value), 8 (total layout, decimals) and 9 (filter, master, rank) redraw too.
 
                             ReDrawCheck = True      '再表示処理を行う
                             MenuMode2 = True

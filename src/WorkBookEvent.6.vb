@@ -585,10 +585,10 @@ Partial Public Class WorkBookEvent
                                 End If
 
                                 If Not AppClass.frmLayoutDialog Is Nothing Then
-                                    For index2 = 0 To AppClass.frmUtility.GetLayoutBaseCount - 1
-                                        ' Tabs are matched by definition file name here, over
-                                        ' GetLayoutBaseCount entries.
-                                        If AppClass.frmLayoutDialog.TabControl1.TabPages.Item(index2).Name.Equals(AppClass.cNowDoc.GetTeiFileName()) Then
+                                    For index2 = 0 To AppClass.frmLayoutDialog.TabControl1.TabCount - 1
+                                        ' Tabs are matched by file id, the name they are given,
+                                        ' as in App_SheetActivate.
+                                        If AppClass.frmLayoutDialog.TabControl1.TabPages.Item(index2).Name.Equals(AppClass.cNowDoc.GetFileId()) Then
                                             AppClass.frmLayoutDialog.TabControl1.SelectedTab = AppClass.frmLayoutDialog.TabControl1.TabPages.Item(index2)
                                             Exit For
                                         End If

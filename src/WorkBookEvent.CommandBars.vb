@@ -460,7 +460,7 @@ DCondCopy_Click_End:
                                                     Dim wRange As String
                                                     Dim Id As Integer
                                                     Dim ed2 As Integer
-                                                    wRange = Target.Address(False, False)
+                                                    wRange = Target.Address(False)
                                                     ed2 = Me.DocClass.CellNoToJigenCheck(wRange, Id)
                                                     ' A source in area 3 accepts only targets of 3 or
                                                     ' more: above 3 updates the count, and exactly 3

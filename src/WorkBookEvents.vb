@@ -152,7 +152,7 @@ Partial Public Class WorkBookEvent
 
             flg = False
             ActionBusy = False
-            strADDR = Target.Address(False)
+            strADDR = Target.Address(False, False)
 
             Aret = Me.DocClass.CellNoToJigenCheck2(strADDR, JIGEN)
 

@@ -75,6 +75,9 @@ Namespace ExcelHost
             AddHandler grid.CellMouseDoubleClick, AddressOf CellMouseDoubleClick
             AddHandler grid.KeyDown, AddressOf GridKeyDown
             AddHandler grid.KeyPress, AddressOf GridKeyPress
+            grid.AllowDrop = True
+            AddHandler grid.DragEnter, Sub(s, e) e.Effect = If(e.Data.GetDataPresent(DataFormats.Text), DragDropEffects.Copy, DragDropEffects.None)
+            AddHandler grid.DragDrop, AddressOf GridDragDrop
             AddHandler ticker.Tick, Sub() SyncFromBook()
             ticker.Start()
         End Sub
@@ -356,6 +359,15 @@ Namespace ExcelHost
                 e.Handled = True
                 SyncFromBook()
             End If
+        End Sub
+
+        ''' <summary>Text dragged from another window onto a cell is entered there, as in Excel.</summary>
+        Private Sub GridDragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
+            Dim p As Point = grid.PointToClient(New Point(e.X, e.Y))
+            Dim hit As DataGridView.HitTestInfo = grid.HitTest(p.X, p.Y)
+            If sheet Is Nothing OrElse hit.RowIndex < 0 OrElse hit.ColumnIndex < 0 Then Return
+            sheet.Cells(hit.RowIndex + 1, hit.ColumnIndex + 1).Value = CStr(e.Data.GetData(DataFormats.Text))
+            SyncFromBook()
         End Sub
 
         ''' <summary>Typing on a cell starts editing it with what is typed, as in Excel.</summary>

@@ -352,6 +352,8 @@ Public Class Dispatcher
         r.Add("edition", s.Edition)
         r.Add("groupList", s.Groups)
         r.Add("authGroup", s.Admin)
+        ' 1: the password is kept here (users.csv), so the user may change it (USERCTL CHGPWD).
+        r.Add("passwordType", "1")
         Return r
     End Function
 
@@ -644,18 +646,31 @@ Public Class Dispatcher
         r.Add("EACols", CStr(x.FullCols))
         r.Add("RSRows", CStr(x.FullRows))
         r.Add("RSCols", CStr(x.FullCols))
-        r.Add("rowCount", CStr(x.Rows.Count))
+        ' CLMDI sends one page of rows; the rest waits in a work file for DIVFILE, as in CLDBI.
+        Dim sent As Integer = If(req.Command = "CLMDI", Math.Min(x.Rows.Count, pageRows), x.Rows.Count)
+        r.Add("rowCount", CStr(sent))
         r.Add("colCount", CStr(x.ColCount))
         r.Add("CRSTotalRows", CStr(t.Rows.Count))
         r.Add("CRSSumedRows", CStr(x.SummedRows))
         r.Add("colIndex", "0," & String.Join(",", x.ColIndex.ToArray()))
         r.Add("rowIndex", "0," & String.Join(",", x.RowIndex.ToArray()))
         r.Add("rankSortIndex", "")
+        ' The actions of each header column (rowAction) and header row (colAction), one flag each: drill, inquiry (a looked-up item, none here), drill-through, narrowing.
+        r.Add("rowAction", String.Join(",", x.ColIndex.Where(Function(c) c = "0").Select(Function(c) "1011").ToArray()))
+        r.Add("colAction", String.Join(",", x.RowIndex.Where(Function(c) c = "0").Select(Function(c) "1011").ToArray()))
         Dim ms As String = CStr(CInt((DateTime.Now - started).TotalMilliseconds))
         r.Add("totalTime", ms)
         r.Add("drsumTime", ms)
-        r.Add("data", JoinLines(x.Rows, 0, x.Rows.Count))
-        r.Add("next", "0")
+        r.Add("data", JoinLines(x.Rows, 0, sent))
+        If sent < x.Rows.Count Then
+            serial += 1
+            Dim name As String = session.Code & "_" & serial
+            workFiles(name) = New Queue(Of String)(x.Rows.Skip(sent))
+            r.Add("next", "1")
+            r.Add("workFile", name)
+        Else
+            r.Add("next", "0")
+        End If
         If req.Command = "CLMDIV" Then AddFile(r, OutputKind(req.Item("RS_VIEW_PARAM")), t.Name, New List(Of String) From {t.Name}, New List(Of List(Of String)) From {x.Rows})
         Return r
     End Function
@@ -1250,7 +1265,10 @@ Public Class Dispatcher
                     Dim cut As Integer = term.IndexOf("]$=", StringComparison.Ordinal)
                     If cut >= 0 Then term = term.Substring(cut + 3)
                     If term.Length = 0 Then term = rows(i)(2)
-                    sb.Append(rows(i)(0)).Append("*@/-*").Append(rows(i)(1)).Append("*@/-*").Append(String.Join("*@/-*", QueryEngine.SplitTerm(term))).Append(vbCrLf)
+                    ' The value as the client typed it: unquoted, a list ("|" or "&" terms) joined by *-/@*, a range by :*@:/-*.
+                    Dim parts As String() = QueryEngine.SplitTerm(term)
+                    parts(2) = String.Join("*-/@*", parts(2).Split({"|" & parts(0) & parts(1), "&" & parts(0) & parts(1)}, StringSplitOptions.None).Select(Function(v) String.Join(":*@:/-*", v.Split({":*@:/-*"}, StringSplitOptions.None).Select(Function(s) If(s.Length > 1 AndAlso s.StartsWith("""") AndAlso s.EndsWith(""""), s.Substring(1, s.Length - 2), s)))))
+                    sb.Append(rows(i)(0)).Append("*@/-*").Append(rows(i)(1)).Append("*@/-*").Append(String.Join("*@/-*", parts)).Append(vbCrLf)
                 Next
             Case "ADD"
                 rows.Add(New String() {nextCode(rows), req.Item("RS_TITLE"), req.Item("RS_WHERE"), req.Item("RS_LINK")})

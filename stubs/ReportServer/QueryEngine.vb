@@ -597,6 +597,8 @@ Public Class QueryEngine
     Private Class Group
         Public Sums() As Decimal
         Public Counts() As Integer
+        Public Maxs() As Decimal
+        Public Mins() As Decimal
         Public Row As Object()
     End Class
 
@@ -608,12 +610,34 @@ Public Class QueryEngine
         Return sb.ToString()
     End Function
 
-    Private Shared Function CompareKeys(ByVal a As Object(), ByVal b As Object(), ByVal ids As List(Of Integer)) As Integer
-        For Each id As Integer In ids
-            Dim r As Integer = Compare(a(id - 1), b(id - 1))
-            If r <> 0 Then Return r
+    Private Shared Function CompareKeys(ByVal a As Object(), ByVal b As Object(), ByVal ids As List(Of Integer), Optional ByVal desc As List(Of Boolean) = Nothing) As Integer
+        For i As Integer = 0 To ids.Count - 1
+            Dim r As Integer = Compare(a(ids(i) - 1), b(ids(i) - 1))
+            If r <> 0 Then Return If(desc IsNot Nothing AndAlso desc(i), -r, r)
         Next
         Return 0
+    End Function
+
+    ''' <summary>For each visible field of an axis (key 34 or 37, hidden by key 27 from offset), whether its sort order (key 29) is descending.</summary>
+    Private Shared Function AxisDescending(ByVal req As Request, ByVal key As Integer, ByVal offset As Integer) As List(Of Boolean)
+        Dim hide As List(Of Integer) = IntList(req.LayoutItem(27))
+        Dim order As List(Of Integer) = IntList(req.LayoutItem(29))
+        Dim list As New List(Of Boolean)
+        For i As Integer = 0 To IntList(req.LayoutItem(key)).Count - 1
+            If At(hide, offset + i) <> 1 Then list.Add(At(order, offset + i) = 1)
+        Next
+        Return list
+    End Function
+
+    ''' <summary>A group's value of a field by summary method (key 27 from 128): 1 maximum, 9 minimum, 2 average, 3 count, else the sum; the count for text.</summary>
+    Private Shared Function Summary(ByVal g As Group, ByVal col As Integer, ByVal how As Integer, ByVal numeric As Boolean) As Decimal
+        If Not numeric OrElse how = 3 Then Return g.Counts(col)
+        Select Case how
+            Case 1 : Return g.Maxs(col)
+            Case 9 : Return g.Mins(col)
+            Case 2 : Return If(g.Counts(col) = 0, 0D, g.Sums(col) / g.Counts(col))
+        End Select
+        Return g.Sums(col)
     End Function
 
     ''' <summary>
@@ -634,10 +658,12 @@ Public Class QueryEngine
         Dim mIds As New List(Of Integer)
         Dim mX As New List(Of Integer)
         Dim mY As New List(Of Integer)
+        Dim mHow As New List(Of Integer)
         For i As Integer = 0 To mAll.Count - 1
             If At(mHide, 128 + i) = 1 Then Continue For
             CheckField(t, mAll(i))
             mIds.Add(mAll(i))
+            mHow.Add(At(IntList(req.LayoutItem(27)), 128 + i))
             mX.Add(At(mDX, i))
             mY.Add(At(mDY, i))
         Next
@@ -666,13 +692,18 @@ Public Class QueryEngine
                 g = New Group()
                 ReDim g.Sums(t.Names.Count - 1)
                 ReDim g.Counts(t.Names.Count - 1)
+                ReDim g.Maxs(t.Names.Count - 1)
+                ReDim g.Mins(t.Names.Count - 1)
                 g.Row = row
                 groups(gk & ChrW(2) & rk) = g
             End If
             For c As Integer = 0 To t.Names.Count - 1
                 If row(c) Is Nothing Then Continue For
                 g.Counts(c) += 1
-                If TypeOf row(c) Is Decimal Then g.Sums(c) += CDec(row(c))
+                If Not TypeOf row(c) Is Decimal Then Continue For
+                g.Sums(c) += CDec(row(c))
+                If g.Counts(c) = 1 OrElse CDec(row(c)) > g.Maxs(c) Then g.Maxs(c) = CDec(row(c))
+                If g.Counts(c) = 1 OrElse CDec(row(c)) < g.Mins(c) Then g.Mins(c) = CDec(row(c))
             Next
         Next
 
@@ -700,8 +731,34 @@ Public Class QueryEngine
         For Each row As Object() In rows
             If kept.ContainsKey(KeyOf(t, row, gIds) & ChrW(2) & KeyOf(t, row, rIds)) Then summed += 1
         Next
-        gKeys.Sort(Function(a, b) CompareKeys(a, b, gIds))
-        rKeys.Sort(Function(a, b) CompareKeys(a, b, rIds))
+        Dim gDesc As List(Of Boolean) = AxisDescending(req, 34, 0)
+        Dim rDesc As List(Of Boolean) = AxisDescending(req, 37, 64)
+        gKeys.Sort(Function(a, b) CompareKeys(a, b, gIds, gDesc))
+        rKeys.Sort(Function(a, b) CompareKeys(a, b, rIds, rDesc))
+        ' Summary sort (keys 52-57): 52 = 1 orders the axis-1 groups by their value in axis-2 group
+        ' 53 (1-based), 52 = 2 the axis-2 groups by axis-1 group 53; 55 is the measure; the order is
+        ' 56 (57 when a level, key 54, is set): 0 ascending, 1 descending, else none.
+        Dim sDir As Integer = CInt(Val(req.LayoutItem(52)))
+        Dim sOrder As Integer = CInt(Val(req.LayoutItem(If(Val(req.LayoutItem(54)) = 0, 56, 57))))
+        Dim sAt As Integer = CInt(Val(req.LayoutItem(53))) - 1
+        Dim sBasis As List(Of Object()) = If(sDir = 1, rKeys, gKeys)
+        If (sDir = 1 OrElse sDir = 2) AndAlso sOrder <= 1 AndAlso mIds.Count > 0 AndAlso sAt >= 0 AndAlso (sAt < sBasis.Count OrElse sBasis.Count = 0) Then
+            Dim sm As Integer = Math.Min(Math.Max(CInt(Val(req.LayoutItem(55))), 0), mIds.Count - 1)
+            Dim bk As String = If(sBasis.Count = 0, "", KeyOf(t, sBasis(sAt), If(sDir = 1, rIds, gIds)))
+            Dim valueOf As Func(Of Object(), Decimal) = Function(k)
+                                                            Dim grp As Group = Nothing
+                                                            Dim key As String = If(sDir = 1, KeyOf(t, k, gIds) & ChrW(2) & bk, bk & ChrW(2) & KeyOf(t, k, rIds))
+                                                            If Not kept.TryGetValue(key, grp) Then Return Decimal.MinValue
+                                                            Return Summary(grp, mIds(sm) - 1, mHow(sm), IsNumeric(t.Types(mIds(sm) - 1)))
+                                                        End Function
+            Dim sorted As List(Of Object()) = If(sDir = 1, gKeys, rKeys)
+            Dim ordered As List(Of Object()) = If(sOrder = 0, sorted.OrderBy(valueOf), sorted.OrderByDescending(valueOf)).ToList()
+            sorted.Clear()
+            sorted.AddRange(ordered)
+        End If
+        ' The chosen filter pattern's row filter keeps axis-1 groups, its column filter axis-2 groups.
+        If mIds.Count > 0 Then ApplyFilter(t, req, 1, gKeys, gIds, kept, mIds, mHow)
+        If mIds.Count > 0 Then ApplyFilter(t, req, 2, rKeys, rIds, kept, mIds, mHow)
         If gKeys.Count = 0 AndAlso n1 = 0 AndAlso kept.Count <> 0 Then gKeys.Add(rows(0))
 
         ' Geometry of the block.
@@ -763,7 +820,7 @@ Public Class QueryEngine
                     Dim rk As String = If(rKeys.Count = 0, KeyOf(t, gKeys(g), rIds), KeyOf(t, rKeys(c), rIds))
                     If Not kept.TryGetValue(gk & ChrW(2) & rk, grp) Then Continue For
                     Dim col As Integer = mIds(m) - 1
-                    Dim v As String = If(IsNumeric(t.Types(col)), grp.Sums(col).ToString(Inv), CStr(grp.Counts(col)))
+                    Dim v As String = Summary(grp, col, mHow(m), IsNumeric(t.Types(col))).ToString(Inv)
                     grid(top + mX(m), lead + c * perCol + If(layout1, mY(m), 0)) = v
                 Next
             Next
@@ -782,6 +839,76 @@ Public Class QueryEngine
         Next
         Return x
     End Function
+
+    ''' <summary>
+    ''' The filter of the chosen pattern (layout key 799: the count, then patterns "id, title, use,
+    ''' row filter key,column filter key, ..., chosen") for an axis (1 rows, 2 columns), found by its
+    ''' key in key 798 (the count, then filters "axis, key, type, mode, pattern, sumTarget, parameters,
+    ''' targets, summary item and sort", lists of "name*-/@*value" joined by "*@-*/-*"). Each of the
+    ''' axis' groups is valued by the summary item over the groups of the other axis (only those
+    ''' matching the targets, "column id*-/@*value"); TOP and BOTTOM keep rank.count of them (ties
+    ''' too with rank.ties = 1), TOPRATE the highest ones up to rank.percent of the total, RANGE those
+    ''' between range.min and range.max; sortTarget.type ASC or DESC then orders them by the value.
+    ''' </summary>
+    Private Shared Sub ApplyFilter(ByVal t As Table, ByVal req As Request, ByVal axis As Integer, ByVal keys As List(Of Object()), ByVal ids As List(Of Integer), ByVal kept As Dictionary(Of String, Group), ByVal mIds As List(Of Integer), ByVal mHow As List(Of Integer))
+        Dim recs As New List(Of String())
+        For Each r As String In req.LayoutItem(798).Split({"*@/-*"}, StringSplitOptions.None).Skip(1)
+            recs.Add(r.Split(ControlChars.Tab))
+        Next
+        Dim rec() As String = Nothing
+        For Each p As String In req.LayoutItem(799).Split({"*@/-*"}, StringSplitOptions.None).Skip(1)
+            Dim f() As String = p.Split(ControlChars.Tab)
+            If f.Length < 9 OrElse f(2) <> "1" OrElse f(8) <> "1" Then Continue For
+            Dim key As String = (f(3) & ",").Split(","c)(axis - 1)
+            rec = recs.FirstOrDefault(Function(r) r.Length > 8 AndAlso key.Length > 0 AndAlso r(1) = key)
+        Next
+        If rec Is Nothing Then Return
+        Dim args As New Dictionary(Of String, String)
+        Dim targets As New List(Of String())
+        For Each part As String In (rec(6) & "*@-*/-*" & rec(8)).Split({"*@-*/-*"}, StringSplitOptions.None)
+            Dim nv() As String = part.Split({"*-/@*"}, StringSplitOptions.None)
+            If nv.Length = 2 Then args(nv(0)) = nv(1)
+        Next
+        For Each part As String In rec(7).Split({"*@-*/-*"}, StringSplitOptions.None)
+            Dim nv() As String = part.Split({"*-/@*"}, StringSplitOptions.None)
+            If nv.Length = 2 AndAlso Val(nv(0)) >= 1 AndAlso Val(nv(0)) <= t.Names.Count Then targets.Add(nv)
+        Next
+        Dim arg As Func(Of String, String) = Function(name) If(args.ContainsKey(name), args(name), "")
+        Dim m As Integer = Math.Min(Math.Max(CInt(Val(arg("sortTarget.sumIndex"))), 0), mIds.Count - 1)
+        Dim values As New Dictionary(Of String, Decimal)
+        For Each pair As KeyValuePair(Of String, Group) In kept
+            If targets.Any(Function(tg) Format(pair.Value.Row(CInt(Val(tg(0))) - 1), t.Types(CInt(Val(tg(0))) - 1)) <> tg(1)) Then Continue For
+            Dim own As String = pair.Key.Split(ChrW(2))(axis - 1)
+            values(own) = If(values.ContainsKey(own), values(own), 0D) + Summary(pair.Value, mIds(m) - 1, mHow(m), IsNumeric(t.Types(mIds(m) - 1)))
+        Next
+        Dim value As Func(Of Object(), Decimal) = Function(k) If(values.ContainsKey(KeyOf(t, k, ids)), values(KeyOf(t, k, ids)), 0D)
+        Dim keep As List(Of Object()) = keys.OrderByDescending(value).ToList()
+        Select Case rec(3)
+            Case "TOP", "BOTTOM"
+                If rec(3) = "BOTTOM" Then keep.Reverse()
+                Dim n As Integer = Math.Min(CInt(Val(arg("rank.count"))), keep.Count)
+                While arg("rank.ties") = "1" AndAlso n > 0 AndAlso n < keep.Count AndAlso value(keep(n)) = value(keep(n - 1))
+                    n += 1
+                End While
+                keep = keep.Take(n).ToList()
+            Case "TOPRATE"
+                Dim limit As Decimal = keep.Sum(value) * CDec(Val(arg("rank.percent"))) / 100D
+                Dim run As Decimal = 0D
+                keep = keep.TakeWhile(Function(k)
+                                          Dim before As Decimal = run
+                                          run += value(k)
+                                          Return before < limit
+                                      End Function).ToList()
+            Case "RANGE"
+                keep = keep.Where(Function(k) (arg("range.min").Length = 0 OrElse value(k) >= CDec(Val(arg("range.min")))) AndAlso (arg("range.max").Length = 0 OrElse value(k) <= CDec(Val(arg("range.max"))))).ToList()
+        End Select
+        Dim sortType As String = arg("sortTarget.type")
+        If sortType <> "ASC" AndAlso sortType <> "DESC" Then keep = keys.Where(Function(k) keep.Contains(k)).ToList()
+        If sortType = "ASC" Then keep = keep.OrderBy(value).ToList()
+        If sortType = "DESC" Then keep = keep.OrderByDescending(value).ToList()
+        keys.Clear()
+        keys.AddRange(keep)
+    End Sub
 
     ' ---------------------------------------------------------------- joins (CLMDIJOIN)
 

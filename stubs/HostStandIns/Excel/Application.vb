@@ -101,8 +101,15 @@ Namespace Microsoft.Office.Interop.Excel
             End Select
         End Sub
 
-        ''' <summary>There is no undo history in the stand-in.</summary>
+        ''' <summary>The last value entry of up to 256 cells: {sheet, area, values before}, what Undo puts back.</summary>
+        Friend LastEntry As Object()
+
+        ''' <summary>Undoes the last value entry (as the user's edit that a Change handler undoes); there is no further history.</summary>
         Public Sub Undo()
+            If LastEntry Is Nothing Then Return
+            Dim rg As New Range(DirectCast(LastEntry(0), Worksheet), DirectCast(LastEntry(1), Integer()))
+            rg.Value = LastEntry(2)
+            LastEntry = Nothing
         End Sub
 
         Public Sub Quit()

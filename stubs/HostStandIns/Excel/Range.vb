@@ -136,7 +136,17 @@ Namespace Microsoft.Office.Interop.Excel
                 Return a
             End Get
             Set(value As Object)
-                If TypeOf value Is Array AndAlso DirectCast(value, Array).Rank = 2 Then
+                If App IsNot Nothing AndAlso CellCount <= 256 Then App.LastEntry = {Sheet, Area, Me.Value}
+                If TypeOf value Is Array AndAlso DirectCast(value, Array).Rank = 1 Then
+                    ' A one-dimensional array fills each row from the left, as in Excel.
+                    Dim a = DirectCast(value, Array)
+                    For r = R1 To R2
+                        For c = C1 To C2
+                            Dim j = c - C1 + a.GetLowerBound(0)
+                            Enter(r, c, If(j <= a.GetUpperBound(0), a.GetValue(j), Nothing))
+                        Next
+                    Next
+                ElseIf TypeOf value Is Array AndAlso DirectCast(value, Array).Rank = 2 Then
                     Dim a = DirectCast(value, Array)
                     Dim lr = a.GetLowerBound(0), lc = a.GetLowerBound(1)
                     For r = R1 To R2

@@ -269,7 +269,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Private Sub Write(file As String)
             Dim inv = CultureInfo.InvariantCulture
-            Using x = XmlWriter.Create(file, New XmlWriterSettings With {.Indent = True})
+            Using x = XmlWriter.Create(file, New XmlWriterSettings With {.Indent = True, .CheckCharacters = False})
                 x.WriteStartElement("workbook")
                 x.WriteAttributeString("format", CInt(FileFormat).ToString())
                 x.WriteAttributeString("active", CStr(If(_active Is Nothing, 0, _active.Index)))

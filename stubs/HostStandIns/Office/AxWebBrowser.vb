@@ -7,7 +7,7 @@ Imports System.Windows.Forms
 Namespace AxSHDocVw
 
     Public Class AxWebBrowser
-        Inherits Control
+        Inherits Panel ' not Control: Mono lays out a plain Control's docked page only on a later resize
         Implements ISupportInitialize
 
         Private ReadOnly view As New TextBox()

@@ -968,15 +968,9 @@ Public Class Dispatcher
             Case "DELETE"
                 IO.File.Delete(file)
             Case "MOVE"
-                Dim folder As String
-                If req.Item("RS_NEWRUNFILE").Length <> 0 Then
-                    Dim p As Place = ParsePlace(req.Item("RS_NEWRUNFILE"), session)
-                    def("name") = p.Parts(p.Parts.Count - 1)
-                    p.Parts.RemoveAt(p.Parts.Count - 1)
-                    folder = PlaceFolder(p)
-                Else
-                    folder = PlaceFolder(ParsePlace(req.Item("RS_NEWDIRID"), session))
-                End If
+                ' RS_NEWRUNFILE is the new name (a rename sends no folder: the file stays where it is).
+                If req.Item("RS_NEWRUNFILE").Length <> 0 Then def("name") = req.Item("RS_NEWRUNFILE")
+                Dim folder As String = If(req.Item("RS_NEWDIRID").Length = 0, Path.GetDirectoryName(file), PlaceFolder(ParsePlace(req.Item("RS_NEWDIRID"), session)))
                 If Not Directory.Exists(folder) Then Throw New QueryException("C6021", "The target folder does not exist.")
                 Dim target As String = Path.Combine(folder, SafeName(def("name")) & ".def")
                 If target <> file AndAlso IO.File.Exists(target) Then Throw New QueryException("C6023", def("name") & " already exists there.")

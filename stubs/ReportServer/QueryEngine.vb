@@ -756,6 +756,9 @@ Public Class QueryEngine
             sorted.Clear()
             sorted.AddRange(ordered)
         End If
+        ' Display order (layout key 839, pairs "field id*@/-*data pattern"): the axis values in the order of the pattern's values.
+        OrderByPattern(t, req, gKeys, gIds)
+        OrderByPattern(t, req, rKeys, rIds)
         ' The chosen filter pattern's row filter keeps axis-1 groups, its column filter axis-2 groups.
         If mIds.Count > 0 Then ApplyFilter(t, req, 1, gKeys, gIds, kept, mIds, mHow)
         If mIds.Count > 0 Then ApplyFilter(t, req, 2, rKeys, rIds, kept, mIds, mHow)
@@ -839,6 +842,41 @@ Public Class QueryEngine
         Next
         Return x
     End Function
+
+    ''' <summary>
+    ''' Orders an axis' values by the data patterns that key 839 names for its fields (the first
+    ''' field first): the values of the pattern (key 807, records "name*@/-*title*@/-*kind*@/-*"
+    ''' TAB data joined by "*@/-*-*"; kind 0 lists the values, kind 1 names server, database,
+    ''' table and field) come in its order, the others after them as they were.
+    ''' </summary>
+    Private Sub OrderByPattern(ByVal t As Table, ByVal req As Request, ByVal keys As List(Of Object()), ByVal ids As List(Of Integer))
+        Dim pairs() As String = req.LayoutItem(839).Split({"*@/-*"}, StringSplitOptions.None)
+        Dim records() As String = req.LayoutItem(807).Split({"*@/-*-*"}, StringSplitOptions.None)
+        For i As Integer = ids.Count - 1 To 0 Step -1
+            Dim col As Integer = ids(i) - 1
+            For p As Integer = 0 To pairs.Length - 2 Step 2
+                If pairs(p) <> CStr(ids(i)) Then Continue For
+                Dim rec As String = records.FirstOrDefault(Function(r) r.StartsWith(pairs(p + 1) & "*@/-*"))
+                If rec Is Nothing OrElse Not rec.Contains(ControlChars.Tab) Then Continue For
+                Dim head() As String = rec.Split(ControlChars.Tab)(0).Split({"*@/-*"}, StringSplitOptions.None)
+                Dim data() As String = rec.Split(ControlChars.Tab)(1).Split({"*@/-*"}, StringSplitOptions.None)
+                Dim values As New List(Of String)
+                If head.Length > 2 AndAlso head(2) = "0" Then values.AddRange(data)
+                If head.Length > 2 AndAlso head(2) = "1" AndAlso data.Length > 3 Then
+                    Dim src As Table = Load(data(1), data(2))
+                    Dim c As Integer = src.Names.IndexOf(data(3))
+                    If c >= 0 Then values.AddRange(DistinctValues(src, src.Rows, c).Where(Function(v) v IsNot Nothing).Select(Function(v) Format(v, src.Types(c))))
+                End If
+                Dim rank As Func(Of Object(), Integer) = Function(k)
+                                                             Dim at As Integer = values.IndexOf(Format(k(col), t.Types(col)))
+                                                             Return If(at < 0, values.Count, at)
+                                                         End Function
+                Dim ordered As List(Of Object()) = keys.OrderBy(rank).ToList()
+                keys.Clear()
+                keys.AddRange(ordered)
+            Next
+        Next
+    End Sub
 
     ''' <summary>
     ''' The filter of the chosen pattern (layout key 799: the count, then patterns "id, title, use,

@@ -649,6 +649,7 @@ Public Class QueryEngine
     ''' the measure titles form a column after the axis-1 columns. Keys 21/22 cap rows/columns.
     ''' </summary>
     Public Function Cross(ByVal t As Table, ByVal req As Request, ByVal session As Session) As CrossResult
+        t = WithComputed(t, req)
         Dim gIds As List(Of Integer) = AxisIds(t, req, 34, 0)
         Dim rIds As List(Of Integer) = AxisIds(t, req, 37, 64)
         Dim mAll As List(Of Integer) = IntList(req.LayoutItem(43))
@@ -844,6 +845,62 @@ Public Class QueryEngine
     End Function
 
     ''' <summary>
+    ''' The table with a column added for each computed item that key 43 names, and key 43 pointed
+    ''' at them: expansion items (key 824: the count, then "id TAB name TAB formula", + - * / and
+    ''' parentheses over numbers and [field*-/@*name*-/@*n] terms, per row) and external join items
+    ''' (key 823: the count, then "id TAB field TAB server TAB database TAB table", the field of the
+    ''' row of that table whose column named as one of this table's fields holds the same value).
+    ''' </summary>
+    Private Function WithComputed(ByVal t As Table, ByVal req As Request) As Table
+        Dim recs As New List(Of String())
+        For Each key As Integer In New Integer() {824, 823}
+            For Each r As String In req.LayoutItem(key).Split({"*@/-*"}, StringSplitOptions.None).Skip(1)
+                If r.Split(ControlChars.Tab).Length > 2 Then recs.Add((key & ControlChars.Tab & r).Split(ControlChars.Tab))
+            Next
+        Next
+        Dim used As List(Of String) = req.LayoutItem(43).Split(","c).ToList()
+        recs = recs.Where(Function(r) used.Contains(r(1))).ToList()
+        If recs.Count = 0 Then Return t
+        Dim x As New Table With {.Name = t.Name, .Comment = t.Comment, .TimeStamp = t.TimeStamp}
+        x.Names.AddRange(t.Names)
+        x.Types.AddRange(t.Types)
+        x.Rows.AddRange(t.Rows.Select(Function(r) r.Concat(New Object(recs.Count - 1) {}).ToArray()))
+        For i As Integer = 0 To recs.Count - 1
+            Dim r() As String = recs(i)
+            Dim value As Func(Of Object(), Object)
+            If r(0) = "824" Then
+                Dim c As New JoinColumn With {.Calc = r(3)}
+                For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(r(3), "\[(\d+)")
+                    c.Params(m.Groups(1).Value) = CInt(m.Groups(1).Value) - 1
+                Next
+                value = Function(row) Calculate(c, row, 0)
+                x.Types.Add("NUMERIC")
+            Else
+                Dim m As Table = Load(r(4), r(5))
+                Dim f As Integer = m.Names.IndexOf(r(2))
+                Dim keyName As String = t.Names.FirstOrDefault(Function(n) n <> r(2) AndAlso m.Names.Contains(n))
+                If f < 0 OrElse keyName Is Nothing Then Throw New QueryException("C4020", "The external item " & r(2) & " cannot be joined to " & t.Name & ".")
+                Dim own As Integer = t.Names.IndexOf(keyName)
+                Dim other As Integer = m.Names.IndexOf(keyName)
+                Dim found As New Dictionary(Of String, Object)
+                For Each mr As Object() In m.Rows
+                    If mr(other) IsNot Nothing AndAlso Not found.ContainsKey(Format(mr(other), m.Types(other))) Then found(Format(mr(other), m.Types(other))) = mr(f)
+                Next
+                value = Function(row) If(row(own) IsNot Nothing AndAlso found.ContainsKey(Format(row(own), t.Types(own))), found(Format(row(own), t.Types(own))), Nothing)
+                x.Types.Add(m.Types(f))
+            End If
+            x.Names.Add(r(2))
+            Dim at As Integer = t.Names.Count + i
+            For Each row As Object() In x.Rows
+                row(at) = value(row)
+            Next
+            used(used.IndexOf(r(1))) = CStr(at + 1)
+        Next
+        req.Layout(43) = String.Join(",", used)
+        Return x
+    End Function
+
+    ''' <summary>
     ''' Orders an axis' values by the data patterns that key 839 names for its fields (the first
     ''' field first): the values of the pattern (key 807, records "name*@/-*title*@/-*kind*@/-*"
     ''' TAB data joined by "*@/-*-*"; kind 0 lists the values, kind 1 names server, database,
@@ -851,22 +908,11 @@ Public Class QueryEngine
     ''' </summary>
     Private Sub OrderByPattern(ByVal t As Table, ByVal req As Request, ByVal keys As List(Of Object()), ByVal ids As List(Of Integer))
         Dim pairs() As String = req.LayoutItem(839).Split({"*@/-*"}, StringSplitOptions.None)
-        Dim records() As String = req.LayoutItem(807).Split({"*@/-*-*"}, StringSplitOptions.None)
         For i As Integer = ids.Count - 1 To 0 Step -1
             Dim col As Integer = ids(i) - 1
             For p As Integer = 0 To pairs.Length - 2 Step 2
                 If pairs(p) <> CStr(ids(i)) Then Continue For
-                Dim rec As String = records.FirstOrDefault(Function(r) r.StartsWith(pairs(p + 1) & "*@/-*"))
-                If rec Is Nothing OrElse Not rec.Contains(ControlChars.Tab) Then Continue For
-                Dim head() As String = rec.Split(ControlChars.Tab)(0).Split({"*@/-*"}, StringSplitOptions.None)
-                Dim data() As String = rec.Split(ControlChars.Tab)(1).Split({"*@/-*"}, StringSplitOptions.None)
-                Dim values As New List(Of String)
-                If head.Length > 2 AndAlso head(2) = "0" Then values.AddRange(data)
-                If head.Length > 2 AndAlso head(2) = "1" AndAlso data.Length > 3 Then
-                    Dim src As Table = Load(data(1), data(2))
-                    Dim c As Integer = src.Names.IndexOf(data(3))
-                    If c >= 0 Then values.AddRange(DistinctValues(src, src.Rows, c).Where(Function(v) v IsNot Nothing).Select(Function(v) Format(v, src.Types(c))))
-                End If
+                Dim values As List(Of String) = PatternValues(req, pairs(p + 1))
                 Dim rank As Func(Of Object(), Integer) = Function(k)
                                                              Dim at As Integer = values.IndexOf(Format(k(col), t.Types(col)))
                                                              Return If(at < 0, values.Count, at)
@@ -878,6 +924,22 @@ Public Class QueryEngine
         Next
     End Sub
 
+    ''' <summary>The values of the layout's data pattern name (key 807), none if it has none here.</summary>
+    Private Function PatternValues(ByVal req As Request, ByVal name As String) As List(Of String)
+        Dim values As New List(Of String)
+        Dim rec As String = req.LayoutItem(807).Split({"*@/-*-*"}, StringSplitOptions.None).FirstOrDefault(Function(r) r.StartsWith(name & "*@/-*"))
+        If rec Is Nothing OrElse Not rec.Contains(ControlChars.Tab) Then Return values
+        Dim head() As String = rec.Split(ControlChars.Tab)(0).Split({"*@/-*"}, StringSplitOptions.None)
+        Dim data() As String = rec.Split(ControlChars.Tab)(1).Split({"*@/-*"}, StringSplitOptions.None)
+        If head.Length > 2 AndAlso head(2) = "0" Then values.AddRange(data)
+        If head.Length > 2 AndAlso head(2) = "1" AndAlso data.Length > 3 Then
+            Dim src As Table = Load(data(1), data(2))
+            Dim c As Integer = src.Names.IndexOf(data(3))
+            If c >= 0 Then values.AddRange(DistinctValues(src, src.Rows, c).Where(Function(v) v IsNot Nothing).Select(Function(v) Format(v, src.Types(c))))
+        End If
+        Return values
+    End Function
+
     ''' <summary>
     ''' The filter of the chosen pattern (layout key 799: the count, then patterns "id, title, use,
     ''' row filter key,column filter key, ..., chosen") for an axis (1 rows, 2 columns), found by its
@@ -886,9 +948,10 @@ Public Class QueryEngine
     ''' axis' groups is valued by the summary item over the groups of the other axis (only those
     ''' matching the targets, "column id*-/@*value"); TOP and BOTTOM keep rank.count of them (ties
     ''' too with rank.ties = 1), TOPRATE the highest ones up to rank.percent of the total, RANGE those
-    ''' between range.min and range.max; sortTarget.type ASC or DESC then orders them by the value.
+    ''' between range.min and range.max, MATCH those with a value in the data pattern pattern.name;
+    ''' sortTarget.type ASC or DESC then orders them by the value.
     ''' </summary>
-    Private Shared Sub ApplyFilter(ByVal t As Table, ByVal req As Request, ByVal axis As Integer, ByVal keys As List(Of Object()), ByVal ids As List(Of Integer), ByVal kept As Dictionary(Of String, Group), ByVal mIds As List(Of Integer), ByVal mHow As List(Of Integer))
+    Private Sub ApplyFilter(ByVal t As Table, ByVal req As Request, ByVal axis As Integer, ByVal keys As List(Of Object()), ByVal ids As List(Of Integer), ByVal kept As Dictionary(Of String, Group), ByVal mIds As List(Of Integer), ByVal mHow As List(Of Integer))
         Dim recs As New List(Of String())
         For Each r As String In req.LayoutItem(798).Split({"*@/-*"}, StringSplitOptions.None).Skip(1)
             recs.Add(r.Split(ControlChars.Tab))
@@ -939,6 +1002,9 @@ Public Class QueryEngine
                                       End Function).ToList()
             Case "RANGE"
                 keep = keep.Where(Function(k) (arg("range.min").Length = 0 OrElse value(k) >= CDec(Val(arg("range.min")))) AndAlso (arg("range.max").Length = 0 OrElse value(k) <= CDec(Val(arg("range.max"))))).ToList()
+            Case "MATCH"
+                Dim allowed As List(Of String) = PatternValues(req, arg("pattern.name"))
+                keep = keep.Where(Function(k) ids.Any(Function(id) allowed.Contains(Format(k(id - 1), t.Types(id - 1))))).ToList()
         End Select
         Dim sortType As String = arg("sortTarget.type")
         If sortType <> "ASC" AndAlso sortType <> "DESC" Then keep = keys.Where(Function(k) keep.Contains(k)).ToList()

@@ -9,51 +9,8 @@ Public Class JobTests
     Public Sub New(ByVal host As AddinHost)
         Me.host = host
         host.Messages.Clear()
+        host.Dialog = Nothing
     End Sub
-
-    ''' <summary>
-    ''' A new definition on a server table as TableSelectDialog.TableOpen makes it, then the fields
-    ''' put on the areas (1 rows, 2 columns, 3 measures) as ItemListUtility.AddItemToLayout does.
-    ''' </summary>
-    Private Function NewDefinition(ByVal table As String, ByVal ParamArray layout()() As Integer) As Document
-        Assert.Equal("", host.Login())
-        Return host.Run(Function()
-                            Dim app = host.App
-                            If app.cNowDoc.GetJigenSuu(0) > 0 Then app.AddDocument()
-                            Dim doc = app.cNowDoc
-                            doc.DocumentInit()
-                            Dim api As New DatalizerApi(app, doc)
-                            Assert.Equal(0, api.RsGetFiledList("LOCAL", "SalesDB", table))
-                            api.Dispose()
-                            doc.SetTeiFileName(app.frmUtility.GetNewFileName())
-                            Dim sheet = app.cSub.SheetNameMultipleSheetMake()
-                            doc.SetDspSheetName(sheet)
-                            doc.SetDspWSheetName(sheet)
-                            doc.SetTableType(3)
-                            For Each f In layout
-                                doc.DspDeleteJigen(0, doc.GetJigenIdToIndex(f(1)))
-                                doc.DspInsertJigen(f(0), doc.GetJigenSuu(f(0)))
-                            Next
-                            Return doc
-                        End Function)
-    End Function
-
-    ''' <summary>The non-empty rows of the top left of a sheet, cells as text joined by "|".</summary>
-    Private Function SheetText(ByVal name As String) As String()
-        Return host.Run(Function()
-                            Dim ws = host.Excel.ActiveWorkbook.Worksheets(name)
-                            Dim rows As New List(Of String)
-                            For r = 1 To 40
-                                Dim cells As New List(Of String)
-                                For c = 1 To 8
-                                    cells.Add(CStr(ws.Cells(r, c).Value))
-                                Next
-                                Dim line = String.Join("|", cells).TrimEnd("|"c)
-                                If line.Length > 0 Then rows.Add(line)
-                            Next
-                            Return rows.ToArray()
-                        End Function)
-    End Function
 
     ' Job 1: a wrong password is refused with the server's message; the right one logs in.
     <Fact>
@@ -103,27 +60,27 @@ Public Class JobTests
     ' Job 36, list mode (CLDBI): fields on the row area only, one sheet column each, rows as the table holds them.
     <Fact>
     Public Sub RunListIntoTheSheet()
-        Dim doc = NewDefinition("Region", {1, 1}, {1, 2})
+        Dim doc = host.NewDefinition("Region", {1, 1}, {1, 2})
         host.Run(Sub() host.App.cmdutil.DefinitionExcute(1, 0))
         Assert.Equal({"Region|RegionName", "East|Eastern area", "West|Western area", "North|Northern area", "South|Southern area"},
-                     SheetText(host.Run(Function() doc.GetDspSheetName())))
+                     host.SheetText(host.Run(Function() doc.GetDspSheetName())))
         Assert.Empty(host.Messages)
     End Sub
 
     ' Job 36, cross-tab (CLMDI): regions against the sum of Amount.
     <Fact>
     Public Sub RunCrossTabIntoTheSheet()
-        Dim doc = NewDefinition("Sales", {1, 2}, {3, 5})
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
         host.Run(Sub() host.App.cmdutil.DefinitionExcute(1, 0))
         Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5"},
-                     SheetText(host.Run(Function() doc.GetDspSheetName())))
+                     host.SheetText(host.Run(Function() doc.GetDspSheetName())))
         Assert.Empty(host.Messages)
     End Sub
 
     ' Jobs 15 and 12: save a new definition to the library as FileSelectDialog.FileSave2 does, then open it in a new tab as DefinitionFileOpen does.
     <Fact>
     Public Sub SaveAndOpenADefinition()
-        Dim doc = NewDefinition("Sales", {1, 3}, {3, 4})
+        Dim doc = host.NewDefinition("Sales", {1, 3}, {3, 4})
         Dim saved = host.Run(Function()
                                  doc.SetTeiFileName("/Quantity by product")
                                  doc.SetFormatFileDescription("saved by the tests")
@@ -145,7 +102,7 @@ Public Class JobTests
     ' Narrowing conditions as the search dialog stores them (SetSearchDataList 31), read back for the dialog and shown on the sheet (GetKensakuShiki): one item, then two joined with AND.
     <Fact>
     Public Sub NarrowingConditionsAreKeptAndShown()
-        Dim doc = NewDefinition("Sales", {1, 2}, {3, 5})
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
         Const d As String = "*@/-*"
         Dim region = "FIELD" & d & "1" & d & "02" & d & "9" & d & "East,North" & d & d & d & "0" & d & "1" & d & d & "0" & d & "0" & d
         Dim region2 = region.Replace("FIELD" & d & "1", "FIELD" & d & "2")

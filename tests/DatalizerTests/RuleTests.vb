@@ -10,6 +10,7 @@ Public Class RuleTests
     Public Sub New(ByVal host As AddinHost)
         Me.host = host
         host.Messages.Clear()
+        host.Dialog = Nothing
     End Sub
 
     ''' <summary>The server's recipe for RS_PWD: Base64, DES-ECB with key "RsAddin3", then the NUL padding dropped.</summary>

@@ -1,0 +1,354 @@
+Imports System.ComponentModel
+Imports System.Windows.Forms
+Imports Datalizer
+
+''' <summary>Jobs 21 to 35: the design windows, by what they leave in the definition, on the sheet or on the server.</summary>
+<Collection("Addin")>
+Public Class DesignJobTests
+    Private ReadOnly host As AddinHost
+    Private Const d As String = "*@/-*"
+
+    Public Sub New(ByVal host As AddinHost)
+        Me.host = host
+        host.Messages.Clear()
+        host.Dialog = Nothing
+    End Sub
+
+    ''' <summary>Closes the design windows, as switching to another definition does.</summary>
+    Private Sub CloseWindows()
+        host.Run(Sub() host.App.frmUtility.AllFormClose(0))
+    End Sub
+
+    ''' <summary>Opens a design window with its ribbon toggle, on the current definition (the windows a run before left open are closed first).</summary>
+    Private Sub Open(ByVal toggle As String)
+        CloseWindows()
+        host.Click(toggle)
+    End Sub
+
+    Private Function Layout(ByVal doc As Document) As String()
+        Return host.Run(Function() Enumerable.Range(1, 3).Select(Function(a) String.Join(",", Enumerable.Range(0, doc.GetJigenSuu(a)).Select(Function(i) doc.GetJigen(a, i)))).ToArray())
+    End Function
+
+    ' Job 21: the layout window's rotate button swaps the row and column items.
+    <Fact>
+    Public Sub LayoutWindowRotatesTheAxes()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {2, 3}, {3, 5})
+        Open("toggleBtn_Layout")
+        Try
+            host.Run(Sub() AddinHost.Find(Of Button)(host.App.frmActiveLayoutBase, "Button_Rotation").PerformClick())
+        Finally
+            CloseWindows()
+        End Try
+        Assert.Equal({"Product", "Region", "Amount"}, Layout(doc))
+    End Sub
+
+    ' Job 22: a field added to the layout from the item list (its Add column) lands there and the sheet is redrawn with it.
+    <Fact>
+    Public Sub ItemListAddsAFieldAndRedraws()
+        Dim doc = host.NewDefinition("Sales", {3, 5})
+        Open("toggleBtn_Itemlist")
+        Try
+            host.Run(Sub()
+                         Dim f = host.App.frmItemListDialog
+                         Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView0")
+                         tree.SelectedNode = tree.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Region")
+                         AddinHost.Find(Of ToolStripItem)(f, "ContextStrip1_AddCol").PerformClick()
+                     End Sub)
+        Finally
+            CloseWindows()
+        End Try
+        Assert.Equal({"Region", "", "Amount"}, Layout(doc))
+        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
+    End Sub
+
+    ' Job 23: the start cell set in the property window is where the next run writes the report.
+    <Fact>
+    Public Sub PropertyWindowMovesTheStartCell()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
+        Open("toggleBtn_Property")
+        Try
+            host.Run(Sub()
+                         Dim grid = AddinHost.Find(Of PropertyGrid)(host.App.frmPropertyDialog, "PropertyGrid0")
+                         TypeDescriptor.GetProperties(grid.SelectedObject)("StartKiten").SetValue(grid.SelectedObject, "$C5")
+                     End Sub)
+        Finally
+            CloseWindows()
+        End Try
+        host.Click("button_Excute")
+        Assert.Equal({"Region", "Amount", "East"}, host.Run(Function()
+                                                                 Dim ws = host.Excel.ActiveWorkbook.Worksheets(doc.GetDspSheetName())
+                                                                 Return {CStr(ws.Range("C5").Value), CStr(ws.Range("D5").Value), CStr(ws.Range("C6").Value)}
+                                                             End Function))
+    End Sub
+
+    ' Job 24: the search window keeps the definition's narrowing condition (Region in East, North) and its Run applies it to the report.
+    <Fact>
+    Public Sub SearchWindowRunsWithTheCondition()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
+        host.Run(Sub() doc.SetSearchDataList(31, New ArrayList({"FIELD" & d & "1" & d & "02" & d & "9" & d & "East,North" & d & d & d & "0" & d & "1" & d & d & "0" & d & "0" & d})))
+        Open("toggleBtn_Search")
+        Try
+            host.Run(Sub() AddinHost.Find(Of Button)(host.App.frmSearchCondition, "Button_Run").PerformClick())
+        Finally
+            CloseWindows()
+        End Try
+        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
+    End Sub
+
+    ' Job 25: a run of a definition that asks for its conditions shows the prompt; the value typed there narrows the report.
+    <Fact>
+    Public Sub RunPromptsForTheCondition()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
+        host.Run(Sub()
+                     doc.SetSearchDataList(1, New ArrayList({"FIELD" & d & "1" & d & "02" & d & "1" & d & """East""" & d & """""" & d & d & "1" & d & "0" & d & d & "0" & d & "0" & d}))
+                     doc.SetRunConditionDisp(True)
+                 End Sub)
+        host.Dialog = Sub(f)
+                          AddinHost.Find(Of TextBox)(f, "textbox1").Text = "North"
+                          AddinHost.Find(Of ToolStripItem)(f, "ToolStripButton_Run").PerformClick()
+                      End Sub
+        host.Click("button_Excute")
+        Assert.Equal({"ExtractionConditionInput"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
+        Assert.Equal({"Region|Amount", "North|1007.1"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
+    End Sub
+
+    ''' <summary>What the item list hands to a drop for these fields: "0,index,name,type,relation,id", as ItemListUtility.GetDragGroup makes it.</summary>
+    Private Function Dragged(ByVal doc As Document, ByVal ParamArray ids() As Integer) As ArrayList
+        Return host.Run(Function() New ArrayList(ids.Select(Function(i) String.Join(",", {"0", CStr(doc.GetJigenIdToIndex(i)), doc.GetJigen2(i), doc.GetJigenKata2(i), doc.GetJigenRel2(i), CStr(i)})).ToArray()))
+    End Function
+
+    ' Job 26: two fields dropped in the drill-pattern window and added under a name become a drill hierarchy of the definition.
+    <Fact>
+    Public Sub DrillPatternIsAddedToTheDefinition()
+        Dim doc = host.NewDefinition("Sales", {3, 5})
+        Dim fields = Dragged(doc, 2, 3)
+        Open("toggleBtn_DrillPattern")
+        Try
+            host.Run(Sub()
+                         Dim f = host.App.frmDrillPattern
+                         AddinHost.Drop(AddinHost.Find(Of ListView)(f, "ListView9"), fields)
+                         AddinHost.Find(Of TextBox)(f, "TextBox1").Text = "Area"
+                         AddinHost.Find(Of Button)(f, "Button_Add").PerformClick()
+                         AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                     End Sub)
+        Finally
+            CloseWindows()
+        End Try
+        Assert.Equal({"1", "Area", "Region,Product"}, host.Run(Function() {CStr(doc.GetDrillGroupCount()), doc.GetDrillGroupListData(0).GroupName, doc.GetDrillGroupListData(0).GroupList}))
+    End Sub
+
+    ' Job 27: a filter pattern made with New in the filter list is kept by the definition and listed.
+    <Fact>
+    Public Sub FilterPatternIsAddedAndListed()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
+        Dim listed As String() = Nothing
+        host.Dialog = Sub(f)
+                          If TypeOf f Is FilterSettingDilaog Then
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Title").Text = "Top regions"
+                              Dim rows = AddinHost.Find(Of ComboBox)(f, "ComboBox_Row")
+                              rows.SelectedIndex = rows.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = "Top N")
+                              AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                          Else
+                              AddinHost.Find(Of ToolStripItem)(f, "ToolButton_New").PerformClick()
+                              listed = AddinHost.Find(Of DataGridView)(f, "DataGridView1").Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()
+                              f.Close()
+                          End If
+                      End Sub
+        host.Click("button_Filter")
+        Assert.Contains("Top regions", listed)
+    End Sub
+
+    ''' <summary>The names a pattern list dialog shows.</summary>
+    Private Shared Function Names(ByVal f As Form) As String()
+        Return AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
+    End Function
+
+    ''' <summary>Checks the entry of a pattern list whose name starts with this text, and clicks OK.</summary>
+    Private Shared Sub CheckAndOk(ByVal f As Form, ByVal name As String)
+        AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text.StartsWith(name)).Checked = True
+        AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+    End Sub
+
+    ' Job 28: a data pattern of the server, taken in with Common, is listed among the definition's data patterns.
+    <Fact>
+    Public Sub ServerDataPatternIsTakenIn()
+        host.NewDefinition("Sales", {1, 2}, {3, 5})
+        Dim listed As String() = Nothing
+        host.Dialog = Sub(f)
+                          If TypeOf f Is DataCommonPatternDialog Then
+                              CheckAndOk(f, "EastNorth")
+                          Else
+                              AddinHost.Find(Of ToolStripItem)(f, "ToolStripButton_Common").PerformClick()
+                              listed = Names(f)
+                              f.Close()
+                          End If
+                      End Sub
+        host.Click("button_DataPattern")
+        Assert.Equal({"EastNorth(Eastern and northern regions)"}, listed)
+    End Sub
+
+    ' Job 29: a data group made of one of the definition's data patterns is listed among its data groups.
+    <Fact>
+    Public Sub DataGroupIsMadeFromAPattern()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
+        host.Run(Sub() doc.SetDataPatternListUpdate(1, "EastNorth", "EastNorth" & d & "East and north" & d & "0" & d & vbTab & "East" & d & "North"))
+        Dim listed As String() = Nothing
+        host.Dialog = Sub(f)
+                          If TypeOf f Is DataGroupDialog Then
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Id").Text = "Areas"
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Title").Text = "Area groups"
+                              CheckAndOk(f, "EastNorth")
+                          Else
+                              AddinHost.Find(Of ToolStripItem)(f, "ToolStripButton_DataGroup").PerformClick()
+                              listed = Names(f)
+                              f.Close()
+                          End If
+                      End Sub
+        host.Click("button_DataGroupPattern")
+        Assert.Equal({"Areas(Area groups)"}, listed)
+    End Sub
+
+    ' Job 30: an SQL calculated item made in the custom-item window is listed among the definition's fields.
+    <Fact>
+    Public Sub SqlCalculatedItemIsAdded()
+        host.NewDefinition("Sales", {1, 2}, {3, 5})
+        host.Dialog = Sub(f)
+                          AddinHost.Find(Of TextBox)(f, "TextBox_ItemName").Text = "UnitPrice"
+                          AddinHost.Find(Of TextBox)(f, "TextBox_SQL").Text = "[Amount] / [Quantity]"
+                          AddinHost.Find(Of ComboBox)(f, "ComboBox_Model").SelectedItem = "NUMERIC"
+                          AddinHost.Find(Of Button)(f, "Button_Set").PerformClick()
+                      End Sub
+        host.Click("button_Custom")
+        Dim groups = host.Run(Function()
+                                  host.App.frmUtility.ItemListDialogShow()
+                                  Dim tree = AddinHost.Find(Of TreeView)(host.App.frmItemListDialog, "TreeView0")
+                                  Return tree.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(g) g.Text & ":" & String.Join(",", g.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))).ToArray()
+                              End Function)
+        CloseWindows()
+        Assert.Contains("SQL function item:UnitPrice", groups)
+    End Sub
+
+    ' Job 33: a data pattern picked as the display ranking of a field in the item list is kept by the definition for that field.
+    <Fact>
+    Public Sub DisplayRankingIsKeptForTheField()
+        Dim doc = host.NewDefinition("Sales", {1, 3}, {3, 5})
+        host.Run(Sub() doc.SetDataPatternListUpdate(1, "Backwards", "Backwards" & d & d & "0" & d & vbTab & "P05" & d & "P04" & d & "P03" & d & "P02" & d & "P01"))
+        host.Dialog = Sub(f) CheckAndOk(f, "Backwards")
+        Open("toggleBtn_Itemlist")
+        Try
+            host.Run(Sub()
+                         Dim f = host.App.frmItemListDialog
+                         Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView0")
+                         tree.SelectedNode = tree.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Product")
+                         AddinHost.Find(Of ToolStripItem)(f, "ContextStrip1_Datadisplayrank").PerformClick()
+                     End Sub)
+        Finally
+            CloseWindows()
+        End Try
+        Assert.Equal({"GuideDataPatternDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
+        Assert.Equal("Backwards", host.Run(Function() doc.GetDisplayRankingData(0, 3)))
+    End Sub
+
+    ' Job 34: the web format given to a summary item (the layout window's Web format, on the first summary item) is kept for that item.
+    <Fact>
+    Public Sub WebFormatIsKeptForTheItem()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
+        host.Dialog = Sub(f)
+                          AddinHost.Find(Of RadioButton)(f, "RadioButton_Input").Checked = True
+                          AddinHost.Find(Of TextBox)(f, "TextBox_Input").Text = "#,##0.0"
+                          AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                      End Sub
+        host.Run(Sub() host.App.cmdutil.WebFormat(3, 0))
+        Assert.Equal("#,##0.0", host.Run(Function() doc.GetViewItenFormatParam(3, 0).Format))
+    End Sub
+
+    ' Job 35: the PDF layout template picked in the PDF settings and applied is what the settings show the next time.
+    <Fact>
+    Public Sub PdfSettingIsKept()
+        host.NewDefinition("Sales", {1, 2}, {3, 5})
+        Dim picked As String = Nothing, shown As String = Nothing
+        host.Dialog = Sub(f)
+                          Dim grid = AddinHost.Find(Of PropertyGrid)(f, "PropertyGrid1")
+                          Dim template = TypeDescriptor.GetProperties(grid.SelectedObject)("PdfMDITemplate")
+                          If picked Is Nothing Then
+                              picked = template.Converter.GetStandardValues().Cast(Of Object).Select(Function(v) CStr(v)).First(Function(v) v.Contains("A4 landscape"))
+                              template.SetValue(grid.SelectedObject, picked)
+                              AddinHost.Find(Of Button)(f, "Button_Apply").PerformClick()
+                          Else
+                              shown = CStr(template.GetValue(grid.SelectedObject))
+                          End If
+                          f.Close()
+                      End Sub
+        host.Click("button_PDFSetting")
+        host.Click("button_PDFSetting")
+        Assert.Equal(picked, shown)
+    End Sub
+
+    ' Job 32: a field linked in the item list to a master table (its table and a name column, picked from the server's lists) keeps that master link.
+    <Fact>
+    Public Sub MasterLinkIsKeptForTheField()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
+        host.Dialog = Sub(f)
+                          If TypeOf f Is ExtlistDialog Then
+                              PickTable(f, "Region")
+                          ElseIf TypeOf f Is GuideItemDialog Then
+                              AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "RegionName").Checked = True
+                              AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                          Else
+                              AddinHost.Find(Of Button)(f, "Button_GuideTable").PerformClick()
+                              AddinHost.Find(Of Button)(f, "Button_GuideItem").PerformClick()
+                              AddinHost.Find(Of Button)(f, "Button_Anapplication").PerformClick()
+                              f.Close()
+                          End If
+                      End Sub
+        Open("toggleBtn_Itemlist")
+        Try
+            host.Run(Sub()
+                         Dim f = host.App.frmItemListDialog
+                         Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView0")
+                         tree.SelectedNode = tree.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Region")
+                         AddinHost.Find(Of ToolStripItem)(f, "ContextStrip1_Master").PerformClick()
+                     End Sub)
+        Finally
+            CloseWindows()
+        End Try
+        Assert.Equal({"OutsideMasterDialog", "ExtlistDialog", "GuideItemDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
+        Assert.StartsWith("LOCAL" & vbTab & "SalesDB" & vbTab & "Region" & vbTab & "RegionName" & vbTab, host.Run(Function() doc.GetExtMasterSee(2)))
+    End Sub
+
+    ' Job 31: an outside table picked in the expansion items window, with one of its fields checked and applied, joins the definition as an item the item list offers.
+    <Fact>
+    Public Sub ExternalTableFieldIsJoined()
+        host.NewDefinition("Sales", {1, 2}, {3, 5})
+        host.Dialog = Sub(f)
+                          If TypeOf f Is ExtlistDialog Then
+                              PickTable(f, "Region")
+                          Else
+                              Dim tabs = AddinHost.Find(Of TabControl)(f, "TabControl1")
+                              tabs.SelectedTab = AddinHost.Find(Of TabPage)(f, "TabPage_Outside")
+                              AddinHost.Find(Of Button)(f, "Button_Outside_tableChange").PerformClick()
+                              AddinHost.Find(Of ListView)(f, "ListView_Outside").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "RegionName").Checked = True
+                              AddinHost.Find(Of Button)(f, "Button_Anapplication").PerformClick()
+                              f.Close()
+                          End If
+                      End Sub
+        host.Run(Sub() host.App.cmdutil.EXparam())
+        Dim items = host.Run(Function()
+                                 host.App.frmUtility.ItemListDialogShow()
+                                 Dim tree = AddinHost.Find(Of TreeView)(host.App.frmItemListDialog, "TreeView0")
+                                 Return tree.Nodes(0).Nodes.Cast(Of TreeNode).SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)).Select(Function(n) n.Text).ToArray()
+                             End Function)
+        CloseWindows()
+        Assert.Equal({"ExpansionItemDialog", "ExtlistDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
+        Assert.Contains("RegionName(Sum)", items)
+    End Sub
+
+    ''' <summary>Picks a table of the sample database in the outside-table list, as a click on the database and then on the table does.</summary>
+    Private Shared Sub PickTable(ByVal f As Form, ByVal table As String)
+        Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView1")
+        tree.Nodes(0).Expand()
+        tree.SelectedNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "SalesDB")
+        AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = table).Selected = True
+        AddinHost.Find(Of Button)(f, "Button1").PerformClick()
+    End Sub
+End Class

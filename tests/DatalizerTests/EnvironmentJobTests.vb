@@ -1,0 +1,142 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Datalizer
+
+''' <summary>Jobs 2 and 4 to 10: the server list, the password, the language, the settings, the update check, help, version and the Office lock-down.</summary>
+<Collection("Addin")>
+Public Class EnvironmentJobTests
+    Private ReadOnly host As AddinHost
+
+    Public Sub New(ByVal host As AddinHost)
+        Me.host = host
+        host.Messages.Clear()
+        host.Dialog = Nothing
+    End Sub
+
+    ' Job 2: the login dialog's Setup button; a server added in the list is saved to the settings file and offered by the login dialog.
+    <Fact>
+    Public Sub ServerAddedToTheListIsSavedAndOffered()
+        Dim offered As String() = Nothing
+        host.Dialog = Sub(f)
+                          If TypeOf f Is ServerListDialog Then
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Name").Text = "Branch"
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Server").Text = "127.0.0.1"
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Port").Text = "8080"
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Context").Text = "datalizer"
+                              AddinHost.Find(Of Button)(f, "Button_Add").PerformClick()
+                              AddinHost.Find(Of Button)(f, "Button_Close").PerformClick()
+                          ElseIf TypeOf f Is LoginDialog Then
+                              AddinHost.Find(Of Button)(f, "Button_Setup").PerformClick()
+                              offered = AddinHost.Find(Of ComboBox)(f, "ComboBox1").Items.Cast(Of Object).Select(Function(i) CStr(i)).ToArray()
+                              AddinHost.Find(Of Button)(f, "Button_Cancel").PerformClick()
+                          End If
+                      End Sub
+        host.Click("button_Login")
+        Assert.Contains("Branch", offered)
+        Dim saved = File.ReadAllText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "DraveNix/DrSumEADatalizer/DatalizerExcel.config"))
+        Assert.Contains("Branch,127.0.0.1,8080,datalizer,", saved)
+        Assert.Equal({"LoginDialog", "ServerListDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
+    End Sub
+
+    ' Job 4: the new password, typed twice, is what the server keeps for the user.
+    <Fact>
+    Public Sub PasswordChangeIsKeptByTheServer()
+        Assert.Equal("", host.Login())
+        Dim users = Path.Combine(host.DataDir, "users.csv")
+        Dim before = File.ReadAllText(users)
+        Try
+            host.Dialog = Sub(f)
+                              If TypeOf f Is PasswordChangeDialog Then
+                                  AddinHost.Find(Of TextBox)(f, "TextBox_NewPass").Text = "Secret-12"
+                                  AddinHost.Find(Of TextBox)(f, "TextBox_Confirm").Text = "Secret-12"
+                                  AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                              End If
+                          End Sub
+            host.Click("button_Password")
+            Dim expected = host.Run(Function() host.App.cSub.PassWordEncryption2(0, "Secret-12"))
+            Assert.Contains("demo," & expected & ",", File.ReadAllText(users))
+            Assert.Equal(1, host.Run(Function() host.App.cSub.OutPara1))
+        Finally
+            File.WriteAllText(users, before)
+            host.Run(Sub() host.App.cSub.PassWord = host.App.cSub.PassWordEncryption2(0, "demo"))
+        End Try
+    End Sub
+
+    ' Job 5: the Japanese button relabels the strings and the ribbon and keeps the language in the settings.
+    <Fact>
+    Public Sub LocaleSwitchRelabelsTheRibbon()
+        Dim ribbon = host.AddIn.ribbon_Datalizer
+        Dim r = host.Run(Function()
+                             Try
+                                 ribbon.OnAction(New RibbonControl("button_locale_Japanese"))
+                                 Return {host.App.cSub.GetDrsumString("MSG_001"), ribbon.GetLabel(New RibbonControl("button_Login")), CStr(cClientSettings.Instance.GetSysLocaleCnv())}
+                             Finally
+                                 ribbon.OnAction(New RibbonControl("button_locale_English"))
+                             End Try
+                         End Function)
+        Assert.Equal({"ログアウトしますか？", "ログイン", "1041"}, r)
+    End Sub
+
+    ' Job 6: a setting changed in the system settings and applied is kept in the client settings.
+    <Fact>
+    Public Sub SystemSettingsApplyKeepsTheSetting()
+        Dim before = cClientSettings.Instance.SysExtension
+        Try
+            host.Dialog = Sub(f)
+                              AddinHost.Find(Of TextBox)(f, "Whole_TextBox_Extension").Text = "dsq"
+                              AddinHost.Find(Of Button)(f, "Button_application").PerformClick()
+                              AddinHost.Find(Of Button)(f, "Button_Close").PerformClick()
+                          End Sub
+            host.Click("button_System")
+            Assert.Equal("dsq", cClientSettings.Instance.SysExtension)
+            Assert.Equal({"SystemSettingDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
+        Finally
+            cClientSettings.Instance.SysExtension = before
+        End Try
+    End Sub
+
+    ' Job 7: a newer client announced by the server is offered; none announced says the client is up to date.
+    <Fact>
+    Public Sub UpdateCheckOffersTheNewerVersion()
+        Assert.Equal("", host.Login())
+        Dim versions = Path.Combine(host.DataDir, "versions.txt")
+        Try
+            host.Click("button_Update")
+            Dim upToDate = host.Run(Function() "Datalizer for Excel " & host.App.cSub.GetDrsumString("MSG_112"))
+            Assert.Equal({"MessageBoxForm: " & upToDate}, host.Messages)
+            File.WriteAllText(versions, "V2007_3_02_0001" & vbTab & vbTab & vbTab & "false" & vbCrLf)
+            host.Messages.Clear()
+            host.Click("button_Update")
+            Dim offer = host.Run(Function() "'V2007_3_02_0001' " & host.App.cSub.GetDrsumString("MSG_113"))
+            Assert.Single(host.Messages)
+            Assert.StartsWith("MessageBoxForm: " & offer, host.Messages(0))
+        Finally
+            File.Delete(versions)
+        End Try
+    End Sub
+
+    ' Job 8: the help window shows the server's help page for this client and language.
+    <Fact>
+    Public Sub HelpShowsTheServersPage()
+        Assert.Equal("", host.Login())
+        host.Click("button_Help")
+        Dim shown = host.Run(Function()
+                                 Dim viewer = host.App.HelpViewer
+                                 Dim text = viewer.Controls.Find("AxWebBrowser1", True)(0).Controls(0).Text
+                                 viewer.Close()
+                                 Return text
+                             End Function)
+        Assert.Contains("Help for version 3.01 (exc, locale en)", shown)
+    End Sub
+
+    ' Job 9: the version window names the client's version and the connected server.
+    <Fact>
+    Public Sub VersionShowsClientAndServer()
+        Assert.Equal("", host.Login())
+        Dim info As String = Nothing
+        host.Dialog = Sub(f) info = AddinHost.Find(Of TextBox)(f, "TextBox1").Text
+        host.Click("button_Version")
+        Assert.Contains("3.01 (3.01.0004)", info)
+        Assert.Contains("Datalizer Server Ver", info)
+    End Sub
+End Class

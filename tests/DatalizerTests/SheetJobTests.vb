@@ -1,0 +1,140 @@
+Imports System.Windows.Forms
+Imports Microsoft.Office.Core
+Imports Datalizer
+
+''' <summary>Jobs 49 to 54: working on the result sheet, through Excel's sheet events and the add-in's popup menus.</summary>
+<Collection("Addin")>
+Public Class SheetJobTests
+    Private ReadOnly host As AddinHost
+
+    Public Sub New(ByVal host As AddinHost)
+        Me.host = host
+        host.Messages.Clear()
+        host.Dialog = Nothing
+    End Sub
+
+    ''' <summary>A cross-tab of Sales (regions against the sum of Amount, or with more fields) run into its sheet.</summary>
+    Private Function Report(ByVal ParamArray layout()() As Integer) As Document
+        Dim doc = host.NewDefinition("Sales", If(layout.Length = 0, {New Integer() {1, 2}, New Integer() {3, 5}}, layout))
+        host.Click("button_Excute")
+        Return doc
+    End Function
+
+    Private Function Text(ByVal doc As Document) As String()
+        Return host.SheetText(host.Run(Function() doc.GetDspSheetName()))
+    End Function
+
+    ''' <summary>A double-click (or right-click) on a cell of the report, picking in the popup menu it shows with pick.</summary>
+    Private Sub Click(ByVal doc As Document, ByVal cell As String, ByVal pick As Action(Of CommandBar), Optional ByVal right As Boolean = False)
+        CommandBar.PopupPicker = pick
+        Try
+            host.Run(Sub()
+                         Dim ws = host.Excel.ActiveWorkbook.Worksheets(doc.GetDspSheetName())
+                         Dim cancel As Boolean = False
+                         If right Then host.Excel.RaiseSheetBeforeRightClick(ws, ws.Range(cell), cancel) Else host.Excel.RaiseSheetBeforeDoubleClick(ws, ws.Range(cell), cancel)
+                     End Sub)
+        Finally
+            CommandBar.PopupPicker = Nothing
+        End Try
+    End Sub
+
+    ''' <summary>A popup menu's control by its caption, in the menu or its submenus.</summary>
+    Private Shared Function Item(ByVal controls As CommandBarControls, ByVal caption As String) As CommandBarControl
+        For Each c As CommandBarControl In controls
+            If c.Caption = caption Then Return c
+            Dim inner = If(TypeOf c Is CommandBarPopup, Item(c.Controls, caption), Nothing)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    ' Job 49: double-click on a region, Drill down, all values of Product on the same sheet: that region's amount by product.
+    <Fact>
+    Public Sub DrillDownSplitsTheRegionByProduct()
+        Dim doc = Report()
+        host.Dialog = Sub(f)
+                          Dim list = AddinHost.Find(Of ListView)(f, "ListView1")
+                          AddinHost.Find(Of RadioButton)(f, "RadioButton_AllItem").Checked = True
+                          AddinHost.Find(Of RadioButton)(f, "RadioButton_SameSheet").Checked = True
+                          AddinHost.Mouse(list, list.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Product"), "MouseDoubleClick")
+                      End Sub
+        Click(doc, "A3", Sub(bar) DirectCast(Item(bar.Controls, "Drill down"), CommandBarButton).Execute())
+        Assert.Equal({"Region|Product|Amount", "East|P01|52.5", "East|P02|14.4", "East|P03|80", "East|P04|49.8", "East|P05|12.8"}, Text(doc))
+    End Sub
+
+    ' Job 50: double-click on a summed value, all columns and Run in the drill-through window: the detail rows behind it on their own sheet.
+    <Fact>
+    Public Sub DrillThroughListsTheDetailRows()
+        Dim doc = Report()
+        Click(doc, "B3", Sub(bar) Assert.Fail("no menu on a value"))
+        Dim sheet = host.Run(Function()
+                                 Dim f = host.App.frmDrillThrough
+                                 Dim name = AddinHost.Find(Of TextBox)(f, "TextBox1").Text
+                                 AddinHost.Find(Of ToolStripItem)(f, "ToolStrip_AllItem").PerformClick()
+                                 AddinHost.Find(Of Button)(f, "Button_Submit").PerformClick()
+                                 Return name
+                             End Function)
+        host.Run(Sub() host.App.frmUtility.AllFormClose(0))
+        Dim rows = host.SheetText(sheet)
+        Assert.Equal("SalesDate|Region|Product|Quantity|Amount|Note", rows(0))
+        Assert.All(rows.Skip(1), Sub(r) Assert.Equal("East", r.Split("|"c)(1)))
+        Assert.Equal(10, rows.Length - 1)
+    End Sub
+
+    ' Job 51: right-click on an item header, Add item, Quantity: the report is redrawn with Quantity before it.
+    <Fact>
+    Public Sub ItemMenuAddsAnItem()
+        Dim doc = Report()
+        Click(doc, "A2", Sub(bar) DirectCast(Item(bar.Controls, "Add item"), CommandBarComboBox).Choose(4), True)
+        Dim rows = Text(doc)
+        Assert.Equal("Quantity|Region|Amount", rows(0))
+        Assert.Contains("1|East|3.5", rows)
+    End Sub
+
+    ' Job 52: an item header dragged onto another axis's header (the cell emptied, then filled): the item moves there and the report is redrawn.
+    <Fact>
+    Public Sub DraggingAHeaderMovesTheItem()
+        Dim doc = Report({1, 2}, {2, 3}, {3, 5})
+        host.Run(Sub()
+                     Dim ws = host.Excel.ActiveWorkbook.Worksheets(doc.GetDspSheetName())
+                     ws.Range("A2").Value = Nothing
+                     ws.Range("A3").Value = "Product"
+                 End Sub)
+        Dim rows = Text(doc)
+        Assert.Equal({"Product|Region|Amount", "P01|East|52.5", "P01|North|45.5"}, rows.Take(3).ToArray())
+        Assert.Empty(host.Messages)
+    End Sub
+
+    ' Job 53: activating another report's sheet makes its definition the current one, and the layout window follows.
+    <Fact>
+    Public Sub ActivatingASheetFollowsItsDefinition()
+        Dim first = Report()
+        Dim second = Report({1, 3}, {3, 4})
+        If host.Run(Function() host.App.frmLayoutDialog Is Nothing) Then host.Click("toggleBtn_Layout")
+        Try
+            Dim r = host.Run(Function()
+                                 host.Excel.ActiveWorkbook.Worksheets(first.GetDspSheetName()).Activate()
+                                 Return New Object() {host.App.cNowDoc, AddinHost.Find(Of TabControl)(host.App.frmLayoutDialog, "TabControl1").SelectedTab.Text}
+                             End Function)
+            Assert.Same(first, r(0))
+            Assert.Equal(host.Run(Function() first.GetTeiFileName()), r(1))
+        Finally
+            host.Run(Sub() host.App.frmUtility.AllFormClose(0))
+        End Try
+    End Sub
+
+    ' Job 54: the summary sort window with the Rows direction writes the formula ids beside the report's rows; OK redraws the report without them.
+    <Fact>
+    Public Sub SummarySortShowsTheIdsBesideTheRows()
+        Dim doc = Report()
+        host.Click("toggleBtn_SummarySort")
+        Try
+            host.Run(Sub() AddinHost.Find(Of RadioButton)(host.App.frmSortTotal, "Radio_sub3").Checked = True)
+            Assert.Equal({"0|Region|Amount", "1|East|209.5", "2|North|1007.1", "3|South|733.8", "4|West|810.5"}, Text(doc))
+            host.Run(Sub() AddinHost.Find(Of Button)(host.App.frmSortTotal, "Button_Ok").PerformClick())
+        Finally
+            host.Run(Sub() host.App.frmUtility.AllFormClose(0))
+        End Try
+        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5"}, Text(doc))
+    End Sub
+End Class

@@ -1866,6 +1866,8 @@ Public Class FormUtility
         Dim strData() As String
         Dim Setform() As String
 
+        ' The summary the run requested is shown now.
+        appclass.cSub.SummryRequest = 0
         ExeStrData = Split(cClientSettings.Instance.SysExeShowform, vbTab)
         '現在表示されているダイアログを表示する ver2
         'iniに表示ダイアログが保存されていない場合

@@ -139,4 +139,31 @@ Public Class EnvironmentJobTests
         Assert.Contains("3.01 (3.01.0004)", info)
         Assert.Contains("Datalizer Server Ver", info)
     End Sub
+
+    ' Job 10: with the server's save and print masks, logging in hides Office's save and print and blocks Ctrl+S and Ctrl+P; logging out, after a run, gives them back.
+    <Fact>
+    Public Sub OfficeSaveAndPrintAreLockedWhileLoggedIn()
+        Dim sysinf = Path.Combine(host.DataDir, "sysinf.txt")
+        Dim before = File.ReadAllText(sysinf)
+        Dim ribbon = host.AddIn.ribbon_Datalizer
+        Dim state = Function() host.Run(Function() New Object() {ribbon.GetVisible(New RibbonControl("FileSave")), ribbon.GetVisible(New RibbonControl("FilePrintMenu")),
+                                                                  host.Excel.KeyBindings.ContainsKey("^{s}"), host.Excel.KeyBindings.ContainsKey("^{p}")})
+        Try
+            File.WriteAllText(sysinf, before & "ExcelSaveMask=1" & vbCrLf & "ExcelPrintMask=1" & vbCrLf)
+            Dim confirm = host.Run(Function() host.App.cSub.GetDrsumString("MSG_001"))
+            host.Reply = Function(m) If(m = confirm, DialogResult.Yes, DialogResult.No)
+            If host.Run(Function() host.App.cSub.LoginStatus) = 2 Then host.Click("button_Logout")
+            Assert.Equal("", host.Login())
+            Assert.Equal({False, False, True, True}, state())
+            host.NewDefinition("Region", {1, 1})
+            host.Click("button_Excute")
+            host.Click("button_Logout")
+            Assert.Equal({True, True, False, False}, state())
+        Finally
+            host.Reply = Nothing
+            File.WriteAllText(sysinf, before)
+            Assert.Equal("", host.Login())
+        End Try
+    End Sub
+
 End Class

@@ -338,7 +338,7 @@ Partial Class MultiLayoutDailog
         Me.ToolStrip_Fileinfo.AccessibleDescription = Nothing
         Me.ToolStrip_Fileinfo.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip_Fileinfo, "ToolStrip_Fileinfo")
-        Me.ToolStrip_Fileinfo.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip_Fileinfo.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip_Fileinfo.BackgroundImage = Nothing
         Me.ToolStrip_Fileinfo.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.ToolStrip_Fileinfo.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStrip_Fileinfo_FileSelect, Me.ToolStrip_Fileinfo_Save, Me.ToolStrip_FileInfo_Close, Me.ToolStrip_Fileinfo_Separator1, Me.ToolStrip_Fileinfo_Lateststate, Me.ToolStrip_Fileinfo_Transparence, Me.ToolStrip_Fileinfo_Separator2, Me.ToolStrip_Fileinfo_Copy, Me.ToolStrip_Fileinfo_Del, Me.ToolStrip_Fileinfo_Up, Me.ToolStrip_Fileinfo_Down, Me.ToolStrip_Fileinfo_Separator3, Me.ToolStrip_Fileinfo_Run, Me.ToolStrip_Fileinfo_PDFOutput})
@@ -577,7 +577,7 @@ Partial Class MultiLayoutDailog
         Me.ToolStrip_Extraction.AccessibleDescription = Nothing
         Me.ToolStrip_Extraction.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip_Extraction, "ToolStrip_Extraction")
-        Me.ToolStrip_Extraction.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip_Extraction.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip_Extraction.BackgroundImage = Nothing
         Me.ToolStrip_Extraction.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.ToolStrip_Extraction.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStrip_Extraction_Up, Me.ToolStrip_Extraction_Down, Me.ToolStrip_Extraction_Separator1, Me.ToolStrip_Extraction_Sum, Me.ToolStrip_Extraction_PDFOutput})
@@ -701,7 +701,7 @@ Partial Class MultiLayoutDailog
         Me.ToolStrip_JoinField.AccessibleDescription = Nothing
         Me.ToolStrip_JoinField.AccessibleName = Nothing
         resources.ApplyResources(Me.ToolStrip_JoinField, "ToolStrip_JoinField")
-        Me.ToolStrip_JoinField.BackColor = System.Drawing.Color.Transparent
+        Me.ToolStrip_JoinField.BackColor = System.Drawing.SystemColors.Control
         Me.ToolStrip_JoinField.BackgroundImage = Nothing
         Me.ToolStrip_JoinField.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.ToolStrip_JoinField.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStrip_JoinField_Up, Me.ToolStrip_JoinField_Down, Me.ToolStrip_JoinField_Separator1, Me.ToolStrip_JoinField_Refresh, Me.ToolStrip_JoinField_Separator2, Me.ToolStrip_JoinField_PostCalc, Me.ToolStrip_JoinField_PostCalcDel, Me.ToolStrip_JoinField_Separator3, Me.ToolStrip_JoinField_Sum, Me.ToolStrip_JoinField_PDFOutput})

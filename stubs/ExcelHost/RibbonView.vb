@@ -23,6 +23,18 @@ Namespace ExcelHost
     End Class
 
     ''' <summary>
+    ''' A split button whose arrow opens its menu on any row of the strip: Mono gets the mouse in the
+    ''' strip's coordinates but tests the arrow in the item's own, so below the first row it never hits.
+    ''' </summary>
+    Friend Class SplitButton
+        Inherits ToolStripSplitButton
+
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            If e.X >= ButtonBounds.Right Then ShowDropDown() Else MyBase.OnMouseDown(e)
+        End Sub
+    End Class
+
+    ''' <summary>
     ''' The ribbon: a page per tab (the office menu first), a labelled tool strip per group, and
     ''' per control a tool strip item. Label, enabled, visible, pressed, text and selected item are
     ''' read from the callbacks the XML names (or its fixed attributes), again on Invalidate and
@@ -93,6 +105,8 @@ Namespace ExcelHost
         End Sub
 
         Private Sub Reread(ByVal id As String)
+            ' Once the window has closed (the add-in's shutdown), there is no ribbon left to redraw.
+            If View.IsDisposed Then Return
             refreshing = True
             View.SuspendLayout()
             Try
@@ -178,7 +192,7 @@ Namespace ExcelHost
                             b = New ToolStripMenuItem()
                             If face IsNot Nothing Then AddHandler b.Click, Sub() CallBack(Attr(face, "onAction"), Ctl(face))
                         Else
-                            Dim sb As New ToolStripSplitButton()
+                            Dim sb As New SplitButton()
                             If face IsNot Nothing Then AddHandler sb.ButtonClick, Sub() CallBack(Attr(face, "onAction"), Ctl(face))
                             b = sb
                         End If

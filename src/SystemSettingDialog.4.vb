@@ -254,8 +254,6 @@ Partial Public Class SystemSettingDialog
         Else
             Whole_CheckBox_WebModeMenu.Visible = False
         End If
-        ' The toolbar that ToolBarCustomDialog edits exists only on the command bar path (version 0).
-        If ExcelApi.GetExcelVersion(appclass) = 1 Then Display_Button_ToolBarCustom.Enabled = False
 
     End Sub
 

@@ -119,7 +119,7 @@ End Class
 ''' Runs one command against the data folder. The session code handed out at login comes back
 ''' as RS_ACD on every later call; an unknown or expired code gets P0040.
 ''' </summary>
-Public Class Dispatcher
+Partial Public Class Dispatcher
 
     Private Const ServerName As String = "LOCAL"
 

@@ -55,7 +55,7 @@ Public Class JoinColumn
     Public Params As New Dictionary(Of String, Integer)
 End Class
 
-Public Class QueryEngine
+Partial Public Class QueryEngine
 
     Private Shared ReadOnly Operators() As String = {"NOT IN", "!*=*", "!=*", "!*=", "*=*", "IN", "=*", "*=", "!=", ">=", "<=", "!?", "=", ">", "<", "?"}
     Private Const Mask As String = "*-/@*"

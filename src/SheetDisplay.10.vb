@@ -22,7 +22,7 @@ Partial Public Class SheetDisplay
         Dim VLoop, KeyValue As Integer
         Dim VMoveBasyo As String
         Dim PreKoumokuAdd() As String
-        Dim VRowStart, VGokei As Integer
+        Dim VRowStart, VGokei, VLevel As Integer
         Dim vCell2 As Excel.Range
         Dim vCell As Excel.Range
         Dim vOldCell As Excel.Range
@@ -61,9 +61,9 @@ Partial Public Class SheetDisplay
             KcStartRow = 1
             KcStartCol = 1
 
-            ' Raised for each level whose GetMdiActionStatus is 1 before it indexes GetSortId.
-            ' Inside a scan it holds the first row of the current run.
-            VRowStart = -1
+            ' VLevel is raised for each level whose GetMdiActionStatus is 1; VRowStart takes it to
+            ' index GetSortId, then holds the first row of the current run, from StartRow on.
+            VLevel = -1
             RowLoop = 0
             ColOffset = 0
             RowOffset = 0
@@ -73,7 +73,8 @@ Partial Public Class SheetDisplay
 
                 '項目数に集計数を加えた数まで繰り返す
 
-                If DocClass.GetMdiActionStatus(4, RowLoop, 1) = 1 Then VRowStart = VRowStart + 1
+                If DocClass.GetMdiActionStatus(4, RowLoop, 1) = 1 Then VLevel = VLevel + 1
+                VRowStart = VLevel
                 ' This branch runs only when GetJigenSuu(1) is non-zero, so the divisor is never
                 ' zero. With 2 + 3 dimensions and VRowStart = 1 the result is 70 + 25 / 5 * 1 =
                 ' 75.
@@ -82,7 +83,7 @@ Partial Public Class SheetDisplay
                 If DocClass.GetSortId(1, 1, VRowStart) = 0 Then
                     If DocClass.GetSortId(1, 4, VRowStart) = 1 Then
 
-                        StartCol = DocClass.GetJigenJituDispSuu(1) + 1
+                        StartCol = KcStartCol
 
                         ' The arguments are CInt expressions, so even a ByRef parameter cannot
                         ' change StartRow or StartCol.
@@ -125,6 +126,7 @@ Partial Public Class SheetDisplay
 
 
                         VRowSum = StartRow
+                        VRowStart = StartRow
                         For DspRows = (VRowSum + 1) To DocClass.GetDspGyoSuu
 
                             ' On cancel the sub returns at once. Merges already made stay, and a
@@ -314,12 +316,12 @@ Partial Public Class SheetDisplay
                 ' test.
                 RowLoop = RowLoop + 1
 
-            Next ColLoop
-            ' Flushes the run still open after the last level. After the For loop DspRows is one
+            ' Flushes the run still open after each level. After the For loop DspRows is one
             ' past GetDspGyoSuu, for example 21 after 5 To 20.
             If vDispAbleFlag = True Then
                 ListUpdateCellMerge(1, KitenCellAdd, KcStartCol - 1, DspRows, VRowStart) '項目行のCellAddも取って置く
             End If
+            Next ColLoop
         Else
 
             PreKoumokuAdd = Split("", ":")
@@ -335,7 +337,7 @@ Partial Public Class SheetDisplay
             KcStartRow = 1
             KcStartCol = 1
 
-            VRowStart = -1
+            VLevel = -1
             RowLoop = 0
             ColOffset = 0
             RowOffset = 0
@@ -348,7 +350,8 @@ Partial Public Class SheetDisplay
 
                 '項目数に集計数を加えた数まで繰り返す
 
-                If DocClass.GetMdiActionStatus(4, RowLoop, 1) = 1 Then VRowStart = VRowStart + 1
+                If DocClass.GetMdiActionStatus(4, RowLoop, 1) = 1 Then VLevel = VLevel + 1
+                VRowStart = VLevel
 
                 shprogressCount = 70 + 25 / (DocClass.GetJigenSuu(1) + DocClass.GetJigenSuu(2)) * VRowStart
 
@@ -357,7 +360,7 @@ Partial Public Class SheetDisplay
 
                     If DocClass.GetSortId(1, 4, VRowStart) = 1 Then
 
-                        StartCol = DocClass.GetJigenJituDispSuu(1) + 1
+                        StartCol = KcStartCol
 
                         CellOffset(CInt(StartRow), CInt(StartCol))
 
@@ -398,6 +401,7 @@ Partial Public Class SheetDisplay
 
 
                         VRowSum = DocClass.GetDspGyoSuu
+                        VRowStart = VRowSum
                         ' Runs from the last display row up to StartRow inclusive, so unlike the
                         ' forward scan the first label row is visited too.
                         For DspRows = (VRowSum) To StartRow Step -1
@@ -538,11 +542,11 @@ Partial Public Class SheetDisplay
 
                 RowLoop = RowLoop + 1
 
-            Next ColLoop
             If vDispAbleFlag = True Then
                 ' After the Step -1 loop ends, DspRows is StartRow - 1.
                 ListUpdateCellMerge1(1, KitenCellAdd, KcStartCol - 1, DspRows, VRowStart) '項目行のCellAddも取って置く
             End If
+            Next ColLoop
         End If
 
 ' Target of the jump taken when the vertical axis has no dimensions. The horizontal axis is
@@ -559,7 +563,7 @@ PROCBREAK:
             KcStartRow = 1
             KcStartCol = 1
 
-            VRowStart = -1
+            VLevel = -1
             RowLoop = 0
 
 
@@ -570,7 +574,8 @@ PROCBREAK:
 
                 '項目数に集計数を加えた数まで繰り返す
 
-                If DocClass.GetMdiActionStatus(5, RowLoop, 1) = 1 Then VRowStart = VRowStart + 1
+                If DocClass.GetMdiActionStatus(5, RowLoop, 1) = 1 Then VLevel = VLevel + 1
+                VRowStart = VLevel
 
                 ' Adding GetJigenSuu(1) continues the progress where the vertical axis stopped.
                 ' With 2 + 3 dimensions and VRowStart = 0 this gives 70 + 25 / 5 * 2 = 80.
@@ -621,6 +626,7 @@ PROCBREAK:
                         End If
 
                         VRowSum = StartCol
+                        VRowStart = StartCol
 
                         For DspCols = (StartCol + 1) To DocClass.GetDspRetuSuu
 
@@ -754,18 +760,18 @@ PROCBREAK:
 
                 RowLoop = RowLoop + 1
 
-            Next ColLoop
             If vDispAbleFlag = True Then
                 ' After the loop DspCols is one past GetDspRetuSuu.
                 ListUpdateCellMerge(2, KitenCellAdd, KcStartRow - 1, DspCols, VRowStart) '項目行のCellAddも取って置く
             End If
+            Next ColLoop
         Else
 
             PreKoumokuAdd = Split("", ":")
             KcStartRow = 1
             KcStartCol = 1
 
-            VRowStart = -1
+            VLevel = -1
             RowLoop = 0
 
 
@@ -776,7 +782,8 @@ PROCBREAK:
 
                 '項目数に集計数を加えた数まで繰り返す
 
-                If DocClass.GetMdiActionStatus(5, RowLoop, 1) = 1 Then VRowStart = VRowStart + 1
+                If DocClass.GetMdiActionStatus(5, RowLoop, 1) = 1 Then VLevel = VLevel + 1
+                VRowStart = VLevel
 
                 shprogressCount = 70 + 25 / (DocClass.GetJigenSuu(1) + DocClass.GetJigenSuu(2)) * (VRowStart + DocClass.GetJigenSuu(1))
 
@@ -823,6 +830,7 @@ PROCBREAK:
                         End If
 
                         VRowSum = DocClass.GetDspRetuSuu
+                        VRowStart = VRowSum
 
                         ' Runs right to left, down to StartCol inclusive.
                         For DspCols = (VRowSum) To StartCol Step -1
@@ -962,10 +970,10 @@ PROCBREAK:
 
                 RowLoop = RowLoop + 1
 
-            Next ColLoop
             If vDispAbleFlag = True Then
                 ListUpdateCellMerge1(2, KitenCellAdd, KcStartRow - 1, DspCols, VRowStart) '項目行のCellAddも取って置く
             End If
+            Next ColLoop
 
         End If
 ' Target of the jump taken when the horizontal axis has no dimensions.

@@ -38,7 +38,8 @@ Public Class WebExtractionConditionDialog
         postBytes = System.Text.Encoding.ASCII.GetBytes(postString)
 
         url = Mid(cClientSettings.Instance.Address, 1, cClientSettings.Instance.Address.Length - 10) + "/pcon/ExcResolver"
-        Me.WebBrowser1.Navigate(url, Nothing, postBytes, header)
+        ' The form goes in the URL too: Mono's WebBrowser hands its engine the URL alone.
+        Me.WebBrowser1.Navigate(url & "?" & postString, Nothing, postBytes, header)
     End Sub
 
     Private Sub WebBrowser1_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted

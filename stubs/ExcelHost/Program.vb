@@ -15,6 +15,15 @@ Namespace ExcelHost
         ''' </summary>
         <STAThread>
         Public Function Main(ByVal args As String()) As Integer
+            ' WinForms' WebBrowser gets its engine from stubs/BrowserEngine (mono-webkit beside the host), as Windows gives it Internet Explorer's.
+            Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
+            ' As with Office, the add-in runs in an application domain of its own, which has no entry assembly.
+            If AppDomain.CurrentDomain.IsDefaultAppDomain() Then
+                Dim domain As AppDomain = AppDomain.CreateDomain("Datalizer", Nothing, AppDomain.CurrentDomain.SetupInformation)
+                domain.SetData("args", args)
+                domain.DoCallBack(Sub() Main(CType(AppDomain.CurrentDomain.GetData("args"), String())))
+                Return 0
+            End If
             Dim app As New Excel.Application(UiLanguage())
             If args.Length > 0 Then
                 app.Workbooks.Open(args(0))

@@ -561,6 +561,8 @@ Partial Public Class Dispatcher
         r.Add("totalCount", CStr(result.Lines.Count))
         r.Add("rowCount", CStr(Math.Min(lines.Count, pageRows + 1)))
         r.Add("colCount", CStr(result.Columns))
+        ' The columns of the outside masters (QueryEngine.Master.vb).
+        r.Add("colAttr", QueryEngine.MasterAttr(req, 716, 0, False))
         r.Add("data", JoinLines(lines, 0, pageRows + 1))
         If req.Command = "CLDBIV" Then
             ' View mode: every row goes into the rendered file; nothing waits for DIVFILE.
@@ -655,6 +657,10 @@ Partial Public Class Dispatcher
         r.Add("colIndex", "0," & String.Join(",", x.ColIndex.ToArray()))
         r.Add("rowIndex", "0," & String.Join(",", x.RowIndex.ToArray()))
         r.Add("rankSortIndex", "")
+        ' The header columns and rows of the outside masters, and whether the summary titles offer Ranking (QueryEngine.Master.vb).
+        r.Add("rowAttr", QueryEngine.MasterAttr(req, 34, 0, True))
+        r.Add("colAttr", QueryEngine.MasterAttr(req, 37, 64, True))
+        r.Add("sumTitleAction", QueryEngine.RankingAction(req))
         ' The actions of each header column (rowAction) and header row (colAction), one flag each: drill, inquiry (a looked-up item, none here), drill-through, narrowing.
         r.Add("rowAction", String.Join(",", x.ColIndex.Where(Function(c) c = "0").Select(Function(c) "1011").ToArray()))
         r.Add("colAction", String.Join(",", x.RowIndex.Where(Function(c) c = "0").Select(Function(c) "1011").ToArray()))
@@ -723,7 +729,7 @@ Partial Public Class Dispatcher
         Public Parts As New List(Of String)
     End Class
 
-    Private Function ParsePlace(ByVal text As String, ByVal session As Session) As Place
+    Private Function ParsePlace(ByVal text As String, ByVal session As Session, Optional ByVal follow As Boolean = True) As Place
         Dim p As New Place()
         Dim s As String = text.Replace("\"c, "/"c)
         Dim colon As Integer = s.IndexOf(":"c)
@@ -736,8 +742,26 @@ Partial Public Class Dispatcher
         For Each part As String In s.Split("/"c)
             If part.Length <> 0 AndAlso part <> "." AndAlso part <> ".." Then p.Parts.Add(part)
         Next
+        For Each old As String In movedFolders.Keys
+            If follow AndAlso PlaceId(p).StartsWith(old, StringComparison.Ordinal) AndAlso Not Directory.Exists(PlaceFolder(p)) Then Return ParsePlace(movedFolders(old) & PlaceId(p).Substring(old.Length), session, False)
+        Next
         Return p
     End Function
+
+    ''' <summary>
+    ''' Where renamed and moved folders are now, by their old ids: the add-in keeps the folder ids
+    ''' it was given, so an old id (or one below it) still leads to the folder.
+    ''' </summary>
+    Private ReadOnly movedFolders As New Dictionary(Of String, String)
+
+    Private Sub Moved(ByVal oldId As String, ByVal folder As String)
+        Dim newId As String = PathOf(folder) & "/"
+        For Each key As String In movedFolders.Keys.ToList()
+            If movedFolders(key).StartsWith(oldId, StringComparison.Ordinal) Then movedFolders(key) = newId & movedFolders(key).Substring(oldId.Length)
+        Next
+        movedFolders.Remove(newId)
+        movedFolders(oldId) = newId
+    End Sub
 
     Private Shared Function PlaceId(ByVal p As Place) As String
         Dim sb As New StringBuilder(If(p.Owner.Length = 0, "/", p.Owner & ":/"))
@@ -782,7 +806,7 @@ Partial Public Class Dispatcher
 
     Private Shared Sub WriteDef(ByVal file As String, ByVal def As Dictionary(Of String, String))
         Dim sb As New StringBuilder()
-        For Each key As String In New String() {"fileId", "name", "comment", "modifiedUser", "modifiedTimeStamp", "link", "kind", "auth", "view"}
+        For Each key As String In New String() {"fileId", "name", "comment", "modifiedUser", "modifiedTimeStamp", "link", "kind", "UPDATE", "DELETE", "view"}
             Dim value As String = Nothing
             def.TryGetValue(key, value)
             sb.Append(key).Append(":=").Append(value).Append(vbCrLf)
@@ -824,7 +848,10 @@ Partial Public Class Dispatcher
         Array.Sort(dirs, StringComparer.Ordinal)
         For Each d As String In dirs
             Dim name As String = Path.GetFileName(d)
-            sb.Append("/").Append(name).Append(vbTab).Append(If(Directory.GetDirectories(d).Length > 0, "1", "0")).Append(vbTab).Append(PlaceId(p)).Append(name).Append("/").Append(vbCrLf)
+            ' then the groups that may use and that may write in it (DIRCTL AUTH; none is everyone)
+            Dim auth = Function(type As String) If(IO.File.Exists(Path.Combine(d, ".auth" & type)), IO.File.ReadAllText(Path.Combine(d, ".auth" & type)), "")
+            sb.Append("/").Append(name).Append(vbTab).Append(If(Directory.GetDirectories(d).Length > 0, "1", "0")).Append(vbTab).Append(PlaceId(p)).Append(name).Append("/")
+            sb.Append(vbTab).Append(auth("")).Append(vbTab).Append(auth("WRITE")).Append(vbCrLf)
         Next
         Dim files() As String = Directory.GetFiles(folder, "*.def")
         Array.Sort(files, StringComparer.Ordinal)
@@ -832,10 +859,11 @@ Partial Public Class Dispatcher
             Dim def As Dictionary(Of String, String) = ReadDef(f)
             If req.Item("RS_FILEMODE") = "WEBXML" AndAlso def("link") <> "1" Then Continue For
             If Not def("name") Like pattern Then Continue For
-            ' name, id, modified by, modified at, link (0 Excel, 1 Web), kind, comment, -, owner, view
+            ' name, id, modified by, modified at, link (0 Excel, 1 Web), kind, comment, -, update and delete flags (FILECTL AUTH; by default the owner's and "1")
+            Dim flag = Function(key As String, byDefault As String) If(def.ContainsKey(key) AndAlso def(key).Length <> 0, def(key), byDefault)
             sb.Append(def("name")).Append(vbTab).Append(def("fileId")).Append(vbTab).Append(def("modifiedUser")).Append(vbTab)
             sb.Append(def("modifiedTimeStamp")).Append(vbTab).Append(def("link")).Append(vbTab).Append(def("kind")).Append(vbTab)
-            sb.Append(def("comment")).Append(vbTab).Append("").Append(vbTab).Append(If(def("modifiedUser") = session.User, "1", "0")).Append(vbTab).Append("1").Append(vbCrLf)
+            sb.Append(def("comment")).Append(vbTab).Append("").Append(vbTab).Append(flag("UPDATE", If(def("modifiedUser") = session.User, "1", "0"))).Append(vbTab).Append(flag("DELETE", "1")).Append(vbCrLf)
         Next
         Dim r As Reply = WithCode(session)
         r.Add("dirList", sb.ToString())
@@ -985,7 +1013,8 @@ Partial Public Class Dispatcher
                 def("modifiedTimeStamp") = Stamp()
                 WriteDef(Path.Combine(folder, SafeName(def("name")) & ".def"), def)
             Case "AUTH"
-                def("auth") = req.Item("RS_AUTHTYPE") & "," & req.Item("RS_AUTHVALUE")
+                ' The update and delete permission flags, fields 8 and 9 of DIR's file lines.
+                def(req.Item("RS_AUTHTYPE")) = req.Item("RS_AUTHVALUE")
                 WriteDef(file, def)
         End Select
         Return WithCode(session)
@@ -1010,17 +1039,19 @@ Partial Public Class Dispatcher
                         Dim target As String = Path.Combine(Path.GetDirectoryName(folder), SafeName(n.Parts(n.Parts.Count - 1)))
                         If Directory.Exists(target) Then Throw New QueryException("C6024", "The folder already exists.")
                         Directory.Move(folder, target)
+                        Moved(PlaceId(p), target)
                     Case "MOVE", "COPY"
                         Dim parent As String = PlaceFolder(ParsePlace(req.Item("RS_NEWDIRID"), session))
                         Dim target As String = Path.Combine(parent, Path.GetFileName(folder))
                         If Directory.Exists(target) OrElse target.StartsWith(folder & Path.DirectorySeparatorChar) Then Throw New QueryException("C6024", "The folder cannot go there.")
                         If req.Item("RS_MODE") = "MOVE" Then
                             Directory.Move(folder, target)
+                            Moved(PlaceId(p), target)
                         Else
                             CopyFolder(folder, target)
                         End If
                     Case "AUTH"
-                        IO.File.WriteAllText(Path.Combine(folder, ".auth"), req.Item("RS_GROUPID") & "," & req.Item("RS_AUTHTYPE"), Encoding.UTF8)
+                        IO.File.WriteAllText(Path.Combine(folder, ".auth" & req.Item("RS_AUTHTYPE")), req.Item("RS_GROUPID"), Encoding.UTF8)
                 End Select
         End Select
         Return WithCode(session)
@@ -1729,9 +1760,10 @@ Partial Public Class Dispatcher
     ''' The plain pages on the server, Nothing for any other path: .../pcon/ExcResolver, the web
     ''' condition page (form _aCode, _f, _outputType, _locale: the query XML for CLWEBRUN, or
     ''' data/status and message); .../Help.rse, the help page; .../Datalizer/GetDeployFile, the
-    ''' package DATA/deploy/VERSION.* of an update DPVER lists; .../Datalizer, the management page.
+    ''' package DATA/deploy/VERSION.* of an update DPVER lists, sent as an attachment named fileName;
+    ''' .../Datalizer, the management page.
     ''' </summary>
-    Public Function Page(ByVal urlPath As String, ByVal args As Dictionary(Of String, String), ByRef contentType As String) As Byte()
+    Public Function Page(ByVal urlPath As String, ByVal args As Dictionary(Of String, String), ByRef contentType As String, Optional ByRef fileName As String = Nothing) As Byte()
         Dim arg = Function(name As String) If(args.ContainsKey(name), args(name), "")
         Dim html = Function(s As String) Net.WebUtility.HtmlEncode(s)
         Dim sb As New StringBuilder()
@@ -1767,6 +1799,7 @@ Partial Public Class Dispatcher
             Dim files() As String = If(Directory.Exists(folder), Directory.GetFiles(folder, SafeName(arg("version")) & ".*"), New String() {})
             If files.Length = 0 Then Return Nothing
             contentType = "application/octet-stream"
+            fileName = Path.GetFileName(files(0))
             Return IO.File.ReadAllBytes(files(0))
         ElseIf urlPath.TrimEnd("/"c).EndsWith("/Datalizer", StringComparison.Ordinal) Then
             Dim session As Session = FindSession(New Request("", "RS_ACD:=" & arg("_acd")))

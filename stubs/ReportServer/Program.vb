@@ -90,7 +90,9 @@ Public Module Program
                 Dim eq As Integer = pair.IndexOf("="c)
                 If eq > 0 Then args(Uri.UnescapeDataString(pair.Substring(0, eq).Replace("+", " "))) = Uri.UnescapeDataString(pair.Substring(eq + 1).Replace("+", " "))
             Next
-            body = dispatcher.Page(ctx.Request.Url.AbsolutePath, args, contentType)
+            Dim fileName As String = Nothing
+            body = dispatcher.Page(ctx.Request.Url.AbsolutePath, args, contentType, fileName)
+            If fileName IsNot Nothing Then ctx.Response.AddHeader("Content-Disposition", "attachment; filename=""" & fileName & """")
         End If
         If body Is Nothing Then
             ctx.Response.StatusCode = 404

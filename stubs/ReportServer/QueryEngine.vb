@@ -559,6 +559,8 @@ Partial Public Class QueryEngine
     ''' id\100,id mod 100, the first being the count) when key 714 is set; rows in table order.
     ''' </summary>
     Public Function List(ByVal t As Table, ByVal req As Request, ByVal session As Session) As ListResult
+        t = WithMasters(t, req)
+        t = WithCalcItems(t, req)
         Dim cols As List(Of Integer)
         Dim pairs As List(Of Integer) = IntList(req.LayoutItem(716))
         If CInt(Val(req.LayoutItem(714))) <> 0 AndAlso pairs.Count >= 4 Then
@@ -572,6 +574,7 @@ Partial Public Class QueryEngine
         End If
         If cols.Count = 0 Then Throw New QueryException("C4021", "No item is set for the list.")
         Dim rows As List(Of Object()) = Filter(t, req.Item("RS_WHERE"), req.Item("RS_LINK"), session)
+        OrderByPattern(t, req, rows, cols, 839)
         Dim having As Cond = ParseCondition(req.Item("RS_HAVING"), req.Item("RS_HLINK"))
         Dim nullText As String = req.Item("RS_REPLACE_NULL")
         Dim result As New ListResult()
@@ -646,10 +649,12 @@ Partial Public Class QueryEngine
     ''' block of (max DX+1) rows by (max DY+1) columns (keys 46, 47) per axis-2 value. With
     ''' key 701 = 1 the measure titles are header rows under the axis-2 rows and the axis-1
     ''' titles share the last of them; otherwise the axis-1 titles share the last axis-2 row and
-    ''' the measure titles form a column after the axis-1 columns. Keys 21/22 cap rows/columns.
+    ''' the measure titles form (max DY+1) columns after the axis-1 columns. Keys 21/22 cap rows/columns.
     ''' </summary>
     Public Function Cross(ByVal t As Table, ByVal req As Request, ByVal session As Session) As CrossResult
         t = WithComputed(t, req)
+        t = WithMasters(t, req)
+        t = WithCalcItems(t, req)
         Dim gIds As List(Of Integer) = AxisIds(t, req, 34, 0)
         Dim rIds As List(Of Integer) = AxisIds(t, req, 37, 64)
         Dim mAll As List(Of Integer) = IntList(req.LayoutItem(43))
@@ -707,6 +712,7 @@ Partial Public Class QueryEngine
                 If g.Counts(c) = 1 OrElse CDec(row(c)) < g.Mins(c) Then g.Mins(c) = CDec(row(c))
             Next
         Next
+        CalcGroups(t, req, groups, gIds, rIds)
 
         ' HAVING sees the group: its axis values and, for every numeric field, the sum.
         Dim gKeys As New List(Of Object())
@@ -757,18 +763,22 @@ Partial Public Class QueryEngine
             sorted.Clear()
             sorted.AddRange(ordered)
         End If
-        ' Display order (layout key 839, pairs "field id*@/-*data pattern"): the axis values in the order of the pattern's values.
-        OrderByPattern(t, req, gKeys, gIds)
-        OrderByPattern(t, req, rKeys, rIds)
+        ' Display order (layout keys 839 and 840, pairs "field id*@/-*data pattern"): the axis values in the order of the pattern's values.
+        OrderByPattern(t, req, gKeys, gIds, 839)
+        OrderByPattern(t, req, rKeys, rIds, 840)
         ' The chosen filter pattern's row filter keeps axis-1 groups, its column filter axis-2 groups.
         If mIds.Count > 0 Then ApplyFilter(t, req, 1, gKeys, gIds, kept, mIds, mHow)
         If mIds.Count > 0 Then ApplyFilter(t, req, 2, rKeys, rIds, kept, mIds, mHow)
         If gKeys.Count = 0 AndAlso n1 = 0 AndAlso kept.Count <> 0 Then gKeys.Add(rows(0))
+        ' Totals and subtotals join the axis values, their groups join kept (QueryEngine.Totals.vb).
+        Dim gLevels As List(Of Integer) = AddTotals(t, req, gKeys, gIds, 34, 0)
+        Dim rLevels As List(Of Integer) = AddTotals(t, req, rKeys, rIds, 37, 64)
+        TotalGroups(t, req, kept, gKeys, gLevels, gIds, rKeys, rLevels, rIds)
 
         ' Geometry of the block.
         Dim lead As Integer = If(layout1, Math.Max(n1, 1), n1 + n5)
         Dim headRows As Integer = If(layout1, n2 + n4, Math.Max(n2, 1))
-        Dim perCol As Integer = If(layout1, n5, 1)
+        Dim perCol As Integer = n5
         Dim perRow As Integer = n4
         Dim rCount As Integer = Math.Max(rKeys.Count, If(n2 = 0, 1, 0))
         Dim x As New CrossResult()
@@ -825,7 +835,7 @@ Partial Public Class QueryEngine
                     If Not kept.TryGetValue(gk & ChrW(2) & rk, grp) Then Continue For
                     Dim col As Integer = mIds(m) - 1
                     Dim v As String = Summary(grp, col, mHow(m), IsNumeric(t.Types(col))).ToString(Inv)
-                    grid(top + mX(m), lead + c * perCol + If(layout1, mY(m), 0)) = v
+                    grid(top + mX(m), lead + c * perCol + mY(m)) = v
                 Next
             Next
         Next
@@ -841,6 +851,7 @@ Partial Public Class QueryEngine
         For j As Integer = 0 To width - 1
             x.ColIndex.Add(If(j < lead, "0", CStr((j - lead) \ perCol + 1)))
         Next
+        FinishTotals(x, req, gLevels, rLevels, mX, mY, n1, headRows, lead, perRow, perCol)
         Return x
     End Function
 
@@ -901,13 +912,13 @@ Partial Public Class QueryEngine
     End Function
 
     ''' <summary>
-    ''' Orders an axis' values by the data patterns that key 839 names for its fields (the first
+    ''' Orders an axis' values by the data patterns that RankPairs names for its fields (the first
     ''' field first): the values of the pattern (key 807, records "name*@/-*title*@/-*kind*@/-*"
     ''' TAB data joined by "*@/-*-*"; kind 0 lists the values, kind 1 names server, database,
     ''' table and field) come in its order, the others after them as they were.
     ''' </summary>
-    Private Sub OrderByPattern(ByVal t As Table, ByVal req As Request, ByVal keys As List(Of Object()), ByVal ids As List(Of Integer))
-        Dim pairs() As String = req.LayoutItem(839).Split({"*@/-*"}, StringSplitOptions.None)
+    Private Sub OrderByPattern(ByVal t As Table, ByVal req As Request, ByVal keys As List(Of Object()), ByVal ids As List(Of Integer), ByVal key As Integer)
+        Dim pairs() As String = RankPairs(req, key)
         For i As Integer = ids.Count - 1 To 0 Step -1
             Dim col As Integer = ids(i) - 1
             For p As Integer = 0 To pairs.Length - 2 Step 2
@@ -972,7 +983,8 @@ Partial Public Class QueryEngine
         Next
         For Each part As String In rec(7).Split({"*@-*/-*"}, StringSplitOptions.None)
             Dim nv() As String = part.Split({"*-/@*"}, StringSplitOptions.None)
-            If nv.Length = 2 AndAlso Val(nv(0)) >= 1 AndAlso Val(nv(0)) <= t.Names.Count Then targets.Add(nv)
+            ' The value comes as a condition literal ("..."-quoted for text, as Ranking writes it).
+            If nv.Length = 2 AndAlso Val(nv(0)) >= 1 AndAlso Val(nv(0)) <= t.Names.Count Then targets.Add({nv(0), ParseValue(nv(1), 0, False)})
         Next
         Dim arg As Func(Of String, String) = Function(name) If(args.ContainsKey(name), args(name), "")
         Dim m As Integer = Math.Min(Math.Max(CInt(Val(arg("sortTarget.sumIndex"))), 0), mIds.Count - 1)
@@ -1045,9 +1057,11 @@ Partial Public Class QueryEngine
             Dim ids As List(Of Integer) = AxisIds(t, docs(k), 34, 0)
             ids.AddRange(AxisIds(t, docs(k), 37, 64))
             Dim rows As List(Of Object()) = Filter(t, docs(k).Item("RS_WHERE"), docs(k).Item("RS_LINK"), session)
+            Dim passing As HashSet(Of String) = HavingKeys(t, docs(k), rows, ids.GetRange(0, Math.Min(ids.Count, axis.Count)))
             Dim own As New HashSet(Of String)
             For Each row As Object() In rows
                 Dim key As String = KeyOf(t, row, ids.GetRange(0, Math.Min(ids.Count, axis.Count)))
+                If passing IsNot Nothing AndAlso Not passing.Contains(key) Then Continue For
                 own.Add(key)
                 Dim g As Object() = Nothing
                 If Not groups.TryGetValue(key, g) Then
@@ -1079,7 +1093,7 @@ Partial Public Class QueryEngine
         Dim place = Function(side As Boolean) String.Join(",", Enumerable.Range(0, shown.Length).Select(Function(i) If(side, CStr(i), "0")).ToArray())
         Dim layout As String = "34:=" & seq(1, gIds.Count) & vbLf & "37:=" & seq(gIds.Count + 1, rIds.Count) & vbLf &
             "43:=" & String.Join(",", shown.Select(Function(i) CStr(axis.Count + 1 + i)).ToArray()) & vbLf & "46:=" & place(Not layout1) & vbLf & "47:=" & place(layout1) & vbLf &
-            "701:=" & docs(0).LayoutItem(701) & vbLf & "21:=" & docs(0).LayoutItem(21) & vbLf & "22:=" & docs(0).LayoutItem(22)
+            "701:=" & docs(0).LayoutItem(701) & vbLf & "21:=" & docs(0).LayoutItem(21) & vbLf & "22:=" & docs(0).LayoutItem(22) & TotalKeys(docs(0))
         Return Cross(v, New Request("CLMDIJOIN", layout), session)
     End Function
 

@@ -36,6 +36,8 @@ Public NotInheritable Class AddinHost
     Public Sub New()
         Directory.CreateDirectory(temp)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(temp, "config"))
+        ' WebBrowser's engine, as the host sets it: stubs/BrowserEngine, copied beside the tests.
+        Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
         Dim bin As String = Path.GetDirectoryName(New Uri(GetType(AddinHost).Assembly.CodeBase).LocalPath)
 
         DataDir = Path.Combine(temp, "data")
@@ -103,6 +105,11 @@ Public NotInheritable Class AddinHost
     Public Function NewDefinition(ByVal table As String, ByVal ParamArray layout()() As Integer) As Datalizer.Document
         Assert.Equal("", Login())
         Return Run(Function()
+                       ' The add-in holds at most MaxDocCount definitions: earlier tests' oldest ones are closed first, with their windows.
+                       If App.GetDocumentCount() > 4 Then App.frmUtility.AllFormClose(0)
+                       Do While App.GetDocumentCount() > 4
+                           App.DeleteDocumentDoc(App.GetDocument(0).DocName)
+                       Loop
                        If App.cNowDoc.GetJigenSuu(0) > 0 Then App.AddDocument()
                        Dim doc = App.cNowDoc
                        doc.DocumentInit()

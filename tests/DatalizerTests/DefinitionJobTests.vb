@@ -66,6 +66,41 @@ Public Class DefinitionJobTests
         Assert.False(IO.File.Exists(file))
     End Sub
 
+    ' Job 14: a file's update permission toggles; a folder added and renamed in the library dialog takes the file pasted into it and shows its use rights.
+    <Fact>
+    Public Sub RenamedFolderTakesFilesAndRights()
+        SaveRegions("Regions to file")
+        Dim shown As New List(Of Object)
+        host.Dialog = Sub(f)
+                          If TypeOf f Is GroupListDialog Then
+                              AddinHost.Find(Of ListView)(f, "ListView1").Items(0).Checked = True
+                              AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                              Return
+                          End If
+                          Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView_Public")
+                          Dim flag = Function() Split(CStr(AddinHost.Find(Of ListView)(f, "ListView1").SelectedItems(0).Tag), "*@/-*")(8)
+                          SelectFile(f, "Regions to file")
+                          shown.Add(flag())
+                          AddinHost.Find(Of ToolStripItem)(f, "ContextStrip_File_Authtype_Update").PerformClick()
+                          SelectFile(f, "Regions to file")
+                          shown.Add(flag())
+                          AddinHost.Find(Of ToolStripItem)(f, "ContextStrip_File_Copy").PerformClick()
+                          tree.SelectedNode = tree.Nodes(0)
+                          AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_Dir_Add").PerformClick()
+                          tree.Nodes(0).Expand()
+                          Dim folder = tree.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = host.App.cSub.GetDrsumString("COMMON_096"))
+                          GetType(TreeView).GetMethod("OnAfterLabelEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New NodeLabelEditEventArgs(folder, "Filed regions")})
+                          tree.SelectedNode = folder
+                          AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_Dir_Paste").PerformClick()
+                          AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_Dir_Privilege_Use").PerformClick()
+                          shown.Add(tree.SelectedNode.ImageIndex)
+                          AddinHost.Find(Of Button)(f, "Button_Cancel").PerformClick()
+                      End Sub
+        host.Click("button_Open")
+        Assert.Equal(New Object() {"1", "0", 4}, shown.ToArray())
+        Assert.True(IO.File.Exists(Path.Combine(host.DataDir, "_library", "public", "Filed regions", "Regions to file.def")))
+    End Sub
+
     ' Job 16: closing an unsaved definition asks whether to save it; No closes it without saving.
     <Fact>
     Public Sub CloseAsksAndClosesTheDefinition()

@@ -58,7 +58,7 @@ Public Class DesignJobTests
             CloseWindows()
         End Try
         Assert.Equal({"Region", "", "Amount"}, Layout(doc))
-        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
+        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5", "Grand total|2760.9"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
     End Sub
 
     ' Job 23: the start cell set in the property window is where the next run writes the report.
@@ -92,7 +92,7 @@ Public Class DesignJobTests
         Finally
             CloseWindows()
         End Try
-        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
+        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "Grand total|1216.6"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
     End Sub
 
     ' Job 25: a run of a definition that asks for its conditions shows the prompt; the value typed there narrows the report.
@@ -109,7 +109,7 @@ Public Class DesignJobTests
                       End Sub
         host.Click("button_Excute")
         Assert.Equal({"ExtractionConditionInput"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
-        Assert.Equal({"Region|Amount", "North|1007.1"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
+        Assert.Equal({"Region|Amount", "North|1007.1", "Grand total|1007.1"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
     End Sub
 
     ''' <summary>What the item list hands to a drop for these fields: "0,index,name,type,relation,id", as ItemListUtility.GetDragGroup makes it.</summary>
@@ -208,10 +208,10 @@ Public Class DesignJobTests
         Assert.Equal({"Areas(Area groups)"}, listed)
     End Sub
 
-    ' Job 30: an SQL calculated item made in the custom-item window is listed among the definition's fields.
+    ' Job 30: an SQL calculated item made in the custom-item window is listed among the definition's fields and, added to the summary items, is worked out by the server row by row.
     <Fact>
     Public Sub SqlCalculatedItemIsAdded()
-        host.NewDefinition("Sales", {1, 2}, {3, 5})
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
         host.Dialog = Sub(f)
                           AddinHost.Find(Of TextBox)(f, "TextBox_ItemName").Text = "UnitPrice"
                           AddinHost.Find(Of TextBox)(f, "TextBox_SQL").Text = "[Amount] / [Quantity]"
@@ -222,13 +222,17 @@ Public Class DesignJobTests
         Dim groups = host.Run(Function()
                                   host.App.frmUtility.ItemListDialogShow()
                                   Dim tree = AddinHost.Find(Of TreeView)(host.App.frmItemListDialog, "TreeView0")
-                                  Return tree.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(g) g.Text & ":" & String.Join(",", g.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))).ToArray()
+                                  Dim listed = tree.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(g) g.Text & ":" & String.Join(",", g.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))).ToArray()
+                                  tree.SelectedNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)).First(Function(n) n.Text = "UnitPrice")
+                                  AddinHost.Find(Of ToolStripItem)(host.App.frmItemListDialog, "ContextStrip1_AddTotal").PerformClick()
+                                  Return listed
                               End Function)
         CloseWindows()
         Assert.Contains("SQL function item:UnitPrice", groups)
+        Assert.Equal({"Region|Amount|UnitPrice", "East|209.5|55.4", "North|1007.1|97.8", "South|733.8|73.7", "West|810.5|72.3"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())).Take(5).ToArray())
     End Sub
 
-    ' Job 33: a data pattern picked as the display ranking of a field in the item list is kept by the definition for that field.
+    ' Job 33: a data pattern picked as the display ranking of a field in the item list is kept by the definition for that field, and the run shows the field's values in the pattern's order.
     <Fact>
     Public Sub DisplayRankingIsKeptForTheField()
         Dim doc = host.NewDefinition("Sales", {1, 3}, {3, 5})
@@ -247,6 +251,8 @@ Public Class DesignJobTests
         End Try
         Assert.Equal({"GuideDataPatternDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
         Assert.Equal("Backwards", host.Run(Function() doc.GetDisplayRankingData(0, 3)))
+        host.Click("button_Excute")
+        Assert.Equal({"Product|Amount", "P05|61.6", "P04|1817.7", "P03|576", "P02|81.6", "P01|224"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())).Take(6).ToArray())
     End Sub
 
     ' Job 34: the web format given to a summary item (the layout window's Web format, on the first summary item) is kept for that item.
@@ -314,6 +320,8 @@ Public Class DesignJobTests
         End Try
         Assert.Equal({"OutsideMasterDialog", "ExtlistDialog", "GuideItemDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
         Assert.StartsWith("LOCAL" & vbTab & "SalesDB" & vbTab & "Region" & vbTab & "RegionName" & vbTab, host.Run(Function() doc.GetExtMasterSee(2)))
+        host.Click("button_Excute")
+        Assert.Equal({"Region|RegionName|Amount", "East|Eastern area|209.5", "North|Northern area|1007.1"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())).Take(3).ToArray())
     End Sub
 
     ' Job 31: an outside table picked in the expansion items window, with one of its fields checked and applied, joins the definition as an item the item list offers.

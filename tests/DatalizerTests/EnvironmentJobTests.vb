@@ -95,11 +95,12 @@ Public Class EnvironmentJobTests
         End Try
     End Sub
 
-    ' Job 7: a newer client announced by the server is offered; none announced says the client is up to date.
+    ' Job 7: a newer client announced by the server is offered and, accepted, downloaded under its own name; none announced says the client is up to date.
     <Fact>
     Public Sub UpdateCheckOffersTheNewerVersion()
         Assert.Equal("", host.Login())
         Dim versions = Path.Combine(host.DataDir, "versions.txt")
+        Dim download = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Downloads", "V2007_3_02_0001.msi")
         Try
             host.Click("button_Update")
             Dim upToDate = host.Run(Function() "Datalizer for Excel " & host.App.cSub.GetDrsumString("MSG_112"))
@@ -110,8 +111,15 @@ Public Class EnvironmentJobTests
             Dim offer = host.Run(Function() "'V2007_3_02_0001' " & host.App.cSub.GetDrsumString("MSG_113"))
             Assert.Single(host.Messages)
             Assert.StartsWith("MessageBoxForm: " & offer, host.Messages(0))
+            Directory.CreateDirectory(Path.Combine(host.DataDir, "deploy"))
+            File.WriteAllText(Path.Combine(host.DataDir, "deploy", "V2007_3_02_0001.msi"), "package")
+            host.Reply = Function(m) DialogResult.Yes
+            host.Click("button_Update")
+            Assert.Equal("package", File.ReadAllText(download))
         Finally
+            host.Reply = Nothing
             File.Delete(versions)
+            File.Delete(download)
         End Try
     End Sub
 

@@ -72,7 +72,7 @@ Public Class JobTests
     Public Sub RunCrossTabIntoTheSheet()
         Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
         host.Run(Sub() host.App.cmdutil.DefinitionExcute(1, 0))
-        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5"},
+        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5", "Grand total|2760.9"},
                      host.SheetText(host.Run(Function() doc.GetDspSheetName())))
         Assert.Empty(host.Messages)
     End Sub

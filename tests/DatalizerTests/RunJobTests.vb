@@ -27,7 +27,7 @@ Public Class RunJobTests
                      skipped.SetAllRun(0)
                  End Sub)
         host.Click("button_ExcuteAll")
-        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5"}, host.SheetText(host.Run(Function() flagged.GetDspSheetName())))
+        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5", "Grand total|2760.9"}, host.SheetText(host.Run(Function() flagged.GetDspSheetName())))
         Assert.DoesNotContain("Not in the batch", SheetNames())
     End Sub
 
@@ -67,7 +67,7 @@ Public Class RunJobTests
                                  f.Close()
                                  Return r
                              End Function)
-        Assert.Equal({host.Run(Function() doc.GetTeiFileName()), "40", "40", "5", "2"}, shown)
+        Assert.Equal({host.Run(Function() doc.GetTeiFileName()), "40", "40", "6", "2"}, shown)
     End Sub
 
     ' Job 42: clearing the sheet empties the report the run left there.
@@ -231,6 +231,31 @@ Public Class RunJobTests
         Assert.Equal({"Regions for the web", "1"}, host.Run(Function() {host.App.cNowDoc.GetTeiFileName(), CStr(host.App.cNowDoc.GetViewParamOutMode())}))
     End Sub
 
+    ' Job 39 (run): the web run of a definition saved for the web: the server's web condition page answers, the report comes back as a workbook whose sheets are copied into the book.
+    <Fact>
+    Public Sub WebRunCopiesTheResultSheets()
+        Dim doc = host.NewDefinition("Region", {1, 1}, {1, 2})
+        Assert.True(host.Run(Function()
+                                 doc.SetTeiFileName("Regions run on the web")
+                                 Dim ok = New FileControl(host.App).FileCtrl(4, "/Regions run on the web", "")
+                                 host.App.DeleteDocumentFileId(doc.GetFileId())
+                                 Return ok
+                             End Function))
+        host.Dialog = Sub(f)
+                          If TypeOf f Is FileSelectDialog Then
+                              AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Regions run on the web").Selected = True
+                              AddinHost.Find(Of Button)(f, "Button_OK").PerformClick()
+                          Else
+                              Dim waited = Stopwatch.StartNew()
+                              Do While f.Visible AndAlso waited.ElapsedMilliseconds < 10000
+                                  Application.DoEvents()
+                                  Threading.Thread.Sleep(50)
+                              Loop
+                          End If
+                      End Sub
+        host.Click("button_WebOpenExc")
+        Assert.Equal({"Region|RegionName", "East|Eastern area", "West|Western area", "North|Northern area", "South|Southern area"}, host.SheetText("Regions run on the web"))
+    End Sub
     ' Job 44: a workbook saved with a definition to run on opening, opened again: the start-up's auto run (AutoRunPro) logs in with the saved login and runs it.
     <Fact>
     Public Sub AutoRunBookRunsItsDefinition()

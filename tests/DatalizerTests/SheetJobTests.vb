@@ -48,7 +48,7 @@ Public Class SheetJobTests
         Return Nothing
     End Function
 
-    ' Job 49: double-click on a region, Drill down, all values of Product on the same sheet: that region's amount by product.
+    ' Job 49: double-click on a region, Drill down, all values of Product on the same sheet: that region's amount by product, the region shown once (group suppress).
     <Fact>
     Public Sub DrillDownSplitsTheRegionByProduct()
         Dim doc = Report()
@@ -59,7 +59,7 @@ Public Class SheetJobTests
                           AddinHost.Mouse(list, list.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "Product"), "MouseDoubleClick")
                       End Sub
         Click(doc, "A3", Sub(bar) DirectCast(Item(bar.Controls, "Drill down"), CommandBarButton).Execute())
-        Assert.Equal({"Region|Product|Amount", "East|P01|52.5", "East|P02|14.4", "East|P03|80", "East|P04|49.8", "East|P05|12.8"}, Text(doc))
+        Assert.Equal({"Region|Product|Amount", "East|P01|52.5", "|P02|14.4", "|P03|80", "|P04|49.8", "|P05|12.8", "Grand total||209.5"}, Text(doc))
     End Sub
 
     ' Job 50: double-click on a summed value, all columns and Run in the drill-through window: the detail rows behind it on their own sheet.
@@ -91,7 +91,32 @@ Public Class SheetJobTests
         Assert.Contains("1|East|3.5", rows)
     End Sub
 
-    ' Job 52: an item header dragged onto another axis's header (the cell emptied, then filled): the item moves there and the report is redrawn.
+    ' Job 51: Basic format off, then Add item SalesDate on the column header: the report stays at its start cell, each date heads its products once and the regions keep their titles.
+    <Fact>
+    Public Sub ItemMenuAddsAColumnItemWithBasicFormatOff()
+        Dim doc = Report({1, 2}, {2, 3}, {3, 5})
+        Click(doc, "A2", Sub(bar) DirectCast(Item(bar.Controls, "Basic format"), CommandBarButton).Execute(), True)
+        Click(doc, "A2", Sub(bar) DirectCast(Item(bar.Controls, "Add item"), CommandBarComboBox).Choose(1), True)
+        Dim rows = Text(doc)
+        Assert.Equal("SalesDate", host.Run(Function() CStr(host.Excel.ActiveWorkbook.Worksheets(doc.GetDspSheetName()).Range("A2").Value)))
+        Assert.Equal("SalesDate|2024/01/01|||||2024/02/08", rows(0))
+        Assert.Equal({"East", "North", "South", "West"}, rows.Skip(3).Take(4).Select(Function(r) r.Split("|"c)(0)).ToArray())
+        Assert.Empty(host.Messages)
+    End Sub
+
+    ' Job 51: right-click on the summary title under P01, Ranking: the rows the chosen filter pattern keeps (the top 2 regions) become those of P01.
+    <Fact>
+    Public Sub RankingKeepsTheTopRowsOfTheColumn()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {2, 3}, {3, 5})
+        host.Run(Sub() doc.AddFilterPattern(New ArrayList From {String.Join(vbTab, {"", "Top regions", "1", "", "", "", "", "", "1"}), String.Join(vbTab, {"1", "", "DBRANK", "TOP", "RankTop", "1", "rank.count*-/@*2", "", ""}), ""}))
+        host.Click("button_Excute")
+        Dim regions = Function() Text(doc).Skip(2).Take(2).Select(Function(r) r.Split("|"c)(0)).ToArray()
+        Assert.Equal({"North", "West"}, regions())
+        Click(doc, "B3", Sub(bar) DirectCast(Item(bar.Controls, "Ranking..."), CommandBarButton).Execute(), True)
+        Assert.Equal({"East", "West"}, regions())
+    End Sub
+
+    ' Job 52: an item header dragged onto another axis's header (the cell emptied, then filled): the item moves there and the report is redrawn, each product shown once.
     <Fact>
     Public Sub DraggingAHeaderMovesTheItem()
         Dim doc = Report({1, 2}, {2, 3}, {3, 5})
@@ -101,7 +126,7 @@ Public Class SheetJobTests
                      ws.Range("A3").Value = "Product"
                  End Sub)
         Dim rows = Text(doc)
-        Assert.Equal({"Product|Region|Amount", "P01|East|52.5", "P01|North|45.5"}, rows.Take(3).ToArray())
+        Assert.Equal({"Product|Region|Amount", "P01|East|52.5", "|North|45.5"}, rows.Take(3).ToArray())
         Assert.Empty(host.Messages)
     End Sub
 
@@ -130,11 +155,44 @@ Public Class SheetJobTests
         host.Click("toggleBtn_SummarySort")
         Try
             host.Run(Sub() AddinHost.Find(Of RadioButton)(host.App.frmSortTotal, "Radio_sub3").Checked = True)
-            Assert.Equal({"0|Region|Amount", "1|East|209.5", "2|North|1007.1", "3|South|733.8", "4|West|810.5"}, Text(doc))
+            Assert.Equal({"0|Region|Amount", "1|East|209.5", "2|North|1007.1", "3|South|733.8", "4|West|810.5", "-99|Grand total|2760.9"}, Text(doc))
             host.Run(Sub() AddinHost.Find(Of Button)(host.App.frmSortTotal, "Button_Ok").PerformClick())
         Finally
             host.Run(Sub() host.App.frmUtility.AllFormClose(0))
         End Try
-        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5"}, Text(doc))
+        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5", "Grand total|2760.9"}, Text(doc))
+    End Sub
+
+    ' Totals shown for every item (Total Display Partition: Show): a subtotal row after each region's products, the grand total last.
+    <Fact>
+    Public Sub TotalsShowSubtotalsAndTheGrandTotal()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {1, 3}, {3, 5})
+        host.Run(Sub() doc.SetTotalDispId(0))
+        host.Click("button_Excute")
+        Dim rows = Text(doc)
+        Assert.Equal({"East|Subtotal|209.5", "North|P01|45.5"}, rows.Skip(6).Take(2).ToArray())
+        Assert.Equal("Grand total||2760.9", rows.Last())
+    End Sub
+
+    ' Measures shown as ratio, running total and rank (the measure menu's Display entries), down the regions.
+    <Fact>
+    Public Sub MeasuresShowRatioRunningTotalAndRank()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5}, {3, 4}, {3, 6})
+        host.Run(Sub()
+                     doc.SetSortId(3, 2, 0, 2)
+                     doc.SetSortId(3, 2, 1, 3)
+                     doc.SetSortId(3, 2, 2, 4)
+                 End Sub)
+        host.Click("button_Excute")
+        Assert.Equal({"Region|Amount|Quantity|Note", "East|7.59|55|2", "North|36.48|166|3", "South|26.58|248|3", "West|29.36|353|1", "Grand total|100|353"}, Text(doc))
+    End Sub
+
+    ' Two measures side by side with the summary titles in rows: each value keeps its own column after the two title columns.
+    <Fact>
+    Public Sub SideBySideMeasuresKeepTheirColumnsWithTitlesInRows()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5}, {3, 4})
+        host.Run(Sub() doc.SetSyuukeiLayout(0))
+        host.Click("button_Excute")
+        Assert.EndsWith("|Quantity|209.5|55", Text(doc)(1))
     End Sub
 End Class

@@ -29,11 +29,11 @@ Partial Public Class Document
         dtmpCname = ""
         fcount = 0
         dcount = 0
-        ' Walks dimensions from last to first. fcount is the cell offset from JKiten and also
-        ' advances for disabled dimensions, so their slots stay reserved. dcount counts only
-        ' enabled ones and maps back to the dimension index.
-        For ix = 0 To GetJigenSuu(1) - 1
-            If GetMdiActionStatus(4, GetJigenSuu(1) - 1 - ix, XCOL) = CMD_ENABLED Then
+        ' Walks the header columns (dimensions and their master columns) from last to first. fcount
+        ' is the cell offset from JKiten and also advances for master columns, so their slots stay
+        ' reserved. dcount counts only dimensions and maps back to the dimension index.
+        For ix = 0 To GetJigenSuu(1) - 1 + GetMdiMasterItemCount(1)
+            If GetMdiActionStatus(4, GetJigenSuu(1) - 1 + GetMdiMasterItemCount(1) - ix, XCOL) = CMD_ENABLED Then
                 If GetSortId(1, XCOL, dispinfo.GJigenSuu - 1 - dcount) = 0 Then
                     If GetSyuukeiLayout() = CMD_ENABLED Then
                         ' Cells is relative to JKiten, so Cells(1, 1 - fcount) lies fcount columns
@@ -68,8 +68,8 @@ Partial Public Class Document
         If ret = 0 Then
             fcount = 0
             dcount = 0
-            For ix = 0 To GetJigenSuu(2) - 1
-                If GetMdiActionStatus(5, GetJigenSuu(2) - 1 - ix, XCOL) = CMD_ENABLED Then
+            For ix = 0 To GetJigenSuu(2) - 1 + GetMdiMasterItemCount(2)
+                If GetMdiActionStatus(5, GetJigenSuu(2) - 1 + GetMdiMasterItemCount(2) - ix, XCOL) = CMD_ENABLED Then
                     If GetSortId(2, XCOL, dispinfo.RJigenSuu - 1 - dcount) = 0 Then
                         If GetSyuukeiLayout() = CMD_ENABLED Then
                             dcell = AppClass.ThisApplication.ActiveSheet.Range(dispinfo.JKiten).Cells(1 - fcount - GetJigenJituDispSuu(CELLPAGE), 1)

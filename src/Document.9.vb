@@ -578,6 +578,7 @@ Partial Public Class Document
 
 
         JKitenSt = RngRetu.Address(0, 0)
+        Me.dispinfo.JKiten = JKitenSt
 
         RngRetu = Nothing
 

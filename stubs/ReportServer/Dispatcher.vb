@@ -203,8 +203,10 @@ Partial Public Class Dispatcher
                 Return Profile(req, session)
             Case "SQLFUNC"
                 r = WithCode(session)
-                r.AddXml("category", "")
-                r.AddXml("data", "")
+                For Each part As String In New String() {"category", "data"}
+                    Dim e As XmlNode = Admin("sqlfunc").SelectSingleNode(part)
+                    r.AddXml(part, If(e Is Nothing, "", e.InnerXml))
+                Next
                 Return r
             Case "SVRCHK"
                 r = WithCode(session)
@@ -294,8 +296,9 @@ Partial Public Class Dispatcher
         Return r
     End Function
 
-    ''' <summary>users.csv: user,password,group,edition,admin. The password column holds the form
-    ''' the client sends (PassWordEncryption2 of the password), compared as it arrives.</summary>
+    ''' <summary>users.csv: user,password,group,edition,admin,expires. The password column holds the form
+    ''' the client sends (PassWordEncryption2 of the password), compared as it arrives; expires is the
+    ''' day the password runs out (yyyy-MM-dd, empty for never).</summary>
     Private Function ReadUsers() As List(Of String())
         Return QueryEngine.ReadCsv(Path.Combine(dataDir, "users.csv"))
     End Function
@@ -316,7 +319,10 @@ Partial Public Class Dispatcher
                 SyncLock sessions
                     sessions(s.Code) = s
                 End SyncLock
-                Dim r As Reply = SessionReply(s)
+                ' From the day it expires the password must be changed (C2140); in the week before, the user is warned (C2150).
+                Dim left As Integer = If(u.Length > 5 AndAlso u(5).Length > 0, CInt((Date.Parse(u(5)) - Date.Today).TotalDays), 8)
+                Dim r As Reply = SessionReply(s, If(left <= 0, "C2140", If(left <= 7, "C2150", "")))
+                If left > 0 AndAlso left <= 7 Then r.Add("passwordLimit", CStr(left))
                 r.Add("version", req.Item("RS_VERSION"))
                 r.Add("nickName", s.User)
                 Return r
@@ -334,6 +340,7 @@ Partial Public Class Dispatcher
             If users(i)(0) = req.Item("RS_USER") AndAlso users(i)(0) = session.User Then
                 If users(i)(1) <> req.Item("RS_OLDPWD") Then Exit For
                 users(i)(1) = req.Item("RS_NEWPWD")
+                If users(i).Length > 5 Then users(i)(5) = ""
                 found = True
             End If
         Next
@@ -347,8 +354,9 @@ Partial Public Class Dispatcher
     End Function
 
     ''' <summary>What the client stores from a login, and again from a password change.</summary>
-    Private Function SessionReply(ByVal s As Session) As Reply
-        Dim r As Reply = WithCode(s)
+    Private Function SessionReply(ByVal s As Session, Optional ByVal status As String = "") As Reply
+        Dim r As New Reply(status)
+        r.Add("RS_ACD", s.Code)
         r.Add("edition", s.Edition)
         r.Add("groupList", s.Groups)
         r.Add("authGroup", s.Admin)
@@ -656,7 +664,7 @@ Partial Public Class Dispatcher
         r.Add("CRSSumedRows", CStr(x.SummedRows))
         r.Add("colIndex", "0," & String.Join(",", x.ColIndex.ToArray()))
         r.Add("rowIndex", "0," & String.Join(",", x.RowIndex.ToArray()))
-        r.Add("rankSortIndex", "")
+        r.Add("rankSortIndex", x.SortMark)
         ' The header columns and rows of the outside masters, and whether the summary titles offer Ranking (QueryEngine.Master.vb).
         r.Add("rowAttr", QueryEngine.MasterAttr(req, 34, 0, True))
         r.Add("colAttr", QueryEngine.MasterAttr(req, 37, 64, True))
@@ -1534,19 +1542,20 @@ Partial Public Class Dispatcher
             For Each f As Integer In QueryEngine.MeasureIds(t, docs(k))
                 Dim id As String = positions(k) & "_" & f
                 Dim jf As XmlElement = Nothing
+                Dim name As String = If(f <= t.Names.Count, t.Names(f - 1), QueryEngine.CalcItemName(docs(k), f))
                 If Not stored.TryGetValue(id, jf) Then
                     jf = info.CreateElement("joinField")
                     Dim attrs() As String = {"bgcolor", "", "enabled", "1", "id", id, "sumtype", "", "type", "SUM"}
                     For a As Integer = 0 To attrs.Length - 1 Step 2
                         jf.SetAttribute(attrs(a), attrs(a + 1))
                     Next
-                    jf.AppendChild(info.CreateElement("title")).InnerText = t.Names(f - 1)
+                    jf.AppendChild(info.CreateElement("title")).InnerText = name
                     jf.AppendChild(info.CreateElement("comment"))
                     Dim src As XmlElement = CType(jf.AppendChild(info.CreateElement("srcField")), XmlElement)
                     src.SetAttribute("external", "")
-                    src.SetAttribute("srcTitle", t.Names(f - 1))
+                    src.SetAttribute("srcTitle", name)
                     src.SetAttribute("sumtype", "")
-                    src.SetAttribute("type", t.Types(f - 1))
+                    src.SetAttribute("type", If(f <= t.Types.Count, t.Types(f - 1), "NUMERIC"))
                     src.InnerText = CStr(f)
                     jf.AppendChild(info.CreateElement("format"))
                 End If
@@ -1693,6 +1702,8 @@ Partial Public Class Dispatcher
             r.Add("colCount", CStr(x.ColCount))
             r.Add("colIndex", "0," & String.Join(",", x.ColIndex.ToArray()))
             r.Add("rowIndex", "0," & String.Join(",", x.RowIndex.ToArray()))
+            r.Add("rowAttr", QueryEngine.MasterAttr(docs(0), 34, 0, True))
+            r.Add("colAttr", QueryEngine.MasterAttr(docs(0), 37, 64, True))
             r.Add("data", JoinLines(x.Rows, 0, x.Rows.Count))
             r.Add("next", "0")
             titles.Add(title)

@@ -5,7 +5,11 @@ Imports System.Xml
 
 Partial Public Class QueryEngine
 
-    Private Const Aggregates As String = "\b(SUM|COUNT|AVG|MAX|MIN)\s*\(([^()]*)\)"
+    Private Const Aggregates As String = "\b(SUM|COUNT|AVG|MAX|MIN)\s*\(((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!)))\)"
+
+    ''' <summary>The functions a calculation may use (those the formula dialogs insert), each with its number of values.</summary>
+    Private Shared ReadOnly Functions As New Dictionary(Of String, Integer) From {
+        {"ROUND", 2}, {"MOD", 2}, {"IF", 3}, {"ABS", 1}, {"INT", 1}, {"SQRT", 1}, {"EXP", 1}, {"PI", 0}, {"POWER", 2}, {"LN", 1}, {"LOG", 1}, {"SIGN", 1}}
 
     ''' <summary>
     ''' An item worked out per group into column Column: an SQL function item with aggregates
@@ -45,19 +49,12 @@ Partial Public Class QueryEngine
     ''' PostTerm).
     ''' </summary>
     Private Function WithCalcItems(ByVal t As Table, ByVal req As Request) As Table
-        Dim recs As New List(Of String())
-        For Each key As Integer In New Integer() {849, 850, 848}
-            For Each r As String In req.LayoutItem(key).Split({Delimiter}, StringSplitOptions.None).Skip(1)
-                Dim f() As String = (r & New String(ControlChars.Tab, 5)).Split(ControlChars.Tab)
-                recs.Add({If(key = 848, "ptn", "sql"), f(0), f(1), f(2), f(3), f(5)})
-            Next
-        Next
-        Dim post() As String = req.LayoutItem(550).Split(ControlChars.Tab)
-        For i As Integer = 1 To post.Length - 4 Step 6
-            recs.Add({"post", post(i), post(i + 1), post(i + 3)})
-        Next
+        Dim recs As List(Of String()) = CalcRecords(req)
         Dim keys() As Integer = {34, 37, 43}
         Dim used As List(Of List(Of String)) = keys.Select(Function(k) req.LayoutItem(k).Split(","c).ToList()).ToList()
+        Dim drill As List(Of Integer) = If(CInt(Val(req.LayoutItem(714))) <> 0, IntList(req.LayoutItem(716)), New List(Of Integer))
+        Dim drillIds As List(Of String) = Enumerable.Range(1, Math.Max(0, drill.Count \ 2 - 1)).Select(Function(i) CStr(drill(2 * i) * 100 + drill(2 * i + 1))).ToList()
+        used.Add(drillIds)
         recs = recs.Where(Function(r) used.Any(Function(l) l.Contains(r(1)))).ToList()
         If recs.Count = 0 Then Return t
 
@@ -134,8 +131,76 @@ Partial Public Class QueryEngine
         For Each key As Integer In keys
             req.Layout(key) = String.Join(",", req.LayoutItem(key).Split(","c).Select(Function(id) If(recs.Any(Function(r) r(1) = id), CStr(columnOf(id) + 1), id)))
         Next
+        If drillIds.Count <> 0 Then req.Layout(716) = String.Join(",", drill.Take(2).Concat(drillIds.Select(Function(id) If(recs.Any(Function(r) r(1) = id), columnOf(id) + 1, CInt(id))).SelectMany(Function(n) {n \ 100, n Mod 100})))
         Return x
     End Function
+
+    ''' <summary>The records of the calculated items of a layout (keys 849, 850, 848 and 550): kind, id, name, formula or pattern, then the pattern's unit item and summary method.</summary>
+    Private Shared Function CalcRecords(ByVal req As Request) As List(Of String())
+        Dim recs As New List(Of String())
+        For Each key As Integer In New Integer() {849, 850, 848}
+            For Each r As String In req.LayoutItem(key).Split({Delimiter}, StringSplitOptions.None).Skip(1)
+                Dim f() As String = (r & New String(ControlChars.Tab, 5)).Split(ControlChars.Tab)
+                recs.Add({If(key = 848, "ptn", "sql"), f(0), f(1), f(2), f(3), f(5)})
+            Next
+        Next
+        Dim post() As String = req.LayoutItem(550).Split(ControlChars.Tab)
+        For i As Integer = 1 To post.Length - 4 Step 6
+            recs.Add({"post", post(i), post(i + 1), post(i + 3)})
+        Next
+        Return recs
+    End Function
+
+    ''' <summary>The name of calculated item id of a layout, or Nothing when it has no such item.</summary>
+    Public Shared Function CalcItemName(ByVal req As Request, ByVal id As Integer) As String
+        Return CalcRecords(req).Where(Function(r) r(1) = CStr(id)).Select(Function(r) r(2)).FirstOrDefault()
+    End Function
+
+    ''' <summary>
+    ''' For a layout k of a join: the join columns of its calculated items (Field the item's id),
+    ''' worked out as Cross does (per row, or per group of its axis fields keyIds, those of its
+    ''' axis 1 down and the rest across) into the join's groups that pass its condition.
+    ''' </summary>
+    Private Sub JoinCalcItems(ByVal t As Table, ByVal doc As Request, ByVal cols As List(Of JoinColumn), ByVal k As Integer, ByVal groups As Dictionary(Of String, Object()), ByVal first As Integer,
+                              ByVal keyIds As List(Of Integer), ByVal passing As HashSet(Of String), ByVal session As Session)
+        Dim own As List(Of Integer) = Enumerable.Range(0, cols.Count).Where(Function(c) cols(c).Doc = k AndAlso CalcItemName(doc, cols(c).Field) IsNot Nothing).ToList()
+        If own.Count = 0 Then Return
+        Dim copy As New Request(doc.Command, "")
+        copy.Keys = New Dictionary(Of String, String)(doc.Keys)
+        copy.Layout = New Dictionary(Of Integer, String)(doc.Layout)
+        copy.Layout(43) = String.Join(",", IntList(doc.LayoutItem(43)).Concat(own.Select(Function(c) cols(c).Field)))
+        Dim x As Table = WithCalcItems(t, copy)
+        Dim columnOf As Dictionary(Of Integer, Integer) = IntList(doc.LayoutItem(43)).Concat(own.Select(Function(c) cols(c).Field)).Zip(IntList(copy.LayoutItem(43)), Function(a, b) New KeyValuePair(Of Integer, Integer)(a, b - 1)).GroupBy(Function(p) p.Key).ToDictionary(Function(p) p.Key, Function(p) p.First().Value)
+        Dim n1 As Integer = AxisIds(t, doc, 34, 0).Count
+        Dim gIds As List(Of Integer) = keyIds.Take(n1).ToList()
+        Dim rIds As List(Of Integer) = keyIds.Skip(n1).ToList()
+        Dim calc As New Dictionary(Of String, Group)
+        For Each row As Object() In Filter(x, doc.Item("RS_WHERE"), doc.Item("RS_LINK"), session)
+            Dim key As String = KeyOf(x, row, gIds) & ChrW(2) & KeyOf(x, row, rIds)
+            Dim g As Group = Nothing
+            If Not calc.TryGetValue(key, g) Then
+                g = New Group() With {.Row = row, .Sums = New Decimal(x.Names.Count - 1) {}, .Counts = New Integer(x.Names.Count - 1) {}, .Maxs = New Decimal(x.Names.Count - 1) {}, .Mins = New Decimal(x.Names.Count - 1) {}}
+                calc(key) = g
+            End If
+            For c As Integer = 0 To x.Names.Count - 1
+                If row(c) Is Nothing Then Continue For
+                g.Counts(c) += 1
+                If Not TypeOf row(c) Is Decimal Then Continue For
+                g.Sums(c) += CDec(row(c))
+                If g.Counts(c) = 1 OrElse CDec(row(c)) > g.Maxs(c) Then g.Maxs(c) = CDec(row(c))
+                If g.Counts(c) = 1 OrElse CDec(row(c)) < g.Mins(c) Then g.Mins(c) = CDec(row(c))
+            Next
+        Next
+        CalcGroups(x, copy, calc, gIds, rIds)
+        For Each pair As KeyValuePair(Of String, Group) In calc
+            Dim values As Object() = Nothing
+            Dim key As String = pair.Key.Replace(ChrW(2), "")
+            If (passing IsNot Nothing AndAlso Not passing.Contains(key)) OrElse Not groups.TryGetValue(key, values) Then Continue For
+            For Each c As Integer In own
+                If pair.Value.Counts(columnOf(cols(c).Field)) <> 0 Then values(first + c) = pair.Value.Sums(columnOf(cols(c).Field))
+            Next
+        Next
+    End Sub
 
     ''' <summary>A per-row formula whose [id] terms name the columns of the items.</summary>
     Private Shared Function RowCalc(ByVal formula As String, ByVal columnOf As Dictionary(Of String, Integer)) As JoinColumn
@@ -153,6 +218,69 @@ Partial Public Class QueryEngine
         Catch ex As InvalidCastException
             Throw New QueryException("C4030", "The calculation " & c.Calc & " uses an item that is not a number.")
         End Try
+    End Function
+
+    ''' <summary>
+    ''' A function term of a calculation: ROUND(value, digits), MOD(value, divisor), IF(condition,
+    ''' then, else; the condition true when not 0, or two values compared by =, &lt;&gt;, !=, &lt;, &gt;, &lt;=, &gt;=),
+    ''' ABS, INT (down to a whole number), SQRT, EXP, PI(), POWER(value, exponent), LN, LOG (base 10)
+    ''' and SIGN. Nothing when a value it needs is empty or it has no result.
+    ''' </summary>
+    Private Shared Function CalcFunction(ByVal c As JoinColumn, ByVal g As Object(), ByVal offset As Integer, ByRef pos As Integer) As Decimal?
+        Dim s As String = c.Calc
+        Dim start As Integer = pos
+        While pos < s.Length AndAlso Char.IsLetter(s(pos))
+            pos += 1
+        End While
+        Dim name As String = s.Substring(start, pos - start).ToUpperInvariant()
+        Dim args As New List(Of Decimal?)
+        If Peek(s, pos) <> "("c Then Throw New QueryException("C4030", "The calculation " & s & " could not be read at: " & s.Substring(start))
+        pos += 1
+        Do While Peek(s, pos) <> ")"c OrElse args.Count > 0
+            args.Add(CalcCompare(c, g, offset, pos))
+            If Peek(s, pos) <> ","c Then Exit Do
+            pos += 1
+        Loop
+        If Peek(s, pos) <> ")"c Then Throw New QueryException("C4030", "A "")"" is missing in the calculation " & s)
+        pos += 1
+        If Not Functions.ContainsKey(name) OrElse Functions(name) <> args.Count Then Throw New QueryException("C4030", "The calculation " & s & " uses " & name & " with " & args.Count & " values, which this server does not work out.")
+        If name = "IF" Then Return If(args(0).GetValueOrDefault() <> 0, args(1), args(2))
+        If name = "PI" Then Return CDec(Math.PI)
+        If args.Any(Function(a) Not a.HasValue) Then Return Nothing
+        Dim v As Decimal = args(0).Value
+        Dim r As Double
+        Select Case name
+            Case "ROUND"
+                Dim digits As Integer = CInt(Math.Max(-28D, Math.Min(28D, Math.Truncate(args(1).Value))))
+                If digits >= 0 Then Return Math.Round(v, digits, MidpointRounding.AwayFromZero)
+                Dim p As Decimal = CDec(10 ^ -digits)
+                Return Math.Round(v / p, MidpointRounding.AwayFromZero) * p
+            Case "MOD" : Return If(args(1).Value = 0, Nothing, CType(v Mod args(1).Value, Decimal?))
+            Case "ABS" : Return Math.Abs(v)
+            Case "INT" : Return Math.Floor(v)
+            Case "SIGN" : Return Math.Sign(v)
+            Case "SQRT" : r = Math.Sqrt(v)
+            Case "EXP" : r = Math.Exp(v)
+            Case "POWER" : r = Math.Pow(v, args(1).Value)
+            Case "LN" : r = Math.Log(v)
+            Case "LOG" : r = Math.Log10(v)
+        End Select
+        If Double.IsNaN(r) OrElse Math.Abs(r) > 7.9E+28 Then Return Nothing
+        Return CDec(r)
+    End Function
+
+    ''' <summary>A value of a function, or two values compared: 1 when the comparison holds, else 0.</summary>
+    Private Shared Function CalcCompare(ByVal c As JoinColumn, ByVal g As Object(), ByVal offset As Integer, ByRef pos As Integer) As Decimal?
+        Dim v As Decimal? = CalcSum(c, g, offset, pos)
+        Peek(c.Calc, pos)
+        Dim at As Integer = pos
+        Dim op As String = {"<>", "!=", "<=", ">=", "=", "<", ">"}.FirstOrDefault(Function(o) String.CompareOrdinal(c.Calc, at, o, 0, o.Length) = 0)
+        If op Is Nothing Then Return v
+        pos += op.Length
+        Dim w As Decimal? = CalcSum(c, g, offset, pos)
+        If Not v.HasValue OrElse Not w.HasValue Then Return Nothing
+        Dim order As Integer = v.Value.CompareTo(w.Value)
+        Return If(If(op = "!=", order <> 0, (op.Contains("<") AndAlso order < 0) OrElse (op.Contains(">") AndAlso order > 0) OrElse (op.Contains("=") AndAlso order = 0)), 1D, 0D)
     End Function
 
     ''' <summary>

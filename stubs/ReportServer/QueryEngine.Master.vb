@@ -106,6 +106,24 @@ Partial Public Class QueryEngine
     End Function
 
     ''' <summary>
+    ''' Key 825 of a join's table (QueryEngine.Join), as a layout line: the first layout's master records
+    ''' of the fields on its axes (axis, its shown axis fields in column order), each renumbered to its column.
+    ''' </summary>
+    Private Shared Function JoinMasters(ByVal doc As Request, ByVal axis As List(Of Integer)) As String
+        Dim recs As New List(Of String)
+        For Each rec As String In doc.LayoutItem(825).Split({Delimiter}, StringSplitOptions.None).Skip(1)
+            Dim f() As String = rec.Split(ControlChars.Tab)
+            Dim parts() As String = f(0).Split(","c)
+            Dim at As Integer = axis.IndexOf(CInt(Val(parts(0))))
+            If at < 0 Then Continue For
+            parts(0) = CStr(at + 1)
+            f(0) = String.Join(",", parts)
+            recs.Add(String.Join(ControlChars.Tab, f))
+        Next
+        Return vbLf & "825:=" & recs.Count & String.Concat(recs.Select(Function(r) Delimiter & r))
+    End Function
+
+    ''' <summary>
     ''' The field ids of key 34 or 37; for key 716 the columns of a list that List takes from it
     ''' (pairs id\100,id mod 100 after the count, when key 714 is set), else Nothing.
     ''' </summary>

@@ -108,6 +108,7 @@ Partial Public Class QueryEngine
                     Dim g As Group = pair.Value
                     For c As Integer = 0 To t.Names.Count - 1
                         If g.Counts(c) = 0 Then Continue For
+                        Merge(m, g, c)
                         If m.Counts(c) = 0 OrElse g.Maxs(c) > m.Maxs(c) Then m.Maxs(c) = g.Maxs(c)
                         If m.Counts(c) = 0 OrElse g.Mins(c) < m.Mins(c) Then m.Mins(c) = g.Mins(c)
                         m.Sums(c) += g.Sums(c)

@@ -535,14 +535,14 @@ Partial Public Class QueryEngine
         Return list
     End Function
 
-    ''' <summary>The visible measure ids: key 43, skipping those whose SortId2 (key 28, from 128) is 1.</summary>
+    ''' <summary>The visible measure ids (fields or calculated items): key 43, skipping those whose SortId2 (key 28, from 128) is 1.</summary>
     Public Shared Function MeasureIds(ByVal t As Table, ByVal req As Request) As List(Of Integer)
         Dim ids As List(Of Integer) = IntList(req.LayoutItem(43))
         Dim hide As List(Of Integer) = IntList(req.LayoutItem(28))
         Dim list As New List(Of Integer)
         For i As Integer = 0 To ids.Count - 1
             If At(hide, 128 + i) = 1 Then Continue For
-            CheckField(t, ids(i))
+            If CalcItemName(req, ids(i)) Is Nothing Then CheckField(t, ids(i))
             list.Add(ids(i))
         Next
         Return list
@@ -632,8 +632,9 @@ Partial Public Class QueryEngine
         Return list
     End Function
 
-    ''' <summary>A group's value of a field by summary method (key 27 from 128): 1 maximum, 9 minimum, 2 average, 3 count, else the sum; the count for text.</summary>
+    ''' <summary>A group's value of a field by summary method (key 27 from 128): 1 maximum, 9 minimum, 2 average, 3 count, 4 to 8, 10 and 11 by MethodValue, else the sum; the count (or 8) for text.</summary>
     Private Shared Function Summary(ByVal g As Group, ByVal col As Integer, ByVal how As Integer, ByVal numeric As Boolean) As Decimal
+        If how >= 4 AndAlso how <= 11 AndAlso how <> 9 AndAlso (numeric OrElse how = 8) Then Return MethodValue(g, col, how)
         If Not numeric OrElse how = 3 Then Return g.Counts(col)
         Select Case how
             Case 1 : Return g.Maxs(col)
@@ -706,6 +707,7 @@ Partial Public Class QueryEngine
             For c As Integer = 0 To t.Names.Count - 1
                 If row(c) Is Nothing Then Continue For
                 g.Counts(c) += 1
+                Note(g, c, row(c))
                 If Not TypeOf row(c) Is Decimal Then Continue For
                 g.Sums(c) += CDec(row(c))
                 If g.Counts(c) = 1 OrElse CDec(row(c)) > g.Maxs(c) Then g.Maxs(c) = CDec(row(c))
@@ -749,9 +751,11 @@ Partial Public Class QueryEngine
         Dim sOrder As Integer = CInt(Val(req.LayoutItem(If(Val(req.LayoutItem(54)) = 0, 56, 57))))
         Dim sAt As Integer = CInt(Val(req.LayoutItem(53))) - 1
         Dim sBasis As List(Of Object()) = If(sDir = 1, rKeys, gKeys)
+        Dim sMark As String = Nothing
         If (sDir = 1 OrElse sDir = 2) AndAlso sOrder <= 1 AndAlso mIds.Count > 0 AndAlso sAt >= 0 AndAlso (sAt < sBasis.Count OrElse sBasis.Count = 0) Then
             Dim sm As Integer = Math.Min(Math.Max(CInt(Val(req.LayoutItem(55))), 0), mIds.Count - 1)
             Dim bk As String = If(sBasis.Count = 0, "", KeyOf(t, sBasis(sAt), If(sDir = 1, rIds, gIds)))
+            sMark = bk
             Dim valueOf As Func(Of Object(), Decimal) = Function(k)
                                                             Dim grp As Group = Nothing
                                                             Dim key As String = If(sDir = 1, KeyOf(t, k, gIds) & ChrW(2) & bk, bk & ChrW(2) & KeyOf(t, k, rIds))
@@ -852,6 +856,7 @@ Partial Public Class QueryEngine
             x.ColIndex.Add(If(j < lead, "0", CStr((j - lead) \ perCol + 1)))
         Next
         FinishTotals(x, req, gLevels, rLevels, mX, mY, n1, headRows, lead, perRow, perCol)
+        x.SortMark = SortMark(t, req, x, sMark, gKeys, gIds, rKeys, rIds, mX, mY)
         Return x
     End Function
 
@@ -983,8 +988,8 @@ Partial Public Class QueryEngine
         Next
         For Each part As String In rec(7).Split({"*@-*/-*"}, StringSplitOptions.None)
             Dim nv() As String = part.Split({"*-/@*"}, StringSplitOptions.None)
-            ' The value comes as a condition literal ("..."-quoted for text, as Ranking writes it).
-            If nv.Length = 2 AndAlso Val(nv(0)) >= 1 AndAlso Val(nv(0)) <= t.Names.Count Then targets.Add({nv(0), ParseValue(nv(1), 0, False)})
+            ' The value comes as a condition literal ("..."-quoted for text, as Ranking writes it); a blank one sets no target.
+            If nv.Length = 2 AndAlso nv(1).Length > 0 AndAlso Val(nv(0)) >= 1 AndAlso Val(nv(0)) <= t.Names.Count Then targets.Add({nv(0), ParseValue(nv(1), 0, False)})
         Next
         Dim arg As Func(Of String, String) = Function(name) If(args.ContainsKey(name), args(name), "")
         Dim m As Integer = Math.Min(Math.Max(CInt(Val(arg("sortTarget.sumIndex"))), 0), mIds.Count - 1)
@@ -1077,6 +1082,7 @@ Partial Public Class QueryEngine
                     If value IsNot Nothing Then g(axis.Count + c) = CDec(If(g(axis.Count + c), 0D)) + If(TypeOf value Is Decimal, CDec(value), 1D)
                 Next
             Next
+            JoinCalcItems(t, docs(k), cols, k, groups, axis.Count, ids.GetRange(0, Math.Min(ids.Count, axis.Count)), passing, session)
             counts.Add(New Integer() {own.Count, cols.Count, own.Count, cols.Count, t.Rows.Count, rows.Count})
         Next
         For Each g As Object() In groups.Values
@@ -1093,14 +1099,14 @@ Partial Public Class QueryEngine
         Dim place = Function(side As Boolean) String.Join(",", Enumerable.Range(0, shown.Length).Select(Function(i) If(side, CStr(i), "0")).ToArray())
         Dim layout As String = "34:=" & seq(1, gIds.Count) & vbLf & "37:=" & seq(gIds.Count + 1, rIds.Count) & vbLf &
             "43:=" & String.Join(",", shown.Select(Function(i) CStr(axis.Count + 1 + i)).ToArray()) & vbLf & "46:=" & place(Not layout1) & vbLf & "47:=" & place(layout1) & vbLf &
-            "701:=" & docs(0).LayoutItem(701) & vbLf & "21:=" & docs(0).LayoutItem(21) & vbLf & "22:=" & docs(0).LayoutItem(22) & TotalKeys(docs(0))
+            "701:=" & docs(0).LayoutItem(701) & vbLf & "21:=" & docs(0).LayoutItem(21) & vbLf & "22:=" & docs(0).LayoutItem(22) & TotalKeys(docs(0)) & JoinMasters(docs(0), axis)
         Return Cross(v, New Request("CLMDIJOIN", layout), session)
     End Function
 
     ''' <summary>
     ''' A calculated join column for one group: + - * / and parentheses over numbers and [n...]
-    ''' terms (the column of parameter n; a sign or letter after n is ignored). Nothing when a
-    ''' term is empty or a division is by zero.
+    ''' terms (the column of parameter n; a sign or letter after n is ignored), and the functions of
+    ''' CalcFunction. Nothing when a term is empty or a division is by zero.
     ''' </summary>
     Private Shared Function Calculate(ByVal c As JoinColumn, ByVal g As Object(), ByVal offset As Integer) As Object
         Dim pos As Integer = 0
@@ -1161,6 +1167,7 @@ Partial Public Class QueryEngine
             If Not c.Params.TryGetValue(n, col) OrElse col < 0 OrElse g(offset + col) Is Nothing Then Return Nothing
             Return CDec(g(offset + col))
         End If
+        If Char.IsLetter(ch) Then Return CalcFunction(c, g, offset, pos)
         Dim start As Integer = pos
         While pos < s.Length AndAlso (Char.IsDigit(s(pos)) OrElse s(pos) = "."c)
             pos += 1

@@ -232,6 +232,30 @@ Public Class DesignJobTests
         Assert.Equal({"Region|Amount|UnitPrice", "East|209.5|55.4", "North|1007.1|97.8", "South|733.8|73.7", "West|810.5|72.3"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())).Take(5).ToArray())
     End Sub
 
+    ' Job 30 (functions): an SQL calculated item whose formula rounds, with a function picked from the server's function list, a ratio of sums is worked out by the server per group.
+    <Fact>
+    Public Sub SqlCalculatedItemWithAFunctionRuns()
+        Dim doc = host.NewDefinition("Sales", {1, 2})
+        host.Dialog = Sub(f)
+                          AddinHost.Find(Of TextBox)(f, "TextBox_ItemName").Text = "AvgPrice"
+                          AddinHost.Find(Of ComboBox)(f, "ComboBox_Sqlguidecategory").SelectedItem = "Numbers"
+                          Dim list = AddinHost.Find(Of ListView)(f, "ListView_Sqlguidelist")
+                          list.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "ROUND").Selected = True
+                          AddinHost.Mouse(list, list.SelectedItems(0), "MouseDoubleClick")
+                          Dim sql = AddinHost.Find(Of TextBox)(f, "TextBox_SQL")
+                          sql.Text = sql.Text.Replace("value", "SUM([Amount]) / SUM([Quantity])").Replace("digits", "1")
+                          AddinHost.Find(Of ComboBox)(f, "ComboBox_Model").SelectedItem = "NUMERIC"
+                          AddinHost.Find(Of Button)(f, "Button_Set").PerformClick()
+                      End Sub
+        host.Click("button_Custom")
+        host.Run(Sub()
+                     doc.DspDeleteJigen(0, doc.GetJigenIdToIndex(2001))
+                     doc.DspInsertJigen(3, doc.GetJigenSuu(3))
+                 End Sub)
+        host.Click("button_Excute")
+        Assert.Equal({"Region|AvgPrice", "East|3.8", "North|9.1", "South|8.9", "West|7.7"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())).Take(5).ToArray())
+    End Sub
+
     ' Job 33: a data pattern picked as the display ranking of a field in the item list is kept by the definition for that field, and the run shows the field's values in the pattern's order.
     <Fact>
     Public Sub DisplayRankingIsKeptForTheField()

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports Datalizer
 
-''' <summary>Jobs 2 and 4 to 10: the server list, the password, the language, the settings, the update check, help, version and the Office lock-down.</summary>
+''' <summary>Jobs 1, 2 and 4 to 10: the expired password, the server list, the password, the language, the settings, the update check, help, version and the Office lock-down.</summary>
 <Collection("Addin")>
 Public Class EnvironmentJobTests
     Private ReadOnly host As AddinHost
@@ -57,6 +57,36 @@ Public Class EnvironmentJobTests
             Assert.Contains("demo," & expected & ",", File.ReadAllText(users))
             Assert.Equal(1, host.Run(Function() host.App.cSub.OutPara1))
         Finally
+            File.WriteAllText(users, before)
+            host.Run(Sub() host.App.cSub.PassWord = host.App.cSub.PassWordEncryption2(0, "demo"))
+        End Try
+    End Sub
+
+    ' Job 1: a password past its day is changed at login and the new one logs in next time; in the week before, the login only warns.
+    <Fact>
+    Public Sub ExpiredPasswordIsChangedAtLogin()
+        Dim users = Path.Combine(host.DataDir, "users.csv")
+        Dim before = File.ReadAllText(users)
+        Dim confirm = host.Run(Function() host.App.cSub.GetDrsumString("MSG_001"))
+        host.Reply = Function(m) If(m = confirm, DialogResult.Yes, DialogResult.No)
+        Try
+            host.Run(Sub() If host.App.cSub.LoginStatus = 2 Then host.App.cmdutil.Logout())
+            File.WriteAllText(users, before.Replace(",sales,1,1,", ",sales,1,1,2000-01-01"))
+            host.Dialog = Sub(f)
+                              AddinHost.Find(Of TextBox)(f, "TextBox_NewPass").Text = "Secret-12"
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Confirm").Text = "Secret-12"
+                              AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                          End Sub
+            Assert.Equal("", host.Login())
+            host.Run(Sub() host.App.cmdutil.Logout())
+            Assert.Equal("", host.Login("demo", "Secret-12"))
+            host.Run(Sub() host.App.cmdutil.Logout())
+            File.WriteAllText(users, before.Replace(",sales,1,1,", ",sales,1,1," & Date.Today.AddDays(3).ToString("yyyy-MM-dd")))
+            host.Messages.Clear()
+            Assert.Equal("", host.Login())
+            Assert.Equal({"MessageBoxForm: " & host.Run(Function() host.App.cSub.GetDrsumString("MSG_053") & "3" & host.App.cSub.GetDrsumString("MSG_054"))}, host.Messages)
+        Finally
+            host.Reply = Nothing
             File.WriteAllText(users, before)
             host.Run(Sub() host.App.cSub.PassWord = host.App.cSub.PassWordEncryption2(0, "demo"))
         End Try

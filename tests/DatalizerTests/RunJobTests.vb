@@ -206,6 +206,51 @@ Public Class RunJobTests
         Assert.Equal({"Region|RegionName", "East|Eastern area", "West|Western area", "North|Northern area", "South|Southern area"}, host.SheetText("Compound to run"))
     End Sub
 
+    ' Job 48 (joined): a compound report of two definitions run as a join, the first's Region linked to an outside master, the second with an SQL calculated item: the master's column stands beside Region, the item is worked out per region.
+    <Fact>
+    Public Sub JoinedCompoundShowsTheMasterColumn()
+        For Each part In {"Joined amounts", "Joined quantities"}
+            Dim doc = host.NewDefinition("Sales", {1, 2}, {3, If(part = "Joined amounts", 5, 4)})
+            If part = "Joined quantities" Then
+                host.Dialog = Sub(f)
+                                  AddinHost.Find(Of TextBox)(f, "TextBox_ItemName").Text = "AvgPrice"
+                                  AddinHost.Find(Of TextBox)(f, "TextBox_SQL").Text = "ROUND(SUM([Amount]) / SUM([Quantity]), 1)"
+                                  AddinHost.Find(Of Button)(f, "Button_Set").PerformClick()
+                              End Sub
+                host.Click("button_Custom")
+                host.Dialog = Nothing
+                host.Run(Sub()
+                             doc.DspDeleteJigen(0, doc.GetJigenIdToIndex(2001))
+                             doc.DspInsertJigen(3, doc.GetJigenSuu(3))
+                         End Sub)
+            End If
+            Assert.True(host.Run(Function()
+                                     If part = "Joined amounts" Then doc.SetExtMasterSee(2, String.Join(vbTab, {"LOCAL", "SalesDB", "Region", "RegionName", "RegionName", "", "", "1", "1", "1", "1"}))
+                                     doc.SetTeiFileName(part)
+                                     doc.SetDspSheetName(part)
+                                     Dim saved = New FileControl(host.App).FileCtrl(2, "/" & part, "")
+                                     host.App.DeleteDocumentFileId(doc.GetFileId())
+                                     Return saved
+                                 End Function))
+        Next
+        host.Click("button_NewMulti")
+        For Each part In {"Joined amounts", "Joined quantities"}
+            host.Dialog = Sub(f)
+                              AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = part).Selected = True
+                              AddinHost.Find(Of Button)(f, "Button_OK").PerformClick()
+                          End Sub
+            host.Run(Sub() AddinHost.Find(Of ToolStripItem)(host.App.frmMultiLayout, "ToolStrip_Fileinfo_FileSelect").PerformClick())
+        Next
+        host.Dialog = Nothing
+        Try
+            host.Run(Sub() host.App.cMDoc.SetMultiInfoActionType("JOIN_SUM"))
+            host.Click("button_ExcuteMulti")
+        Finally
+            CloseCompound()
+        End Try
+        Assert.Equal({"Region|RegionName|Amount|Quantity|AvgPrice", "East|Eastern area|209.5|55|3.8"}, host.SheetText("Joined quantities").Take(2).ToArray())
+    End Sub
+
     ' Job 39: the web library lists the definitions saved for the web, not the others, and opens the one picked in view mode.
     <Fact>
     Public Sub WebOpenListsAndOpensWebDefinitions()
@@ -290,6 +335,8 @@ Public Class RunJobTests
                                      Dim cell = CStr(opened.Worksheets("Run on opening").Range("A3").Value)
                                      opened.Close(False)
                                      first.Activate()
+                                     ' The auto run's login showed the opened book's sheets; the first book's, hidden at logout, come back for the next tests.
+                                     host.App.cSub.SheetDisplayOrHidden(1)
                                      Return New Object() {ran, host.App.cSub.LoginStatus, cell}
                                  End Function)
             Assert.Equal({CObj(True), CObj(2), CObj("East")}, shown)

@@ -104,6 +104,16 @@ Public Class SheetJobTests
         Assert.Empty(host.Messages)
     End Sub
 
+    ' Job 51 beside an outside master (job 32): after the first run, right-click on the header right of Region's master column, Remove item: Product goes.
+    <Fact>
+    Public Sub ItemMenuFindsTheItemBesideAMasterColumn()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {1, 3}, {3, 5})
+        host.Run(Sub() doc.SetExtMasterSee(2, String.Join(vbTab, {"LOCAL", "SalesDB", "Region", "RegionName", "RegionName", "", "", "1", "1", "1", "1"})))
+        host.Click("button_Excute")
+        Click(doc, "C2", Sub(bar) DirectCast(Item(bar.Controls, "Remove item"), CommandBarButton).Execute(), True)
+        Assert.Equal({"Region|RegionName|Amount", "East|Eastern area|209.5"}, Text(doc).Take(2).ToArray())
+    End Sub
+
     ' Job 51: right-click on the summary title under P01, Ranking: the rows the chosen filter pattern keeps (the top 2 regions) become those of P01.
     <Fact>
     Public Sub RankingKeepsTheTopRowsOfTheColumn()
@@ -194,5 +204,29 @@ Public Class SheetJobTests
         host.Run(Sub() doc.SetSyuukeiLayout(0))
         host.Click("button_Excute")
         Assert.EndsWith("|Quantity|209.5|55", Text(doc)(1))
+    End Sub
+
+    ' Job 51: the measure menu's Summary method, First value for Amount and Distinct count for Quantity: each region's first amount and number of different quantities, the total's over all rows.
+    <Fact>
+    Public Sub MeasureMenuSetsFirstValueAndDistinctCount()
+        Dim doc = Report({1, 2}, {3, 5}, {3, 4})
+        Click(doc, "B2", Sub(bar) DirectCast(Item(bar.Controls, "Summary method"), CommandBarPopup).Controls.OfType(Of CommandBarComboBox).Single().Choose(11), True)
+        Click(doc, "C2", Sub(bar) DirectCast(Item(bar.Controls, "Summary method"), CommandBarPopup).Controls.OfType(Of CommandBarComboBox).Single().Choose(12), True)
+        Assert.Equal({"Region|Amount|Quantity", "East|3.5|10", "North|8|10", "South|112|9", "West|7.2|10", "Grand total|3.5|17"}, Text(doc))
+    End Sub
+
+    ' Job 54 (summary sort by the column of P01, descending): the regions follow P01's amounts and P01's summary title carries the sort mark.
+    <Fact>
+    Public Sub SummarySortMarksTheColumnItGoesBy()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {2, 3}, {3, 5})
+        host.Run(Sub()
+                     doc.SetSyuukeiSSortCId1(1)
+                     doc.SetSyuukeiSSortCId2(1)
+                     doc.SetSyuukeiSSortCId5(1)
+                 End Sub)
+        host.Click("button_Excute")
+        Dim rows = Text(doc)
+        Assert.StartsWith("Region|Amount" & host.Run(Function() host.App.cSub.GetDrsumString("RANSORTINDEX")) & "|Amount|", rows(1))
+        Assert.Equal({"West", "East", "North", "South"}, rows.Skip(2).Take(4).Select(Function(r) r.Split("|"c)(0)).ToArray())
     End Sub
 End Class

@@ -330,4 +330,9 @@ Public Class DataGroupPreviewdialog
 
         End If
     End Function
+
+    ' Closed, it leaves its owner at once: Mono's finalizer would leave it later, laying the owner out when its images may be freed already.
+    Private Sub DataGroupPreviewdialog_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Me.Owner = Nothing
+    End Sub
 End Class

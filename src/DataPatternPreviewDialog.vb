@@ -53,4 +53,10 @@ Public Class DataPatternPreviewDialog
         ' The pattern name and the row count follow the designer title.
         Me.Text = Me.Text & " [" & comID & "] " & ListView1.Items.Count
     End Sub
+
+    ' Closed, it leaves its owner at once: callers show it modal and never dispose it, and Mono's
+    ' finalizer would leave the owner later, laying it out when its images may be freed already.
+    Private Sub DataPatternPreviewDialog_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Me.Owner = Nothing
+    End Sub
 End Class

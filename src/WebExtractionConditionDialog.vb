@@ -118,6 +118,11 @@ Public Class WebExtractionConditionDialog
 
     End Sub
 
+    ' Mono gives the forms a modal dialog disabled back only when its DialogResult is set, which hiding the dialog leaves unset.
+    Private Sub WebExtractionConditionDialog_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        If Not Me.Visible AndAlso Me.Modal Then Me.DialogResult = DialogResult.Cancel
+    End Sub
+
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.Close()
     End Sub

@@ -300,6 +300,8 @@ Public Class RunJobTests
                       End Sub
         host.Click("button_WebOpenExc")
         Assert.Equal({"Region|RegionName", "East|Eastern area", "West|Western area", "North|Northern area", "South|Southern area"}, host.SheetText("Regions run on the web"))
+        ' The dialogs, ended by hiding them, leave no window disabled.
+        Assert.True(host.Run(Function() Application.OpenForms.Cast(Of Form).All(Function(f) f.Enabled)))
     End Sub
     ' Job 44: a workbook saved with a definition to run on opening, opened again: the start-up's auto run (AutoRunPro) logs in with the saved login and runs it.
     <Fact>

@@ -159,10 +159,12 @@ Partial Public Class QueryEngine
     ''' <summary>
     ''' For a layout k of a join: the join columns of its calculated items (Field the item's id),
     ''' worked out as Cross does (per row, or per group of its axis fields keyIds, those of its
-    ''' axis 1 down and the rest across) into the join's groups that pass its condition.
+    ''' axis 1 down and the rest across) into the join's groups that pass its condition. An SQL
+    ''' function item with aggregates becomes an item of the join's table v over hidden columns that
+    ''' take each group's sums, counts, largest and smallest values, so Cross works its totals out.
     ''' </summary>
     Private Sub JoinCalcItems(ByVal t As Table, ByVal doc As Request, ByVal cols As List(Of JoinColumn), ByVal k As Integer, ByVal groups As Dictionary(Of String, Object()), ByVal first As Integer,
-                              ByVal keyIds As List(Of Integer), ByVal passing As HashSet(Of String), ByVal session As Session)
+                              ByVal keyIds As List(Of Integer), ByVal passing As HashSet(Of String), ByVal session As Session, ByVal v As CalcTable)
         Dim own As List(Of Integer) = Enumerable.Range(0, cols.Count).Where(Function(c) cols(c).Doc = k AndAlso CalcItemName(doc, cols(c).Field) IsNot Nothing).ToList()
         If own.Count = 0 Then Return
         Dim copy As New Request(doc.Command, "")
@@ -192,12 +194,46 @@ Partial Public Class QueryEngine
             Next
         Next
         CalcGroups(x, copy, calc, gIds, rIds)
+        Dim hidden As New List(Of Integer())
+        For Each c As Integer In own
+            Dim it As CalcItem = CType(x, CalcTable).Items.FirstOrDefault(Function(i) i.Column = columnOf(cols(c).Field) AndAlso i.Funcs.Count <> 0)
+            If it Is Nothing Then Continue For
+            Dim y As New CalcItem With {.Kind = "sql", .Column = first + c}
+            Dim term = Function(n As Integer, part As Integer, func As String)
+                           y.Funcs.Add(func)
+                           y.Cols.Add(v.Names.Count)
+                           y.Calc.Params(CStr(y.Funcs.Count)) = y.Funcs.Count - 1
+                           hidden.Add({it.Cols(n), part})
+                           v.Names.Add(it.Funcs(n))
+                           v.Types.Add("NUMERIC")
+                           Return "[" & y.Funcs.Count & "]"
+                       End Function
+            y.Calc.Calc = Regex.Replace(it.Calc.Calc, "\[(\d+)\]", Function(m)
+                                                                      Dim n As Integer = CInt(m.Groups(1).Value) - 1
+                                                                      Select Case it.Funcs(n)
+                                                                          Case "AVG" : Return "(" & term(n, 0, "SUM") & "/" & term(n, 1, "SUM") & ")"
+                                                                          Case "COUNT" : Return term(n, 1, "SUM")
+                                                                          Case "MAX" : Return term(n, 2, "MAX")
+                                                                          Case "MIN" : Return term(n, 3, "MIN")
+                                                                      End Select
+                                                                      Return term(n, 0, "SUM")
+                                                                  End Function)
+            v.Items.Add(y)
+        Next
         For Each pair As KeyValuePair(Of String, Group) In calc
             Dim values As Object() = Nothing
             Dim key As String = pair.Key.Replace(ChrW(2), "")
             If (passing IsNot Nothing AndAlso Not passing.Contains(key)) OrElse Not groups.TryGetValue(key, values) Then Continue For
             For Each c As Integer In own
                 If pair.Value.Counts(columnOf(cols(c).Field)) <> 0 Then values(first + c) = pair.Value.Sums(columnOf(cols(c).Field))
+            Next
+            ReDim Preserve values(v.Names.Count - 1)
+            groups(key) = values
+            Dim g As Group = pair.Value
+            For h As Integer = 0 To hidden.Count - 1
+                Dim col As Integer = hidden(h)(0)
+                Dim parts() As Decimal = {g.Sums(col), g.Counts(col), g.Maxs(col), g.Mins(col)}
+                If g.Counts(col) <> 0 OrElse hidden(h)(1) = 1 Then values(v.Names.Count - hidden.Count + h) = parts(hidden(h)(1))
             Next
         Next
     End Sub
@@ -286,9 +322,11 @@ Partial Public Class QueryEngine
     ''' <summary>
     ''' Works out the calculated items of a CalcTable for each group of Cross (keyed axis-1 key,
     ''' ChrW(2), axis-2 key) into its sums: SQL function items with aggregates first, then
-    ''' calculation-pattern items, then post-calculation items, each in its order.
+    ''' calculation-pattern items, then post-calculation items, each in its order. With only set,
+    ''' just those groups (totals among groups) are worked out: a share over the values along its
+    ''' line as their cells are, a running total of a total its own sum.
     ''' </summary>
-    Private Sub CalcGroups(ByVal t As Table, ByVal req As Request, ByVal groups As Dictionary(Of String, Group), ByVal gIds As List(Of Integer), ByVal rIds As List(Of Integer))
+    Private Sub CalcGroups(ByVal t As Table, ByVal req As Request, ByVal groups As Dictionary(Of String, Group), ByVal gIds As List(Of Integer), ByVal rIds As List(Of Integer), Optional ByVal only As Dictionary(Of String, Group) = Nothing)
         Dim x As CalcTable = TryCast(t, CalcTable)
         If x Is Nothing Then Return
         Dim measures As List(Of Integer) = IntList(req.LayoutItem(43))
@@ -296,7 +334,7 @@ Partial Public Class QueryEngine
         For Each kind As String In New String() {"sql", "ptn", "post"}
             For Each item As CalcItem In x.Items.Where(Function(i) i.Kind = kind)
                 Dim results As New Dictionary(Of String, Object)
-                For Each pair As KeyValuePair(Of String, Group) In groups
+                For Each pair As KeyValuePair(Of String, Group) In If(only, groups)
                     Dim g As Group = pair.Value
                     Dim keys() As String = pair.Key.Split(ChrW(2))
                     If kind = "sql" Then
@@ -308,16 +346,18 @@ Partial Public Class QueryEngine
                                 Case "AVG" : vals.Add(If(g.Counts(col) = 0, Nothing, CObj(g.Sums(col) / g.Counts(col))))
                                 Case "MAX" : vals.Add(If(g.Counts(col) = 0, Nothing, CObj(g.Maxs(col))))
                                 Case "MIN" : vals.Add(If(g.Counts(col) = 0, Nothing, CObj(g.Mins(col))))
-                                Case Else : vals.Add(g.Sums(col))
+                                Case Else : vals.Add(If(g.Counts(col) = 0, Nothing, CObj(g.Sums(col))))
                             End Select
                         Next
                         results(pair.Key) = Calculate(item.Calc, vals.ToArray(), 0)
                     ElseIf kind = "ptn" Then
                         Dim unit As Func(Of Group, Decimal) = Function(o) Summary(o, item.Unit, item.How, IsNumeric(t.Types(item.Unit)))
-                        Dim along As List(Of Group) = groups.Where(Function(o) o.Key.Split(ChrW(2))(If(item.Across, 0, 1)) = keys(If(item.Across, 0, 1))).Select(Function(o) o.Value).ToList()
+                        Dim along As List(Of Group) = groups.Where(Function(o) o.Key.Split(ChrW(2))(If(item.Across, 0, 1)) = keys(If(item.Across, 0, 1)) AndAlso Not o.Key.Split(ChrW(2))(If(item.Across, 1, 0)).Contains(TotalMark)).Select(Function(o) o.Value).ToList()
                         If item.Share Then
                             Dim total As Decimal = along.Sum(unit)
                             results(pair.Key) = If(total = 0, Nothing, CObj(unit(g) / total))
+                        ElseIf keys(If(item.Across, 1, 0)).Contains(TotalMark) Then
+                            results(pair.Key) = unit(g)
                         Else
                             Dim ids As List(Of Integer) = If(item.Across, rIds, gIds)
                             Dim desc As List(Of Boolean) = If(item.Across, AxisDescending(req, 37, 64), AxisDescending(req, 34, 0))
@@ -365,7 +405,7 @@ Partial Public Class QueryEngine
         Dim rows As Boolean = term(0) = "G"c
         Dim ids As List(Of Integer) = If(rows, gIds, rIds)
         Dim own As Integer = If(rows, 0, 1)
-        Dim same As IEnumerable(Of KeyValuePair(Of String, Group)) = groups.Where(Function(o) o.Key.Split(ChrW(2))(1 - own) = keys(1 - own))
+        Dim same As IEnumerable(Of KeyValuePair(Of String, Group)) = groups.Where(Function(o) o.Key.Split(ChrW(2))(1 - own) = keys(1 - own) AndAlso Not o.Key.Split(ChrW(2))(own).Contains(TotalMark))
         Select Case term.Substring(1, 1)
             Case "T", "A"
                 Dim level As Integer = If(term(1) = "A"c, 0, Math.Max(0, Math.Min(Math.Max(n, 1), ids.Count - 1)))
@@ -379,7 +419,7 @@ Partial Public Class QueryEngine
                 Dim desc As List(Of Boolean) = If(rows, AxisDescending(req, 34, 0), AxisDescending(req, 37, 64))
                 Dim line As List(Of Group) = same.Where(Function(o) KeyOf(t, o.Value.Row, others) = KeyOf(t, g.Row, others)).Select(Function(o) o.Value).ToList()
                 line.Sort(Function(a, b) CompareKeys(a.Row, b.Row, {ids(at)}.ToList(), {at < desc.Count AndAlso desc(at)}.ToList()))
-                Dim target As Integer = line.IndexOf(g) + If(m.Groups(1).Value = "-", -1, 1) * CInt(m.Groups(2).Value)
+                Dim target As Integer = If(line.Contains(g), line.IndexOf(g) + If(m.Groups(1).Value = "-", -1, 1) * CInt(m.Groups(2).Value), -1)
                 Return If(target >= 0 AndAlso target < line.Count, valueOf(line(target), unit), Nothing)
             Case "V"
                 If n < 1 OrElse n > ids.Count Then Return Nothing

@@ -37,7 +37,8 @@ Partial Public Class QueryEngine
             copy.Layout(p.Key) = p.Value
         Next
         req = copy
-        Dim x As New Table With {.Name = t.Name, .Comment = t.Comment, .TimeStamp = t.TimeStamp}
+        Dim x As Table = If(TypeOf t Is CalcTable, New CalcTable With {.Items = DirectCast(t, CalcTable).Items}, New Table)
+        x.Name = t.Name : x.Comment = t.Comment : x.TimeStamp = t.TimeStamp
         x.Names.AddRange(t.Names)
         x.Types.AddRange(t.Types)
         x.Rows.AddRange(t.Rows)

@@ -63,7 +63,8 @@ Partial Public Class QueryEngine
 
     ''' <summary>
     ''' Adds to kept the groups of the totals that AddTotals put on the axes: for each total of
-    ''' either axis, the groups of its run (crossed with a value or total of the other axis) merged.
+    ''' either axis, the groups of its run (crossed with a value or total of the other axis) merged,
+    ''' its calculated items worked out over them.
     ''' </summary>
     Private Sub TotalGroups(ByVal t As Table, ByVal req As Request, ByVal kept As Dictionary(Of String, Group), ByVal gKeys As List(Of Object()), ByVal gLevels As List(Of Integer), ByVal gIds As List(Of Integer), ByVal rKeys As List(Of Object()), ByVal rLevels As List(Of Integer), ByVal rIds As List(Of Integer))
         If Not gLevels.Concat(rLevels).Any(Function(l) l >= 0) Then Return
@@ -117,10 +118,10 @@ Partial Public Class QueryEngine
                 Next
             Next
         Next
-        CalcGroups(t, req, merged, gIds, rIds)
         For Each pair As KeyValuePair(Of String, Group) In merged
             kept(pair.Key) = pair.Value
         Next
+        CalcGroups(t, req, kept, gIds, rIds, merged)
     End Sub
 
     ''' <summary>

@@ -1038,7 +1038,8 @@ Partial Public Class QueryEngine
     ''' (axis 1, then axis 2, matched by position to the first layout's) and summed into the
     ''' columns; every group of any layout is one row of a table whose columns are the first
     ''' layout's axis fields and the join columns, calculated columns worked out per group. That
-    ''' table is laid out with Cross in the first layout's geometry, the columns as its measures.
+    ''' table (hidden columns after the join columns, see JoinCalcItems) is laid out with Cross in
+    ''' the first layout's geometry, the columns as its measures.
     ''' Counts gets, per layout: groups, columns, groups, columns, table rows, filtered rows.
     ''' </summary>
     Public Function Join(ByVal tables As List(Of Table), ByVal docs As List(Of Request), ByVal cols As List(Of JoinColumn), ByVal session As Session, ByVal counts As List(Of Integer())) As CrossResult
@@ -1047,7 +1048,7 @@ Partial Public Class QueryEngine
         Dim rIds As List(Of Integer) = AxisIds(main, docs(0), 37, 64)
         Dim axis As New List(Of Integer)(gIds)
         axis.AddRange(rIds)
-        Dim v As New Table() With {.Name = main.Name}
+        Dim v As New CalcTable() With {.Name = main.Name}
         For Each id As Integer In axis
             v.Names.Add(main.Names(id - 1))
             v.Types.Add(main.Types(id - 1))
@@ -1082,14 +1083,26 @@ Partial Public Class QueryEngine
                     If value IsNot Nothing Then g(axis.Count + c) = CDec(If(g(axis.Count + c), 0D)) + If(TypeOf value Is Decimal, CDec(value), 1D)
                 Next
             Next
-            JoinCalcItems(t, docs(k), cols, k, groups, axis.Count, ids.GetRange(0, Math.Min(ids.Count, axis.Count)), passing, session)
+            JoinCalcItems(t, docs(k), cols, k, groups, axis.Count, ids.GetRange(0, Math.Min(ids.Count, axis.Count)), passing, session, v)
             counts.Add(New Integer() {own.Count, cols.Count, own.Count, cols.Count, t.Rows.Count, rows.Count})
+        Next
+        ' A calculated column is also an item of v over the sums of its columns, for Cross's totals.
+        For c As Integer = 0 To cols.Count - 1
+            If cols(c).Calc Is Nothing Then Continue For
+            Dim y As New CalcItem With {.Kind = "sql", .Column = axis.Count + c}
+            y.Calc.Calc = cols(c).Calc
+            For Each p As KeyValuePair(Of String, Integer) In cols(c).Params.Where(Function(q) q.Value >= 0)
+                y.Calc.Params(p.Key) = y.Funcs.Count
+                y.Funcs.Add("SUM")
+                y.Cols.Add(axis.Count + p.Value)
+            Next
+            v.Items.Add(y)
         Next
         For Each g As Object() In groups.Values
             For c As Integer = 0 To cols.Count - 1
                 If cols(c).Calc IsNot Nothing Then g(axis.Count + c) = Calculate(cols(c), g, axis.Count)
             Next
-            v.Rows.Add(g)
+            v.Rows.Add(g.Concat(New Object(v.Names.Count - g.Length - 1) {}).ToArray())
         Next
 
         ' The columns are placed side by side (key 701 layout) or one under another.

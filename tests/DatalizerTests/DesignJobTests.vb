@@ -228,6 +228,7 @@ Public Class DesignJobTests
                                   Return listed
                               End Function)
         CloseWindows()
+        host.Click("button_Excute")
         Assert.Contains("SQL function item:UnitPrice", groups)
         Assert.Equal({"Region|Amount|UnitPrice", "East|209.5|55.4", "North|1007.1|97.8", "South|733.8|73.7", "West|810.5|72.3"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())).Take(5).ToArray())
     End Sub
@@ -254,6 +255,31 @@ Public Class DesignJobTests
                  End Sub)
         host.Click("button_Excute")
         Assert.Equal({"Region|AvgPrice", "East|3.8", "North|9.1", "South|8.9", "West|7.7"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())).Take(5).ToArray())
+    End Sub
+
+    ' Job 30 (calculation patterns): a share and a running total of the amount down the rows; a subtotal and the grand total show each item over the rows they gather (share of the same base, running total the own sum).
+    <Fact>
+    Public Sub CalcPatternItemsTotalOverTheirRows()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {1, 3}, {3, 5})
+        For Each ptn In {"1", "3"}
+            host.Dialog = Sub(f)
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Title").Text = "P" & ptn
+                              AddinHost.Find(Of GroupBox)(f, "GroupBox_Pattern").Controls.OfType(Of RadioButton).First(Function(r) r.Tag IsNot Nothing AndAlso r.Tag(0) = ptn).Checked = True
+                              AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                          End Sub
+            host.Run(Sub() host.App.cmdutil.EaCalcPatern(0, ""))
+        Next
+        host.Dialog = Nothing
+        host.Run(Sub()
+                     doc.SetTotalDispId(0)
+                     For Each id In {1101, 1102}
+                         doc.DspDeleteJigen(0, doc.GetJigenIdToIndex(id))
+                         doc.DspInsertJigen(3, doc.GetJigenSuu(3))
+                     Next
+                 End Sub)
+        host.Click("button_Excute")
+        Dim totals = host.SheetText(host.Run(Function() doc.GetDspSheetName())).Where(Function(r) r.Contains("total")).ToArray()
+        Assert.Equal({"North|Subtotal|1007.1|0.364772356840161|1007.1", "Grand total||2760.9|1|2760.9"}, {totals(1), totals.Last()})
     End Sub
 
     ' Job 33: a data pattern picked as the display ranking of a field in the item list is kept by the definition for that field, and the run shows the field's values in the pattern's order.

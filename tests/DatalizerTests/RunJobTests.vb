@@ -206,7 +206,7 @@ Public Class RunJobTests
         Assert.Equal({"Region|RegionName", "East|Eastern area", "West|Western area", "North|Northern area", "South|Southern area"}, host.SheetText("Compound to run"))
     End Sub
 
-    ' Job 48 (joined): a compound report of two definitions run as a join, the first's Region linked to an outside master, the second with an SQL calculated item: the master's column stands beside Region, the item is worked out per region.
+    ' Job 48 (joined): a compound report of two definitions run as a join, the first's Region linked to an outside master, the second with an SQL calculated item: the master's column stands beside Region, the item is worked out per region and, in the grand total, over all rows.
     <Fact>
     Public Sub JoinedCompoundShowsTheMasterColumn()
         For Each part In {"Joined amounts", "Joined quantities"}
@@ -248,7 +248,8 @@ Public Class RunJobTests
         Finally
             CloseCompound()
         End Try
-        Assert.Equal({"Region|RegionName|Amount|Quantity|AvgPrice", "East|Eastern area|209.5|55|3.8"}, host.SheetText("Joined quantities").Take(2).ToArray())
+        Dim sheet = host.SheetText("Joined quantities")
+        Assert.Equal({"Region|RegionName|Amount|Quantity|AvgPrice", "East|Eastern area|209.5|55|3.8", "Grand total||2760.9|353|7.8"}, sheet.Take(2).Concat({sheet.Last()}).ToArray())
     End Sub
 
     ' Job 39: the web library lists the definitions saved for the web, not the others, and opens the one picked in view mode.

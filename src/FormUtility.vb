@@ -550,6 +550,12 @@ Public Class FormUtility
             Else
                 If Not appclass.frmLayoutDialog Is Nothing Then
                     appclass.frmLayoutDialog.TabControl1.SelectedTab.Dispose()
+                    ' Mono keeps the index when the selected tab was not the last: the tab that takes its
+                    ' place stays hidden and no SelectedIndexChanged loads its definition, so select it anew.
+                    With appclass.frmLayoutDialog.TabControl1
+                        Dim i As Integer = .SelectedIndex
+                        If Not .SelectedTab.Visible Then .SelectedIndex = -1 : .SelectedIndex = i
+                    End With
                 End If
 
 

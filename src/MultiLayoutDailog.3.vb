@@ -85,7 +85,7 @@ Partial Public Class MultiLayoutDailog
                 ' Selecting the hit row's first cell makes the context menu act on the row under
                 ' the pointer. HitTest gives -1 for blank space or headers, which shows the second
                 ' menu instead.
-                DataGridView1.Rows(rowIndex).Cells(0).Selected = True
+                DataGridView1.CurrentCell = DataGridView1.Rows(rowIndex).Cells(0)
                 ContextStrip_Fileinfo.Show(DataGridView1, New System.Drawing.Point(e.X, e.Y))
 
             Else
@@ -308,7 +308,7 @@ Partial Public Class MultiLayoutDailog
             rowIndex = DataGridView2.HitTest(e.X, e.Y).RowIndex
             If rowIndex >= 0 Then
 
-                DataGridView2.Rows(rowIndex).Cells(0).Selected = True
+                DataGridView2.CurrentCell = DataGridView2.Rows(rowIndex).Cells(0)
                 ContextStrip_Extraction.Show(DataGridView2, New System.Drawing.Point(e.X, e.Y))
 
             Else
@@ -416,7 +416,7 @@ Partial Public Class MultiLayoutDailog
             rowIndex = DataGrid_JoinField.HitTest(e.X, e.Y).RowIndex
             If rowIndex >= 0 Then
 
-                DataGrid_JoinField.Rows(rowIndex).Cells(0).Selected = True
+                DataGrid_JoinField.CurrentCell = DataGrid_JoinField.Rows(rowIndex).Cells(0)
                 ContextStrip_JoinField.Show(DataGrid_JoinField, New System.Drawing.Point(e.X, e.Y))
 
             End If

@@ -221,7 +221,7 @@ Partial Public Class MultiLayoutDailog
         MsfDocumentLoad_FileInfo()
         MsfDocumentLoad_Extraction()
 
-        DataGridView1.Rows(selrow + 1).Cells(0).Selected = True
+        DataGridView1.CurrentCell = DataGridView1.Rows(selrow + 1).Cells(0)
         ChangeToolBarStatus()
     End Sub
 
@@ -275,7 +275,7 @@ Partial Public Class MultiLayoutDailog
         MsfDocumentLoad_FileInfo()
         MsfDocumentLoad_Extraction()
 
-        DataGridView1.Rows(ps2).Cells(0).Selected = True
+        DataGridView1.CurrentCell = DataGridView1.Rows(ps2).Cells(0)
 
     End Sub
 
@@ -326,7 +326,7 @@ Partial Public Class MultiLayoutDailog
         appclass.cMDoc.ChangeMultiInfoSearchLink(ps1, ps2)
         MsfDocumentLoad_Extraction()
 
-        DataGridView2.Rows(ps2).Cells(0).Selected = True
+        DataGridView2.CurrentCell = DataGridView2.Rows(ps2).Cells(0)
 
     End Sub
 
@@ -373,7 +373,7 @@ Partial Public Class MultiLayoutDailog
         appclass.cMDoc.ChangeMultiJoinField(ps1, ps2)
         MsfDocumentLoad_JoinField()
 
-        DataGrid_JoinField.Rows(ps2).Cells(0).Selected = True
+        DataGrid_JoinField.CurrentCell = DataGrid_JoinField.Rows(ps2).Cells(0)
 
     End Sub
 

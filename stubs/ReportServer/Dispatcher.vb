@@ -1529,7 +1529,7 @@ Partial Public Class Dispatcher
     ''' <summary>
     ''' The join fields: per file run, one SUM field for each visible measure (id "position_fieldId",
     ''' srcField the field id), as the stored list has it when it holds that id (title, enabled,
-    ''' format); then the stored calculated fields.
+    ''' format), and the stored calculated fields, in the stored order; new fields at the end.
     ''' </summary>
     Private Function JoinFieldList(ByVal info As XmlDocument, ByVal docs As List(Of Request), ByVal positions As List(Of Integer)) As List(Of XmlElement)
         Dim stored As New Dictionary(Of String, XmlElement)
@@ -1562,10 +1562,13 @@ Partial Public Class Dispatcher
                 list.Add(jf)
             Next
         Next
+        ' The stored fields keep their order (the join field tab's Up and Down), new SUM fields follow.
+        Dim ordered As New List(Of XmlElement)
         For Each jf As XmlElement In stored.Values
-            If IsCalculated(jf) Then list.Add(jf)
+            If IsCalculated(jf) OrElse list.Contains(jf) Then ordered.Add(jf)
         Next
-        Return list
+        ordered.AddRange(list.Where(Function(jf) Not ordered.Contains(jf)))
+        Return ordered
     End Function
 
     ''' <summary>A calculated join field: sumtype postCalcEx (as the client makes them), or a type other than SUM.</summary>

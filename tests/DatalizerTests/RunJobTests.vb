@@ -252,6 +252,44 @@ Public Class RunJobTests
         Assert.Equal({"Region|RegionName|Amount|Quantity|AvgPrice", "East|Eastern area|209.5|55|3.8", "Grand total||2760.9|353|7.8"}, sheet.Take(2).Concat({sheet.Last()}).ToArray())
     End Sub
 
+    ' Job 47 (join fields): a field moved down, back up and down again in the join field tab (the moved row stays selected) keeps its place in the joined report.
+    <Fact>
+    Public Sub JoinFieldOrderIsKept()
+        For Each part In {"Ordered amounts", "Ordered quantities"}
+            Dim doc = host.NewDefinition("Sales", {1, 2}, {3, If(part = "Ordered amounts", 5, 4)})
+            Assert.True(host.Run(Function()
+                                     doc.SetTeiFileName(part)
+                                     doc.SetDspSheetName(part)
+                                     Dim saved = New FileControl(host.App).FileCtrl(2, "/" & part, "")
+                                     host.App.DeleteDocumentFileId(doc.GetFileId())
+                                     Return saved
+                                 End Function))
+        Next
+        host.Click("button_NewMulti")
+        For Each part In {"Ordered amounts", "Ordered quantities"}
+            host.Dialog = Sub(f)
+                              AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = part).Selected = True
+                              AddinHost.Find(Of Button)(f, "Button_OK").PerformClick()
+                          End Sub
+            host.Run(Sub() AddinHost.Find(Of ToolStripItem)(host.App.frmMultiLayout, "ToolStrip_Fileinfo_FileSelect").PerformClick())
+        Next
+        host.Dialog = Nothing
+        Try
+            host.Run(Sub()
+                         Dim f = host.App.frmMultiLayout
+                         AddinHost.Find(Of RadioButton)(f, "RadioButton_ActionType_JoinSum").Checked = True
+                         AddinHost.Find(Of TabControl)(f, "TabControl1").SelectedIndex = 2
+                         AddinHost.Find(Of DataGridView)(f, "DataGrid_JoinField").Rows(0).Selected = True
+                         For Each button In {"ToolStrip_JoinField_Down", "ToolStrip_JoinField_Up", "ToolStrip_JoinField_Down", "ToolStrip_JoinField_Sum"}
+                             AddinHost.Find(Of ToolStripItem)(f, button).PerformClick()
+                         Next
+                     End Sub)
+        Finally
+            CloseCompound()
+        End Try
+        Assert.Equal("Region|Quantity|Amount", host.SheetText("Ordered quantities")(0))
+    End Sub
+
     ' Job 39: the web library lists the definitions saved for the web, not the others, and opens the one picked in view mode.
     <Fact>
     Public Sub WebOpenListsAndOpensWebDefinitions()

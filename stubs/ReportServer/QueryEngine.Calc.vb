@@ -184,14 +184,7 @@ Partial Public Class QueryEngine
                 g = New Group() With {.Row = row, .Sums = New Decimal(x.Names.Count - 1) {}, .Counts = New Integer(x.Names.Count - 1) {}, .Maxs = New Decimal(x.Names.Count - 1) {}, .Mins = New Decimal(x.Names.Count - 1) {}}
                 calc(key) = g
             End If
-            For c As Integer = 0 To x.Names.Count - 1
-                If row(c) Is Nothing Then Continue For
-                g.Counts(c) += 1
-                If Not TypeOf row(c) Is Decimal Then Continue For
-                g.Sums(c) += CDec(row(c))
-                If g.Counts(c) = 1 OrElse CDec(row(c)) > g.Maxs(c) Then g.Maxs(c) = CDec(row(c))
-                If g.Counts(c) = 1 OrElse CDec(row(c)) < g.Mins(c) Then g.Mins(c) = CDec(row(c))
-            Next
+            AddRow(g, row)
         Next
         CalcGroups(x, copy, calc, gIds, rIds)
         Dim hidden As New List(Of Integer())

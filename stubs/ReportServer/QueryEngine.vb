@@ -605,6 +605,19 @@ Partial Public Class QueryEngine
         Public Row As Object()
     End Class
 
+    ''' <summary>Counts a row's values (not NULL) in its group, notes them and sums the numbers, with their largest and smallest.</summary>
+    Private Shared Sub AddRow(ByVal g As Group, ByVal row As Object())
+        For c As Integer = 0 To g.Counts.Length - 1
+            If row(c) Is Nothing Then Continue For
+            g.Counts(c) += 1
+            Note(g, c, row(c))
+            If Not TypeOf row(c) Is Decimal Then Continue For
+            g.Sums(c) += CDec(row(c))
+            If g.Counts(c) = 1 OrElse CDec(row(c)) > g.Maxs(c) Then g.Maxs(c) = CDec(row(c))
+            If g.Counts(c) = 1 OrElse CDec(row(c)) < g.Mins(c) Then g.Mins(c) = CDec(row(c))
+        Next
+    End Sub
+
     Private Shared Function KeyOf(ByVal t As Table, ByVal row As Object(), ByVal ids As List(Of Integer)) As String
         Dim sb As New StringBuilder()
         For Each id As Integer In ids
@@ -704,15 +717,7 @@ Partial Public Class QueryEngine
                 g.Row = row
                 groups(gk & ChrW(2) & rk) = g
             End If
-            For c As Integer = 0 To t.Names.Count - 1
-                If row(c) Is Nothing Then Continue For
-                g.Counts(c) += 1
-                Note(g, c, row(c))
-                If Not TypeOf row(c) Is Decimal Then Continue For
-                g.Sums(c) += CDec(row(c))
-                If g.Counts(c) = 1 OrElse CDec(row(c)) > g.Maxs(c) Then g.Maxs(c) = CDec(row(c))
-                If g.Counts(c) = 1 OrElse CDec(row(c)) < g.Mins(c) Then g.Mins(c) = CDec(row(c))
-            Next
+            AddRow(g, row)
         Next
         CalcGroups(t, req, groups, gIds, rIds)
 

@@ -147,9 +147,8 @@ Public Class RunJobTests
         Assert.Equal("East", saved(1))
     End Sub
 
-    ''' <summary>A new compound report (the ribbon's New compound) holding a list of the regions, saved before under a name of its own and added with the window's file select.</summary>
-    Private Sub NewCompound(ByVal part As String)
-        Dim doc = host.NewDefinition("Region", {1, 1}, {1, 2})
+    ''' <summary>Saves a definition under a name, on a sheet of that name, and closes it.</summary>
+    Private Sub SavePart(ByVal doc As Document, ByVal part As String)
         Assert.True(host.Run(Function()
                                  doc.SetTeiFileName(part)
                                  doc.SetDspSheetName(part)
@@ -157,12 +156,18 @@ Public Class RunJobTests
                                  host.App.DeleteDocumentFileId(doc.GetFileId())
                                  Return saved
                              End Function))
+    End Sub
+
+    ''' <summary>A new compound report made of saved definitions, picked in the library as the user does.</summary>
+    Private Sub NewCompound(ByVal ParamArray parts() As String)
         host.Click("button_NewMulti")
-        host.Dialog = Sub(f)
-                          AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = part).Selected = True
-                          AddinHost.Find(Of Button)(f, "Button_OK").PerformClick()
-                      End Sub
-        host.Run(Sub() AddinHost.Find(Of ToolStripItem)(host.App.frmMultiLayout, "ToolStrip_Fileinfo_FileSelect").PerformClick())
+        For Each part In parts
+            host.Dialog = Sub(f)
+                              AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = part).Selected = True
+                              AddinHost.Find(Of Button)(f, "Button_OK").PerformClick()
+                          End Sub
+            host.Run(Sub() AddinHost.Find(Of ToolStripItem)(host.App.frmMultiLayout, "ToolStrip_Fileinfo_FileSelect").PerformClick())
+        Next
         host.Dialog = Nothing
     End Sub
 
@@ -179,6 +184,7 @@ Public Class RunJobTests
     ' Job 47: a compound report made of a saved definition and saved under a name is kept by the server as a compound definition.
     <Fact>
     Public Sub CompoundReportIsSaved()
+        SavePart(host.NewDefinition("Region", {1, 1}, {1, 2}), "Compound part")
         NewCompound("Compound part")
         Try
             host.Dialog = Sub(f)
@@ -197,6 +203,7 @@ Public Class RunJobTests
     ' Job 48: running a compound report runs each of its definitions into its sheet.
     <Fact>
     Public Sub CompoundReportRuns()
+        SavePart(host.NewDefinition("Region", {1, 1}, {1, 2}), "Compound to run")
         NewCompound("Compound to run")
         Try
             host.Click("button_ExcuteMulti")
@@ -224,24 +231,10 @@ Public Class RunJobTests
                              doc.DspInsertJigen(3, doc.GetJigenSuu(3))
                          End Sub)
             End If
-            Assert.True(host.Run(Function()
-                                     If part = "Joined amounts" Then doc.SetExtMasterSee(2, String.Join(vbTab, {"LOCAL", "SalesDB", "Region", "RegionName", "RegionName", "", "", "1", "1", "1", "1"}))
-                                     doc.SetTeiFileName(part)
-                                     doc.SetDspSheetName(part)
-                                     Dim saved = New FileControl(host.App).FileCtrl(2, "/" & part, "")
-                                     host.App.DeleteDocumentFileId(doc.GetFileId())
-                                     Return saved
-                                 End Function))
+            If part = "Joined amounts" Then host.Run(Sub() doc.SetExtMasterSee(2, String.Join(vbTab, {"LOCAL", "SalesDB", "Region", "RegionName", "RegionName", "", "", "1", "1", "1", "1"})))
+            SavePart(doc, part)
         Next
-        host.Click("button_NewMulti")
-        For Each part In {"Joined amounts", "Joined quantities"}
-            host.Dialog = Sub(f)
-                              AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = part).Selected = True
-                              AddinHost.Find(Of Button)(f, "Button_OK").PerformClick()
-                          End Sub
-            host.Run(Sub() AddinHost.Find(Of ToolStripItem)(host.App.frmMultiLayout, "ToolStrip_Fileinfo_FileSelect").PerformClick())
-        Next
-        host.Dialog = Nothing
+        NewCompound("Joined amounts", "Joined quantities")
         Try
             host.Run(Sub() host.App.cMDoc.SetMultiInfoActionType("JOIN_SUM"))
             host.Click("button_ExcuteMulti")
@@ -256,24 +249,9 @@ Public Class RunJobTests
     <Fact>
     Public Sub JoinFieldOrderIsKept()
         For Each part In {"Ordered amounts", "Ordered quantities"}
-            Dim doc = host.NewDefinition("Sales", {1, 2}, {3, If(part = "Ordered amounts", 5, 4)})
-            Assert.True(host.Run(Function()
-                                     doc.SetTeiFileName(part)
-                                     doc.SetDspSheetName(part)
-                                     Dim saved = New FileControl(host.App).FileCtrl(2, "/" & part, "")
-                                     host.App.DeleteDocumentFileId(doc.GetFileId())
-                                     Return saved
-                                 End Function))
+            SavePart(host.NewDefinition("Sales", {1, 2}, {3, If(part = "Ordered amounts", 5, 4)}), part)
         Next
-        host.Click("button_NewMulti")
-        For Each part In {"Ordered amounts", "Ordered quantities"}
-            host.Dialog = Sub(f)
-                              AddinHost.Find(Of ListView)(f, "ListView1").Items.Cast(Of ListViewItem).First(Function(i) i.Text = part).Selected = True
-                              AddinHost.Find(Of Button)(f, "Button_OK").PerformClick()
-                          End Sub
-            host.Run(Sub() AddinHost.Find(Of ToolStripItem)(host.App.frmMultiLayout, "ToolStrip_Fileinfo_FileSelect").PerformClick())
-        Next
-        host.Dialog = Nothing
+        NewCompound("Ordered amounts", "Ordered quantities")
         Try
             host.Run(Sub()
                          Dim f = host.App.frmMultiLayout

@@ -101,85 +101,41 @@ Public Class DesignJobTests
                                                              End Function))
     End Sub
 
-    ' Job 24: the search window keeps the definition's narrowing condition (Region in East, North) and its Run applies it to the report.
+    ' Job 24: the search window keeps the definition's narrowing condition (Region in East, North); its condition (Region in North, South)
+    ' saved as a search pattern, deleted and selected back from the pattern list returns, and its Run applies both to the report.
     <Fact>
     Public Sub SearchWindowRunsWithTheCondition()
         Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
-        host.Run(Sub() doc.SetSearchDataList(31, New ArrayList({"FIELD" & d & "1" & d & "02" & d & "9" & d & "East,North" & d & d & d & "0" & d & "1" & d & d & "0" & d & "0" & d})))
-        Open("toggleBtn_Search")
-        Try
-            host.Run(Sub() AddinHost.Find(Of Button)(host.App.frmSearchCondition, "Button_Run").PerformClick())
-        Finally
-            CloseWindows()
-        End Try
-        Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "Grand total|1216.6"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
-    End Sub
-
-    <Fact>
-    Public Sub R14Probe()
-        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
-        Dim fields = Dragged(doc, 2)
-        Dim trace As New List(Of String)
+        host.Run(Sub()
+                     doc.SetSearchDataList(1, New ArrayList({"FIELD" & d & "1" & d & "02" & d & "9" & d & "North,South" & d & """""" & d & d & "0" & d & "0" & d & d & "0" & d & "0" & d}))
+                     doc.SetSearchDataList(31, New ArrayList({"FIELD" & d & "1" & d & "02" & d & "9" & d & "East,North" & d & d & d & "0" & d & "1" & d & d & "0" & d & "0" & d}))
+                 End Sub)
         host.Dialog = Sub(f)
-                          trace.Add("dialog " & f.GetType().Name)
-                          If TypeOf f Is ConditionSettingsDialog Then
-                              Dim ope = AddinHost.Find(Of ComboBox)(f, "ComboBox_Operator")
-                              trace.Add("ope tags " & String.Join(",", CType(ope.Tag, IEnumerable).Cast(Of Object)))
-                              ope.SelectedIndex = CType(ope.Tag, IEnumerable).Cast(Of Object).Select(Function(o) CStr(o)).ToList().IndexOf("9")
-                              AddinHost.Find(Of TextBox)(f, "TextBox_Start").Text = "North,South"
-                              AddinHost.Find(Of Button)(f, "Button_Apply").PerformClick()
-                          ElseIf TypeOf f Is SearchPatternNameDialog Then
+                          If TypeOf f Is SearchPatternNameDialog Then
                               AddinHost.Find(Of TextBox)(f, "TextBox1").Text = "Two regions"
                               AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
                           Else
-                              Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView1")
-                              trace.Add("list: " & String.Join(";", tree.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text & "=" & CStr(n.Tag))))
-                              tree.SelectedNode = tree.Nodes.Cast(Of TreeNode).Last(Function(n) n.Text = "Two regions")
-                              trace.Add("item " & AddinHost.Find(Of TextBox)(f, "TextBox_ItemName").Text & " ope " & AddinHost.Find(Of ComboBox)(f, "ComboBox_Ope").SelectedIndex & " data " & AddinHost.Find(Of TextBox)(f, "TextBox_Data1").Text)
+                              Dim patterns = AddinHost.Find(Of TreeView)(f, "TreeView1")
+                              patterns.SelectedNode = patterns.Nodes.Cast(Of TreeNode).Last(Function(n) n.Text = "Two regions")
                               AddinHost.Find(Of Button)(f, "Button_Select").PerformClick()
-                              Dim show = Sub(w As String) trace.Add(w & ": " & String.Join(";", tree.Nodes.Cast(Of TreeNode).Select(Function(n) CStr(n.Tag))))
-                              AddinHost.Find(Of TextBox)(f, "TextBox_Title").Text = "Renamed"
-                              AddinHost.Find(Of TextBox)(f, "TextBox_Data1").Text = "North,West"
-                              AddinHost.Find(Of Button)(f, "Button_Update").PerformClick()
-                              show("updated")
-                              tree.SelectedNode = tree.Nodes.Cast(Of TreeNode).Last(Function(n) n.Text = "Renamed")
-                              trace.Add("item " & AddinHost.Find(Of TextBox)(f, "TextBox_ItemName").Text & " ope " & AddinHost.Find(Of ComboBox)(f, "ComboBox_Ope").SelectedIndex & " data " & AddinHost.Find(Of TextBox)(f, "TextBox_Data1").Text)
-                              AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_Copy").PerformClick()
-                              show("copied")
-                              AddinHost.Find(Of RadioButton)(f, "RadioButton_Public").Checked = True
-                              show("public")
-                              AddinHost.Find(Of RadioButton)(f, "RadioButton_User").Checked = True
-                              GetType(SearchPatternListDialog).GetField("comSelectedNode", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, tree.Nodes(tree.Nodes.Count - 1))
-                              AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_Del").PerformClick()
-                              show("deleted")
-                              trace.Add("radio user " & AddinHost.Find(Of RadioButton)(f, "RadioButton_User").Checked & " enabled " & AddinHost.Find(Of RadioButton)(f, "RadioButton_User").Enabled)
                               f.Close()
                           End If
                       End Sub
-        Dim dump As Func(Of TreeNode, String) = Nothing
-        dump = Function(n) CStr(n.Tag).Split({d}, StringSplitOptions.None)(0) & ":" & n.Text & "(" & String.Join(",", n.Nodes.Cast(Of TreeNode).Select(dump)) & ")"
         Open("toggleBtn_Search")
         Try
             host.Run(Sub()
                          Dim f = host.App.frmSearchCondition
                          Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView_ExtractionConditions")
-                         AddinHost.Drop(tree, fields)
-                         trace.Add("dropped " & dump(tree.Nodes(0)))
-                         tree.SelectedNode = tree.Nodes(0).Nodes(0)
-                         AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_ExtractionConditions_Input").PerformClick()
-                         trace.Add("start " & dump(tree.Nodes(0)) & " " & CStr(tree.Nodes(0).Nodes(0).Tag))
                          tree.SelectedNode = tree.Nodes(0).Nodes(0)
                          AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_ExtractionConditions_SearchPattern").PerformClick()
                          AddinHost.Find(Of ToolStripItem)(f, "ToolStrip_ExtractionConditions_Delete").PerformClick()
-                         trace.Add("deleted " & dump(tree.Nodes(0)))
                          AddinHost.Find(Of ToolStripItem)(f, "ToolStrip_ExtractionConditions_CalcPattern").PerformClick()
-                         trace.Add("selected " & dump(tree.Nodes(0)))
                          AddinHost.Find(Of Button)(f, "Button_Run").PerformClick()
                      End Sub)
         Finally
             CloseWindows()
         End Try
-        IO.File.WriteAllLines("/tmp/r14/trace.txt", trace.Concat(host.Messages).Concat(host.SheetText(host.Run(Function() doc.GetDspSheetName()))))
+        Assert.Equal({"Region|Amount", "North|1007.1", "Grand total|1007.1"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
     End Sub
 
     ' Job 25: a run of a definition that asks for its conditions shows the prompt; the value typed there narrows the report.

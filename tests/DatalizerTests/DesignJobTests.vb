@@ -20,6 +20,21 @@ Public Class DesignJobTests
     End Sub
 
     ''' <summary>Opens a design window with its ribbon toggle, on the current definition (the windows a run before left open are closed first).</summary>
+    ''' <summary>Picks an entry of the item list's menu on a field of the table, then closes the windows.</summary>
+    Private Sub ItemMenu(ByVal field As String, ByVal entry As String)
+        Open("toggleBtn_Itemlist")
+        Try
+            host.Run(Sub()
+                         Dim f = host.App.frmItemListDialog
+                         Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView0")
+                         tree.SelectedNode = tree.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = field)
+                         AddinHost.Find(Of ToolStripItem)(f, entry).PerformClick()
+                     End Sub)
+        Finally
+            CloseWindows()
+        End Try
+    End Sub
+
     Private Sub Open(ByVal toggle As String)
         CloseWindows()
         host.Click(toggle)
@@ -66,17 +81,7 @@ Public Class DesignJobTests
     <Fact>
     Public Sub ItemListAddsAFieldAndRedraws()
         Dim doc = host.NewDefinition("Sales", {3, 5})
-        Open("toggleBtn_Itemlist")
-        Try
-            host.Run(Sub()
-                         Dim f = host.App.frmItemListDialog
-                         Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView0")
-                         tree.SelectedNode = tree.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Region")
-                         AddinHost.Find(Of ToolStripItem)(f, "ContextStrip1_AddCol").PerformClick()
-                     End Sub)
-        Finally
-            CloseWindows()
-        End Try
+        ItemMenu("Region", "ContextStrip1_AddCol")
         Assert.Equal({"Region", "", "Amount"}, Layout(doc))
         Assert.Equal({"Region|Amount", "East|209.5", "North|1007.1", "South|733.8", "West|810.5", "Grand total|2760.9"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())))
     End Sub
@@ -331,17 +336,7 @@ Public Class DesignJobTests
         Dim doc = host.NewDefinition("Sales", {1, 3}, {3, 5})
         host.Run(Sub() doc.SetDataPatternListUpdate(1, "Backwards", "Backwards" & d & d & "0" & d & vbTab & "P05" & d & "P04" & d & "P03" & d & "P02" & d & "P01"))
         host.Dialog = Sub(f) CheckAndOk(f, "Backwards")
-        Open("toggleBtn_Itemlist")
-        Try
-            host.Run(Sub()
-                         Dim f = host.App.frmItemListDialog
-                         Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView0")
-                         tree.SelectedNode = tree.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Product")
-                         AddinHost.Find(Of ToolStripItem)(f, "ContextStrip1_Datadisplayrank").PerformClick()
-                     End Sub)
-        Finally
-            CloseWindows()
-        End Try
+        ItemMenu("Product", "ContextStrip1_Datadisplayrank")
         Assert.Equal({"GuideDataPatternDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
         Assert.Equal("Backwards", host.Run(Function() doc.GetDisplayRankingData(0, 3)))
         host.Click("button_Excute")
@@ -400,17 +395,7 @@ Public Class DesignJobTests
                               f.Close()
                           End If
                       End Sub
-        Open("toggleBtn_Itemlist")
-        Try
-            host.Run(Sub()
-                         Dim f = host.App.frmItemListDialog
-                         Dim tree = AddinHost.Find(Of TreeView)(f, "TreeView0")
-                         tree.SelectedNode = tree.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Region")
-                         AddinHost.Find(Of ToolStripItem)(f, "ContextStrip1_Master").PerformClick()
-                     End Sub)
-        Finally
-            CloseWindows()
-        End Try
+        ItemMenu("Region", "ContextStrip1_Master")
         Assert.Equal({"OutsideMasterDialog", "ExtlistDialog", "GuideItemDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
         Assert.StartsWith("LOCAL" & vbTab & "SalesDB" & vbTab & "Region" & vbTab & "RegionName" & vbTab, host.Run(Function() doc.GetExtMasterSee(2)))
         host.Click("button_Excute")

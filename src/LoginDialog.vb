@@ -254,6 +254,8 @@ Public Class LoginDialog
 
         Ret = cApi.RsLogin(ServerName, svcAddress, User, Pass)
         If Ret.Length = 0 Then
+            ' A password changed at login (C2140) is the one to keep.
+            Pass = appclass.cSub.PassWord
             '**ログイン認証成功
             '**コマンドバーの設定
             appclass.cmdbarCtl.Login()

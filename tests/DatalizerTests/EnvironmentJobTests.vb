@@ -72,12 +72,24 @@ Public Class EnvironmentJobTests
         Try
             host.Run(Sub() If host.App.cSub.LoginStatus = 2 Then host.App.cmdutil.Logout())
             File.WriteAllText(users, before.Replace(",sales,1,1,", ",sales,1,1,2000-01-01"))
+            host.Run(Sub() cClientSettings.Instance.ServerSetting.Add("Expiry,127.0.0.1," & New Uri(host.ServiceUrl).Port & ",datalizer,,,1"))
             host.Dialog = Sub(f)
-                              AddinHost.Find(Of TextBox)(f, "TextBox_NewPass").Text = "Secret-12"
-                              AddinHost.Find(Of TextBox)(f, "TextBox_Confirm").Text = "Secret-12"
-                              AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                              If TypeOf f Is LoginDialog Then
+                                  AddinHost.Find(Of ComboBox)(f, "ComboBox1").SelectedItem = "Expiry"
+                                  AddinHost.Find(Of TextBox)(f, "TextBox_User").Text = "demo"
+                                  AddinHost.Find(Of TextBox)(f, "TextBox_Pass").Text = "demo"
+                                  AddinHost.Find(Of CheckBox)(f, "CheckBox_LoginSave").Checked = True
+                                  AddinHost.Find(Of CheckBox)(f, "CheckBox_PasswordSave").Checked = True
+                                  AddinHost.Find(Of Button)(f, "Button_Login").PerformClick()
+                              Else
+                                  AddinHost.Find(Of TextBox)(f, "TextBox_NewPass").Text = "Secret-12"
+                                  AddinHost.Find(Of TextBox)(f, "TextBox_Confirm").Text = "Secret-12"
+                                  AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                              End If
                           End Sub
-            Assert.Equal("", host.Login())
+            host.Click("button_Login")
+            ' With the password kept, the login dialog keeps the new one.
+            Assert.Equal(host.Run(Function() host.App.cSub.PassWordEncryption2(0, "Secret-12")), cClientSettings.Instance.Password)
             host.Run(Sub() host.App.cmdutil.Logout())
             Assert.Equal("", host.Login("demo", "Secret-12"))
             host.Run(Sub() host.App.cmdutil.Logout())
@@ -88,7 +100,13 @@ Public Class EnvironmentJobTests
         Finally
             host.Reply = Nothing
             File.WriteAllText(users, before)
-            host.Run(Sub() host.App.cSub.PassWord = host.App.cSub.PassWordEncryption2(0, "demo"))
+            host.Run(Sub()
+                         host.App.cSub.PassWord = host.App.cSub.PassWordEncryption2(0, "demo")
+                         cClientSettings.Instance.ServerSetting.RemoveAt(cClientSettings.Instance.ServerSetting.Count - 1)
+                         cClientSettings.Instance.Password = ""
+                         cClientSettings.Instance.PasswordSave = 0
+                         cClientSettings.Instance.SysLoginPasswordSave = 0
+                     End Sub)
         End Try
     End Sub
 

@@ -290,8 +290,8 @@ Partial Public Class Dispatcher
         Return r
     End Function
 
-    Private Function WithCode(ByVal session As Session) As Reply
-        Dim r As New Reply()
+    Private Function WithCode(ByVal session As Session, Optional ByVal status As String = "") As Reply
+        Dim r As New Reply(status)
         r.Add("RS_ACD", session.Code)
         Return r
     End Function
@@ -355,8 +355,7 @@ Partial Public Class Dispatcher
 
     ''' <summary>What the client stores from a login, and again from a password change.</summary>
     Private Function SessionReply(ByVal s As Session, Optional ByVal status As String = "") As Reply
-        Dim r As New Reply(status)
-        r.Add("RS_ACD", s.Code)
+        Dim r As Reply = WithCode(s, status)
         r.Add("edition", s.Edition)
         r.Add("groupList", s.Groups)
         r.Add("authGroup", s.Admin)

@@ -751,7 +751,10 @@ Partial Public Class QueryEngine
         rKeys.Sort(Function(a, b) CompareKeys(a, b, rIds, rDesc))
         ' Summary sort (keys 52-57): 52 = 1 orders the axis-1 groups by their value in axis-2 group
         ' 53 (1-based), 52 = 2 the axis-2 groups by axis-1 group 53; 55 is the measure; the order is
-        ' 56 (57 when a level, key 54, is set): 0 ascending, 1 descending, else none.
+        ' 56 (57 when a level, key 54, is set): 0 ascending, 1 descending, else none. The order holds
+        ' within each parent group: key 54 = n (from 1) orders the groups of the first n fields by
+        ' their subtotal, their entries kept under them; 0 or n past the fields orders the values;
+        ' 99 both, at every level.
         Dim sDir As Integer = CInt(Val(req.LayoutItem(52)))
         Dim sOrder As Integer = CInt(Val(req.LayoutItem(If(Val(req.LayoutItem(54)) = 0, 56, 57))))
         Dim sAt As Integer = CInt(Val(req.LayoutItem(53))) - 1
@@ -768,9 +771,39 @@ Partial Public Class QueryEngine
                                                             Return Summary(grp, mIds(sm) - 1, mHow(sm), IsNumeric(t.Types(mIds(sm) - 1)))
                                                         End Function
             Dim sorted As List(Of Object()) = If(sDir = 1, gKeys, rKeys)
-            Dim ordered As List(Of Object()) = If(sOrder = 0, sorted.OrderBy(valueOf), sorted.OrderByDescending(valueOf)).ToList()
-            sorted.Clear()
-            sorted.AddRange(ordered)
+            Dim ids As List(Of Integer) = If(sDir = 1, gIds, rIds)
+            Dim level As Integer = CInt(Val(req.LayoutItem(54)))
+            ' Each group of the first n fields, summed up again from its rows in the basis.
+            Dim subtotals As New Dictionary(Of String, Group)
+            For Each row As Object() In rows
+                If Not kept.ContainsKey(KeyOf(t, row, gIds) & ChrW(2) & KeyOf(t, row, rIds)) OrElse KeyOf(t, row, If(sDir = 1, rIds, gIds)) <> bk Then Continue For
+                For n As Integer = 1 To ids.Count - 1
+                    Dim grp As Group = Nothing
+                    If Not subtotals.TryGetValue(KeyOf(t, row, ids.GetRange(0, n)), grp) Then
+                        grp = New Group() With {.Row = row}
+                        ReDim grp.Sums(t.Names.Count - 1)
+                        ReDim grp.Counts(t.Names.Count - 1)
+                        ReDim grp.Maxs(t.Names.Count - 1)
+                        ReDim grp.Mins(t.Names.Count - 1)
+                        subtotals(KeyOf(t, row, ids.GetRange(0, n))) = grp
+                    End If
+                    AddRow(grp, row)
+                Next
+            Next
+            Dim totalOf As Func(Of String, Decimal) = Function(k) If(subtotals.ContainsKey(k), Summary(subtotals(k), mIds(sm) - 1, mHow(sm), IsNumeric(t.Types(mIds(sm) - 1))), Decimal.MinValue)
+            ' At the first field where two entries part: their groups by value when that level is ordered, else in the axis order.
+            sorted.Sort(Function(a, b)
+                            For n As Integer = 1 To ids.Count
+                                Dim ka As String = KeyOf(t, a, ids.GetRange(0, n))
+                                Dim kb As String = KeyOf(t, b, ids.GetRange(0, n))
+                                If ka = kb Then Continue For
+                                Dim r As Integer = 0
+                                If n = ids.Count AndAlso (level = 0 OrElse level >= n) Then r = valueOf(a).CompareTo(valueOf(b))
+                                If n < ids.Count AndAlso (level = n OrElse level = 99) Then r = totalOf(ka).CompareTo(totalOf(kb))
+                                Return If(r <> 0, If(sOrder = 0, r, -r), CompareKeys(a, b, ids, If(sDir = 1, gDesc, rDesc)))
+                            Next
+                            Return 0
+                        End Function)
         End If
         ' Display order (layout keys 839 and 840, pairs "field id*@/-*data pattern"): the axis values in the order of the pattern's values.
         OrderByPattern(t, req, gKeys, gIds, 839)

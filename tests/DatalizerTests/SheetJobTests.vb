@@ -228,5 +228,18 @@ Public Class SheetJobTests
         Dim rows = Text(doc)
         Assert.StartsWith("Region|Amount" & host.Run(Function() host.App.cSub.GetDrsumString("RANSORTINDEX")) & "|Amount|", rows(1))
         Assert.Equal({"West", "East", "North", "South"}, rows.Skip(2).Take(4).Select(Function(r) r.Split("|"c)(0)).ToArray())
+        ' Region > Product with totals, sorted at level 1 (Regions) by the total column, descending: each region's products stay under it, then its subtotal once.
+        doc = host.NewDefinition("Sales", {1, 2}, {1, 3}, {3, 5})
+        host.Run(Sub()
+                     doc.SetTotalDispId(0)
+                     doc.SetSyuukeiSSortCId1(1)
+                     doc.SetSyuukeiSSortCId2(1)
+                     doc.SetSyuukeiSSortCId3(1)
+                     doc.SetSyuukeiSSortCId6(1)
+                 End Sub)
+        host.Click("button_Excute")
+        rows = Text(doc)
+        Assert.Equal({"North|Subtotal|1007.1", "West|Subtotal|810.5", "South|Subtotal|733.8", "East|Subtotal|209.5", "Grand total||2760.9"}, rows.Where(Function(r) r.Contains("total|")).ToArray())
+        Assert.Equal("West|P01|115.5", rows(7))
     End Sub
 End Class

@@ -272,7 +272,7 @@ Public Class ServerListDialog
         lvi = ListView1.SelectedItems(0)
         return_array = Split(lvi.Tag, ",")
         ' DefaultButton2 makes Cancel the default, so Enter does not delete.
-        result = MsgBox("'" & return_array(0) & appclass.cSub.GetDrsumString("MSG_056"), MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, appclass.cSub.GetDrsumString("MSG_000"))
+        result = MsgBox("'" & return_array(0) & "'" & appclass.cSub.GetDrsumString("MSG_056"), MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, appclass.cSub.GetDrsumString("MSG_000"))
         If result = vbOK Then
             lvi.Remove()
         End If

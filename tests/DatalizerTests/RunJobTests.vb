@@ -63,11 +63,11 @@ Public Class RunJobTests
         host.Click("toggleBtn_Runinfo")
         Dim shown = host.Run(Function()
                                  Dim f = host.App.frmExecutionResult
-                                 Dim r = {"Label_FileName", "Label_TotalRecord", "Label_SumObject", "Label_GetCol", "Label_GetRow"}.Select(Function(n) AddinHost.Find(Of Label)(f, n).Text).ToArray()
+                                 Dim r = {"Label_FileName", "Label_TotalRecord", "Label_SumObject", "Label_GetCol", "Label_GetRow", "Label_Status"}.Select(Function(n) AddinHost.Find(Of Label)(f, n).Text).ToArray()
                                  f.Close()
                                  Return r
                              End Function)
-        Assert.Equal({host.Run(Function() doc.GetTeiFileName()), "40", "40", "6", "2"}, shown)
+        Assert.Equal({host.Run(Function() doc.GetTeiFileName()), "40", "40", "6", "2", "Idle"}, shown)
     End Sub
 
     ' Job 42: clearing the sheet empties the report the run left there.

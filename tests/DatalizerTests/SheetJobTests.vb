@@ -165,6 +165,7 @@ Public Class SheetJobTests
         host.Click("toggleBtn_SummarySort")
         Try
             host.Run(Sub() AddinHost.Find(Of RadioButton)(host.App.frmSortTotal, "Radio_sub3").Checked = True)
+            Assert.Equal({"Ascending", "No sort"}, host.Run(Function() {"GroupBox2", "GroupBox3"}.Select(Function(g) AddinHost.Find(Of GroupBox)(host.App.frmSortTotal, g).Controls.OfType(Of RadioButton).Single(Function(r) r.Checked).Text).ToArray()))
             Assert.Equal({"0|Region|Amount", "1|East|209.5", "2|North|1007.1", "3|South|733.8", "4|West|810.5", "-99|Grand total|2760.9"}, Text(doc))
             host.Run(Sub() AddinHost.Find(Of Button)(host.App.frmSortTotal, "Button_Ok").PerformClick())
         Finally

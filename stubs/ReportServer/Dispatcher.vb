@@ -1093,11 +1093,7 @@ Partial Public Class Dispatcher
 
     ''' <summary>A section of DATA/admin.xml, the lists the administrator keeps on the server (an empty one when absent).</summary>
     Private Function Admin(ByVal section As String) As XmlElement
-        Dim doc As New XmlDocument()
-        Dim file As String = Path.Combine(dataDir, "admin.xml")
-        If IO.File.Exists(file) Then doc.Load(file) Else doc.LoadXml("<admin/>")
-        Dim e As XmlElement = CType(doc.DocumentElement.SelectSingleNode(section), XmlElement)
-        Return If(e, doc.CreateElement(section))
+        Return engine.Admin(section)
     End Function
 
     Private Shared Function NodeText(ByVal node As XmlNode, ByVal xpath As String) As String
@@ -1374,14 +1370,7 @@ Partial Public Class Dispatcher
         Dim groupType As String = If(req.Item("RS_GROUPTYPE").Length = 0, "0", req.Item("RS_GROUPTYPE"))
         Dim limit As Integer = CInt(Val(req.Item("RS_DATACOUNT")))
         If limit <= 0 Then limit = Integer.MaxValue
-        Dim values = Function(p As XmlElement) As IEnumerable(Of String)
-                         If p.GetAttribute("source").Length = 0 Then Return p.SelectNodes("v").Cast(Of XmlNode)().Select(Function(n) n.InnerText).Take(limit)
-                         Dim src() As String = p.GetAttribute("source").Split("/"c)
-                         Dim t As Table = engine.Load(src(0), src(1))
-                         Dim col As Integer = t.Names.IndexOf(src(2))
-                         If col < 0 Then Throw New QueryException("C3020", "The field " & src(2) & " is not in the table.")
-                         Return engine.DistinctValues(t, t.Rows, col).Where(Function(v) v IsNot Nothing).Select(Function(v) QueryEngine.Format(v, t.Types(col))).Take(limit)
-                     End Function
+        Dim values = Function(p As XmlElement) engine.ListValues(p).Take(limit)
         Dim sb As New StringBuilder()
         For Each p As XmlElement In Admin("dlptn").ChildNodes.OfType(Of XmlElement)()
             If Not kinds.ContainsKey(p.Name) Then Continue For

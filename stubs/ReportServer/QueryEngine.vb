@@ -687,6 +687,16 @@ Partial Public Class QueryEngine
             mX.Add(At(mDX, i))
             mY.Add(At(mDY, i))
         Next
+        ' Positions that coincide (a definition saved before its first run keeps them all at 0) are
+        ' laid out as the add-in does: key 48 rows a column when set, else key 49 columns a row.
+        If Enumerable.Range(0, mIds.Count).Select(Function(i) mX(i) & "," & mY(i)).Distinct().Count() < mIds.Count Then
+            Dim down As Integer = CInt(Val(req.LayoutItem(48)))
+            Dim across As Integer = Math.Max(CInt(Val(req.LayoutItem(49))), 1)
+            For i As Integer = 0 To mIds.Count - 1
+                mX(i) = If(down > 0, i Mod down, i \ across)
+                mY(i) = If(down > 0, i \ down, i Mod across)
+            Next
+        End If
         Dim n1 As Integer = gIds.Count
         Dim n2 As Integer = rIds.Count
         Dim n4 As Integer = 1
@@ -945,7 +955,7 @@ Partial Public Class QueryEngine
         Next
     End Sub
 
-    ''' <summary>The values of the layout's data pattern name (key 807), none if it has none here.</summary>
+    ''' <summary>The values of the layout's data pattern name (key 807), none if it has none here; one taken from the server's common patterns (kind 8, or 9 for a link) is the admin.xml list of its name.</summary>
     Private Function PatternValues(ByVal req As Request, ByVal name As String) As List(Of String)
         Dim values As New List(Of String)
         Dim rec As String = req.LayoutItem(807).Split({"*@/-*-*"}, StringSplitOptions.None).FirstOrDefault(Function(r) r.StartsWith(name & "*@/-*"))
@@ -958,7 +968,30 @@ Partial Public Class QueryEngine
             Dim c As Integer = src.Names.IndexOf(data(3))
             If c >= 0 Then values.AddRange(DistinctValues(src, src.Rows, c).Where(Function(v) v IsNot Nothing).Select(Function(v) Format(v, src.Types(c))))
         End If
+        If head.Length > 2 AndAlso (head(2) = "8" OrElse head(2) = "9") Then
+            Dim common As XmlElement = Admin("dlptn").SelectNodes("list").OfType(Of XmlElement)().FirstOrDefault(Function(p) p.GetAttribute("name") = head(0))
+            If common IsNot Nothing Then values.AddRange(ListValues(common))
+        End If
         Return values
+    End Function
+
+    ''' <summary>A section of DATA/admin.xml, the lists the administrator keeps on the server (an empty one when absent).</summary>
+    Public Function Admin(ByVal section As String) As XmlElement
+        Dim doc As New XmlDocument()
+        Dim file As String = Path.Combine(dataDir, "admin.xml")
+        If IO.File.Exists(file) Then doc.Load(file) Else doc.LoadXml("<admin/>")
+        Dim e As XmlElement = CType(doc.DocumentElement.SelectSingleNode(section), XmlElement)
+        Return If(e, doc.CreateElement(section))
+    End Function
+
+    ''' <summary>The values of an admin.xml data pattern list (DLPTN): its v elements, or the values of the field named by source="database/table/field".</summary>
+    Public Function ListValues(ByVal p As XmlElement) As IEnumerable(Of String)
+        If p.GetAttribute("source").Length = 0 Then Return p.SelectNodes("v").Cast(Of XmlNode)().Select(Function(n) n.InnerText)
+        Dim src() As String = p.GetAttribute("source").Split("/"c)
+        Dim t As Table = Load(src(0), src(1))
+        Dim col As Integer = t.Names.IndexOf(src(2))
+        If col < 0 Then Throw New QueryException("C3020", "The field " & src(2) & " is not in the table.")
+        Return DistinctValues(t, t.Rows, col).Where(Function(v) v IsNot Nothing).Select(Function(v) Format(v, t.Types(col)))
     End Function
 
     ''' <summary>

@@ -330,7 +330,7 @@ Public Class DesignJobTests
         Assert.Equal({"North|Subtotal|1007.1|0.364772356840161|1007.1", "Grand total||2760.9|1|2760.9"}, {totals(1), totals.Last()})
     End Sub
 
-    ' Job 33: a data pattern picked as the display ranking of a field in the item list is kept by the definition for that field, and the run shows the field's values in the pattern's order.
+    ' Job 33: a data pattern picked as the display ranking of a field in the item list (the definition's own, or one of the server's taken in with Common) is kept by the definition for that field, and the run shows the field's values in the pattern's order.
     <Fact>
     Public Sub DisplayRankingIsKeptForTheField()
         Dim doc = host.NewDefinition("Sales", {1, 3}, {3, 5})
@@ -341,6 +341,20 @@ Public Class DesignJobTests
         Assert.Equal("Backwards", host.Run(Function() doc.GetDisplayRankingData(0, 3)))
         host.Click("button_Excute")
         Assert.Equal({"Product|Amount", "P05|61.6", "P04|1817.7", "P03|576", "P02|81.6", "P01|224"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())).Take(6).ToArray())
+        ' A server pattern taken in with Common, kept by name only, orders the run by the server's values; the product it lacks comes last.
+        host.Dialog = Sub(f)
+                          If TypeOf f Is DataCommonPatternDialog Then
+                              CheckAndOk(f, "Stationery")
+                          Else
+                              AddinHost.Find(Of ToolStripItem)(f, "ToolStripButton_Common").PerformClick()
+                              f.Close()
+                          End If
+                      End Sub
+        host.Click("button_DataPattern")
+        host.Dialog = Sub(f) CheckAndOk(f, "Stationery")
+        ItemMenu("Product", "ContextStrip1_Datadisplayrank")
+        host.Click("button_Excute")
+        Assert.Equal({"P01", "P02", "P03", "P05", "P04"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())).Skip(1).Take(5).Select(Function(r) r.Split("|"c)(0)).ToArray())
     End Sub
 
     ' Job 34: the web format given to a summary item (the layout window's Web format, on the first summary item) is kept for that item.

@@ -293,10 +293,10 @@ Public Class RunJobTests
         Assert.Equal({"Regions for the web", "1"}, host.Run(Function() {host.App.cNowDoc.GetTeiFileName(), CStr(host.App.cNowDoc.GetViewParamOutMode())}))
     End Sub
 
-    ' Job 39 (run): the web run of a definition saved for the web: the server's web condition page answers, the report comes back as a workbook whose sheets are copied into the book.
+    ' Job 39 (run): the web run of a definition saved for the web before any run: the server's web condition page answers, the report (each summed item in its own column) comes back as a workbook whose sheets are copied into the book.
     <Fact>
     Public Sub WebRunCopiesTheResultSheets()
-        Dim doc = host.NewDefinition("Region", {1, 1}, {1, 2})
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 4}, {3, 5})
         Assert.True(host.Run(Function()
                                  doc.SetTeiFileName("Regions run on the web")
                                  Dim ok = New FileControl(host.App).FileCtrl(4, "/Regions run on the web", "")
@@ -316,7 +316,7 @@ Public Class RunJobTests
                           End If
                       End Sub
         host.Click("button_WebOpenExc")
-        Assert.Equal({"Region|RegionName", "East|Eastern area", "West|Western area", "North|Northern area", "South|Southern area"}, host.SheetText("Regions run on the web"))
+        Assert.Equal({"Region|Quantity|Amount", "East|55|209.5", "North|111|1007.1", "South|82|733.8", "West|105|810.5", "Grand total|353|2760.9"}, host.SheetText("Regions run on the web"))
         ' The dialogs, ended by hiding them, leave no window disabled.
         Assert.True(host.Run(Function() Application.OpenForms.Cast(Of Form).All(Function(f) f.Enabled)))
     End Sub

@@ -359,19 +359,34 @@ Partial Public Class Dispatcher
         r.Add("edition", s.Edition)
         r.Add("groupList", s.Groups)
         r.Add("authGroup", s.Admin)
-        ' 1: the password is kept here (users.csv), so the user may change it (USERCTL CHGPWD).
-        r.Add("passwordType", "1")
+        ' The server's password setting (sysinf.txt); 1, by default, lets the user change the password kept in users.csv (USERCTL CHGPWD).
+        r.Add("passwordType", Setting("passwordType", "1"))
         Return r
     End Function
 
-    ''' <summary>SYSINF: the settings in sysinf.txt (name=value lines), as the administrator set them.</summary>
+    ''' <summary>SYSINF: the settings in sysinf.txt, as the administrator set them.</summary>
     Private Function SystemInfo(ByVal req As Request) As Reply
         Dim r As New Reply()
-        For Each line As String In ReadText("sysinf.txt").Split(ChrW(10))
-            Dim pos As Integer = line.IndexOf("="c)
-            If pos > 0 Then r.Add(line.Substring(0, pos).Trim(), line.Substring(pos + 1).TrimEnd(ChrW(13)))
+        For Each pair As KeyValuePair(Of String, String) In Settings()
+            r.Add(pair.Key, pair.Value)
         Next
         Return r
+    End Function
+
+    ''' <summary>The settings in sysinf.txt (name=value lines).</summary>
+    Private Function Settings() As Dictionary(Of String, String)
+        Dim all As New Dictionary(Of String, String)
+        For Each line As String In ReadText("sysinf.txt").Split(ChrW(10))
+            Dim pos As Integer = line.IndexOf("="c)
+            If pos > 0 Then all(line.Substring(0, pos).Trim()) = line.Substring(pos + 1).TrimEnd(ChrW(13))
+        Next
+        Return all
+    End Function
+
+    ''' <summary>One setting of sysinf.txt, or byDefault when it is not set.</summary>
+    Private Function Setting(ByVal name As String, ByVal byDefault As String) As String
+        Dim all As Dictionary(Of String, String) = Settings()
+        Return If(all.ContainsKey(name), all(name), byDefault)
     End Function
 
     Private Function ReadText(ByVal name As String) As String
@@ -674,6 +689,7 @@ Partial Public Class Dispatcher
         Dim ms As String = CStr(CInt((DateTime.Now - started).TotalMilliseconds))
         r.Add("totalTime", ms)
         r.Add("drsumTime", ms)
+        r.Add("dbVerName", Setting("dbVerName", ""))
         r.Add("data", JoinLines(x.Rows, 0, sent))
         If sent < x.Rows.Count Then
             serial += 1
@@ -976,7 +992,8 @@ Partial Public Class Dispatcher
     Private Function FileInfo(ByVal req As Request, ByVal session As Session) As Reply
         Dim def As Dictionary(Of String, String) = ReadDef(FindDef(req.Item("RS_FILEID"), session))
         Dim r As Reply = WithCode(session)
-        r.Add("type", def("kind"))
+        ' The edition the dialog shows: 0 for Excel, 1 for Web.
+        r.Add("type", def("link"))
         r.Add("title", def("name"))
         r.Add("comment", def("comment"))
         r.Add("modifiedUser", def("modifiedUser"))
@@ -1031,7 +1048,8 @@ Partial Public Class Dispatcher
     Private Function DirControl(ByVal req As Request, ByVal session As Session) As Reply
         Select Case req.Item("RS_MODE")
             Case "ADD"
-                Dim folder As String = PlaceFolder(ParsePlace(req.Item("RS_NEWDIR"), session))
+                ' The new folder's path as the add-in sends it: an old id left by a renamed or moved folder is not followed.
+                Dim folder As String = PlaceFolder(ParsePlace(req.Item("RS_NEWDIR"), session, False))
                 If Directory.Exists(folder) Then Throw New QueryException("C6024", "The folder already exists.")
                 Directory.CreateDirectory(folder)
             Case "DELETE", "RENAME", "MOVE", "COPY", "AUTH"
@@ -1712,6 +1730,7 @@ Partial Public Class Dispatcher
             grids.Add(x.Rows)
         End If
         If req.Command <> "CLMDIJOIN" Then AddFile(r, OutputKind(head.Item("RS_VIEW_PARAM")), title.Substring(title.LastIndexOf("/"c) + 1), titles, grids)
+        r.Add("dbVerName", Setting("dbVerName", ""))
         r.AddElement(results.ToString())
         Return r
     End Function

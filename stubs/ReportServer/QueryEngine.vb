@@ -70,12 +70,12 @@ Partial Public Class QueryEngine
 
     ' ---------------------------------------------------------------- catalogue
 
-    ''' <summary>Every sub-folder is a database, except the server's own folders (leading "_").</summary>
+    ''' <summary>Every sub-folder that holds tables (&lt;table&gt;.csv) is a database, except the server's own folders (leading "_").</summary>
     Public Function Databases() As List(Of String)
         Dim list As New List(Of String)
         For Each d As String In Directory.GetDirectories(dataDir)
             Dim name As String = Path.GetFileName(d)
-            If Not name.StartsWith("_") Then list.Add(name)
+            If Not name.StartsWith("_") AndAlso Directory.GetFiles(d, "*.csv").Length <> 0 Then list.Add(name)
         Next
         list.Sort(StringComparer.Ordinal)
         Return list

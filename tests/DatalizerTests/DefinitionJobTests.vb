@@ -13,12 +13,12 @@ Public Class DefinitionJobTests
         host.Dialog = Nothing
     End Sub
 
-    ''' <summary>A new list of the regions, saved in the public library root under a name of its own, then closed.</summary>
-    Private Sub SaveRegions(ByVal name As String)
+    ''' <summary>A new list of the regions, saved in the public library root under a name of its own (for Excel, or with mode 4 for the web), then closed.</summary>
+    Private Sub SaveRegions(ByVal name As String, Optional ByVal mode As Integer = 2)
         Dim doc = host.NewDefinition("Region", {1, 1}, {1, 2})
         Assert.True(host.Run(Function()
                                  doc.SetTeiFileName(name)
-                                 Dim saved = New FileControl(host.App).FileCtrl(2, "/" & name, "")
+                                 Dim saved = New FileControl(host.App).FileCtrl(mode, "/" & name, "")
                                  host.App.DeleteDocumentFileId(doc.GetFileId())
                                  Return saved
                              End Function))
@@ -66,12 +66,17 @@ Public Class DefinitionJobTests
         Assert.False(IO.File.Exists(file))
     End Sub
 
-    ' Job 14: a file's update permission toggles; a folder added and renamed in the library dialog takes the file pasted into it and shows its use rights.
+    ' Job 14: a file's update permission toggles and its properties show its edition; a folder added and renamed in the library dialog takes the file pasted into it and shows its use rights; a new folder is then added beside it.
     <Fact>
     Public Sub RenamedFolderTakesFilesAndRights()
-        SaveRegions("Regions to file")
+        SaveRegions("Regions to file", 4)
         Dim shown As New List(Of Object)
         host.Dialog = Sub(f)
+                          If TypeOf f Is FileInfoDialog Then
+                              shown.Add(AddinHost.Find(Of Label)(f, "Label_Type").Text)
+                              f.Close()
+                              Return
+                          End If
                           If TypeOf f Is GroupListDialog Then
                               AddinHost.Find(Of ListView)(f, "ListView1").Items(0).Checked = True
                               AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
@@ -84,6 +89,7 @@ Public Class DefinitionJobTests
                           AddinHost.Find(Of ToolStripItem)(f, "ContextStrip_File_Authtype_Update").PerformClick()
                           SelectFile(f, "Regions to file")
                           shown.Add(flag())
+                          AddinHost.Find(Of ToolStripItem)(f, "ContextStrip_File_Property").PerformClick()
                           AddinHost.Find(Of ToolStripItem)(f, "ContextStrip_File_Copy").PerformClick()
                           tree.SelectedNode = tree.Nodes(0)
                           AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_Dir_Add").PerformClick()
@@ -94,11 +100,14 @@ Public Class DefinitionJobTests
                           AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_Dir_Paste").PerformClick()
                           AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_Dir_Privilege_Use").PerformClick()
                           shown.Add(tree.SelectedNode.ImageIndex)
+                          tree.SelectedNode = tree.Nodes(0)
+                          AddinHost.Find(Of ToolStripItem)(f, "ContextMenu_Dir_Add").PerformClick()
                           AddinHost.Find(Of Button)(f, "Button_Cancel").PerformClick()
                       End Sub
         host.Click("button_Open")
-        Assert.Equal(New Object() {"1", "0", 4}, shown.ToArray())
+        Assert.Equal(New Object() {"1", "0", "for Web", 4}, shown.ToArray())
         Assert.True(IO.File.Exists(Path.Combine(host.DataDir, "_library", "public", "Filed regions", "Regions to file.def")))
+        Assert.True(Directory.Exists(Path.Combine(host.DataDir, "_library", "public", host.Run(Function() host.App.cSub.GetDrsumString("COMMON_096")))))
     End Sub
 
     ' Job 16: closing an unsaved definition asks whether to save it; No closes it without saving.

@@ -38,10 +38,22 @@ Public Class EnvironmentJobTests
         Assert.Equal({"LoginDialog", "ServerListDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
     End Sub
 
-    ' Job 4: the new password, typed twice, is what the server keeps for the user.
+    ' Job 4: the Change password button follows the server's setting at login (sysinf.txt's passwordType, 1 when absent); the new password, typed twice, is what the server keeps for the user.
     <Fact>
     Public Sub PasswordChangeIsKeptByTheServer()
-        Assert.Equal("", host.Login())
+        Dim sysinf = Path.Combine(host.DataDir, "sysinf.txt"), settings = File.ReadAllText(sysinf)
+        Dim shownAtLogin = Function(setting As String)
+                               File.WriteAllText(sysinf, settings & setting)
+                               host.Run(Sub()
+                                            Dim api As New DatalizerApi(host.App, host.App.cNowDoc)
+                                            api.RsLogout()
+                                            api.Dispose()
+                                        End Sub)
+                               Assert.Equal("", host.Login())
+                               Return host.Run(Function() host.AddIn.ribbon_Datalizer.GetVisible(New RibbonControl("button_Password")))
+                           End Function
+        Assert.False(shownAtLogin("passwordType=0" & vbLf))
+        Assert.True(shownAtLogin(""))
         Dim users = Path.Combine(host.DataDir, "users.csv")
         Dim before = File.ReadAllText(users)
         Try

@@ -29,28 +29,30 @@ Public Class JobTests
         Assert.Equal("demo", host.Run(Function() host.App.cSub.PassUserID))
     End Sub
 
-    ' Job 11's lists, got and split as TableSelectDialog does: the server (flag "0" is shown), its state, its database, the tables and the fields of one.
+    ' Job 11's lists, got and split as TableSelectDialog does: the server (flag "0" is shown), its state, its database (not the folder of update files), the tables and the fields of one.
     <Fact>
     Public Sub CatalogueListsServersDatabasesTablesAndFields()
         Assert.Equal("", host.Login())
+        IO.Directory.CreateDirectory(IO.Path.Combine(host.DataDir, "deploy"))
         Dim r = host.Run(Function()
                              Dim app = host.App
                              Dim lines = Function(s As String) Split(s, Environment.NewLine).Where(Function(l) l.Length > 0).Select(Function(l) Split(l, vbTab)).ToArray()
                              Dim api As New DatalizerApi(app, app.cNowDoc)
                              Dim server = lines(api.RsGetServerList())(0)
                              Dim state = api.RsGetEAServerStatus(server(0))
-                             Dim db = lines(api.RsGetDBList(server(0)))(0)(1)
+                             Dim dbs = lines(api.RsGetDBList(server(0))).Select(Function(d) d(1)).ToArray()
+                             Dim db = dbs(0)
                              Dim tables = lines(api.RsGetTableList(server(0), db)).Select(Function(t) t(2)).ToArray()
                              api.Dispose()
                              Dim doc As New Document(app, "Catalogue", 99)
                              api = New DatalizerApi(app, doc)
                              Dim rc = api.RsGetFiledList(server(0), db, "Sales")
                              api.Dispose()
-                             Return New Object() {server, state, db, tables, rc, Enumerable.Range(1, 6).Select(Function(i) doc.GetJigen2(i) & ":" & doc.GetJigenKata2(i)).ToArray()}
+                             Return New Object() {server, state, dbs, tables, rc, Enumerable.Range(1, 6).Select(Function(i) doc.GetJigen2(i) & ":" & doc.GetJigenKata2(i)).ToArray()}
                          End Function)
         Assert.Equal({"LOCAL", "0"}, DirectCast(r(0), String()))
         Assert.Equal("0", r(1))
-        Assert.Equal("SalesDB", r(2))
+        Assert.Equal({"SalesDB"}, DirectCast(r(2), String()))
         Assert.Contains("Sales", DirectCast(r(3), String()))
         Assert.Equal(0, r(4))
         Assert.Equal({"SalesDate:DATE", "Region:VARCHAR", "Product:VARCHAR", "Quantity:INTEGER", "Amount:NUMERIC", "Note:VARCHAR"}, DirectCast(r(5), String()))

@@ -55,19 +55,25 @@ Public Class RunJobTests
         Assert.False(File.Exists(cache))
     End Sub
 
-    ' Job 41: the execution info window shows the last run: the definition, the rows read and summed, and the rows and columns of the report.
+    ' Job 41: the execution info window shows the last run: the definition, the rows read and summed, the rows and columns of the report, and the server's version (its sysinf.txt).
     <Fact>
     Public Sub RunInfoShowsTheLastRun()
         Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
-        host.Click("button_Excute")
+        Dim sysinf = Path.Combine(host.DataDir, "sysinf.txt"), settings = File.ReadAllText(sysinf)
+        File.AppendAllText(sysinf, "dbVerName=Test server 2.5" & vbLf)
+        Try
+            host.Click("button_Excute")
+        Finally
+            File.WriteAllText(sysinf, settings)
+        End Try
         host.Click("toggleBtn_Runinfo")
         Dim shown = host.Run(Function()
                                  Dim f = host.App.frmExecutionResult
-                                 Dim r = {"Label_FileName", "Label_TotalRecord", "Label_SumObject", "Label_GetCol", "Label_GetRow"}.Select(Function(n) AddinHost.Find(Of Label)(f, n).Text).ToArray()
+                                 Dim r = {"Label_FileName", "Label_TotalRecord", "Label_SumObject", "Label_GetCol", "Label_GetRow", "Label_Eaversion"}.Select(Function(n) AddinHost.Find(Of Label)(f, n).Text).ToArray()
                                  f.Close()
                                  Return r
                              End Function)
-        Assert.Equal({host.Run(Function() doc.GetTeiFileName()), "40", "40", "6", "2"}, shown)
+        Assert.Equal({host.Run(Function() doc.GetTeiFileName()), "40", "40", "6", "2", "Test server 2.5"}, shown)
     End Sub
 
     ' Job 42: clearing the sheet empties the report the run left there.

@@ -41,6 +41,8 @@ Namespace ExcelHost
         Private syncing As Boolean
         Private selectPending As Boolean
         Private dragFrom As Point
+        Private editStart As String
+        Private cutCell As Excel.Range
 
         Private Class SheetGrid
             Inherits DataGridView
@@ -83,9 +85,20 @@ Namespace ExcelHost
         End Sub
 
         ' ---- showing the book ----
-        ''' <summary>Brings the grid, tabs, title and selection in line with the active book.</summary>
+        ''' <summary>
+        ''' Brings the grid, tabs, title and selection in line with the active book. While a cell is
+        ''' edited only the cells' text is redrawn; another sheet made active ends the edit, entering nothing.
+        ''' </summary>
         Private Sub SyncFromBook()
-            If Not app.ScreenUpdating OrElse grid.IsCurrentCellInEditMode Then Return
+            If Not app.ScreenUpdating Then Return
+            If grid.IsCurrentCellInEditMode Then
+                If sheet Is app.ActiveSheet Then
+                    grid.Invalidate()
+                    Return
+                End If
+                editStart = grid.EditingControl.Text
+                grid.EndEdit()
+            End If
             Dim wb As Excel.Workbook = app.ActiveWorkbook
             Dim form As Form = FindForm()
             If form IsNot Nothing Then form.Text = If(wb Is Nothing, app.Name, wb.Name & " - " & app.Name)
@@ -231,10 +244,10 @@ Namespace ExcelHost
         End Sub
 
         ' ---- the user's actions ----
-        ''' <summary>An edit is entered as typed text (the stand-in types it as Excel does); empty clears the cell.</summary>
+        ''' <summary>An edit is entered as typed text (the stand-in types it as Excel does); empty clears the cell. An editor left as it started enters nothing.</summary>
         Private Sub CellValuePushed(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs)
-            If sheet Is Nothing Then Return
             Dim typed As String = CStr(If(e.Value, ""))
+            If sheet Is Nothing OrElse typed.Equals(editStart) Then Return
             sheet.Cells(e.RowIndex + 1, e.ColumnIndex + 1).Value = If(typed.Length = 0, Nothing, typed)
             grid.InvalidateCell(e.ColumnIndex, e.RowIndex)
         End Sub
@@ -244,6 +257,7 @@ Namespace ExcelHost
             Dim cell As DataGridViewCell = grid.CurrentCell
             If sheet Is Nothing OrElse cell Is Nothing Then Return
             e.Control.Text = CStr(If(sheet.Cells(cell.RowIndex + 1, cell.ColumnIndex + 1).Value, ""))
+            editStart = e.Control.Text
         End Sub
 
         Private Sub SelectionChanged(ByVal sender As Object, ByVal e As EventArgs)
@@ -361,6 +375,29 @@ Namespace ExcelHost
             End If
         End Sub
 
+        ''' <summary>
+        ''' Ctrl+X on a cell, then Ctrl+V on another moves it there, as Excel's cut and paste (Escape
+        ''' forgets the cut). Taken before the grid, which would start editing the cell with them; an
+        ''' editor in which nothing was typed (the grid opens one on a click on the current cell) is left.
+        ''' </summary>
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            Dim cut As Boolean = keyData = (Keys.Control Or Keys.X)
+            Dim paste As Boolean = keyData = (Keys.Control Or Keys.V) AndAlso cutCell IsNot Nothing
+            Dim typing As Boolean = grid.IsCurrentCellInEditMode AndAlso Not grid.EditingControl.Text.Equals(editStart)
+            If keyData = Keys.Escape Then cutCell = Nothing
+            If sheet Is Nothing OrElse typing OrElse Not (cut OrElse paste) Then Return MyBase.ProcessCmdKey(msg, keyData)
+            grid.EndEdit()
+            If cut Then
+                cutCell = app.ActiveCell
+            Else
+                Dim source As Excel.Range = cutCell
+                cutCell = Nothing
+                source.Cut(app.ActiveCell)
+                SyncFromBook()
+            End If
+            Return True
+        End Function
+
         ''' <summary>Text dragged from another window onto a cell is entered there, as in Excel.</summary>
         Private Sub GridDragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
             Dim p As Point = grid.PointToClient(New Point(e.X, e.Y))
@@ -378,6 +415,7 @@ Namespace ExcelHost
                 If box IsNot Nothing Then
                     box.Text = e.KeyChar
                     box.SelectionStart = 1
+                    editStart = Nothing
                 End If
                 e.Handled = True
             End If

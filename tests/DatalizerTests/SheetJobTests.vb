@@ -126,15 +126,21 @@ Public Class SheetJobTests
         Assert.Equal({"East", "West"}, regions())
     End Sub
 
-    ' Job 52: an item header dragged onto another axis's header (the cell emptied, then filled): the item moves there and the report is redrawn, each product shown once.
+    ' Job 52: an item header cut and pasted onto another axis's header (the cell emptied, then filled): the item moves there and the report is redrawn, each product shown once.
+    ' Pasted on a value, the move is refused and undone whole.
     <Fact>
     Public Sub DraggingAHeaderMovesTheItem()
         Dim doc = Report({1, 2}, {2, 3}, {3, 5})
-        host.Run(Sub()
-                     Dim ws = host.Excel.ActiveWorkbook.Worksheets(doc.GetDspSheetName())
-                     ws.Range("A2").Value = Nothing
-                     ws.Range("A3").Value = "Product"
-                 End Sub)
+        Dim before = Text(doc)
+        Dim move = Sub(target As String) host.Run(Sub()
+                                                      Dim ws = host.Excel.ActiveWorkbook.Worksheets(doc.GetDspSheetName())
+                                                      ws.Range("A2").Cut(ws.Range(target))
+                                                  End Sub)
+        move("C4")
+        Assert.Equal(before, Text(doc))
+        Assert.Single(host.Messages)
+        host.Messages.Clear()
+        move("A3")
         Dim rows = Text(doc)
         Assert.Equal({"Product|Region|Amount", "P01|East|52.5", "|North|45.5"}, rows.Take(3).ToArray())
         Assert.Empty(host.Messages)

@@ -101,14 +101,17 @@ Namespace Microsoft.Office.Interop.Excel
             End Select
         End Sub
 
-        ''' <summary>The last value entry of up to 256 cells: {sheet, area, values before}, what Undo puts back.</summary>
+        ''' <summary>The last value entry of up to 256 cells: {sheet, area, values before} (twice over for a cut and paste), what Undo puts back.</summary>
         Friend LastEntry As Object()
 
-        ''' <summary>Undoes the last value entry (as the user's edit that a Change handler undoes); there is no further history.</summary>
+        ''' <summary>Undoes the last value entry (as the user's edit that a Change handler undoes), a move whole; there is no further history.</summary>
         Public Sub Undo()
             If LastEntry Is Nothing Then Return
-            Dim rg As New Range(DirectCast(LastEntry(0), Worksheet), DirectCast(LastEntry(1), Integer()))
-            rg.Value = LastEntry(2)
+            Dim entry = LastEntry
+            For i = entry.Length - 3 To 0 Step -3
+                Dim rg As New Range(DirectCast(entry(i), Worksheet), DirectCast(entry(i + 1), Integer()))
+                rg.Value = entry(i + 2)
+            Next
             LastEntry = Nothing
         End Sub
 

@@ -554,6 +554,23 @@ Namespace Microsoft.Office.Interop.Excel
             Return True
         End Function
 
+        ''' <summary>
+        ''' Moves the cells' values to Destination (its top-left cell) as Excel's cut and paste does: the cells
+        ''' emptied, then the destination filled, each raising SheetChange; Undo puts both back.
+        ''' </summary>
+        Public Function Cut(Destination As Object) As Object
+            Dim dest = DirectCast(Destination, Range)
+            Dim block = New Range(dest.Sheet, {dest.R1, dest.C1, dest.R1 + R2 - R1, dest.C1 + C2 - C1})
+            Dim buf = New CopyBuffer(Me)
+            Dim entry As Object() = {Sheet, Area, Value, block.Sheet, block.Area, block.Value}
+            App.LastEntry = entry
+            For Each rc In CellsOf(Area, False) : Enter(rc(0), rc(1), Nothing) : Next
+            Changed()
+            App.LastEntry = entry   ' again, past any entry made by a handler of the first change
+            buf.PasteInto(block, False, False, False, False)
+            Return True
+        End Function
+
         Public Function PasteSpecial(Optional Paste As Object = Nothing, Optional Operation As Object = Nothing,
                                      Optional SkipBlanks As Object = Nothing, Optional Transpose As Object = Nothing) As Object
             Dim buf = App.PasteSource()

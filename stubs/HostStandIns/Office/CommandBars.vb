@@ -95,7 +95,8 @@ Namespace Microsoft.Office.Core
 
         ''' <summary>
         ''' Shows the bar's controls as a context menu at the mouse position and returns only
-        ''' after it has closed, having raised the picked item's Click or Change.
+        ''' after it has closed, having raised the picked item's Click or Change. Escape or a
+        ''' click outside the menu closes it with nothing picked.
         ''' </summary>
         Public Sub ShowPopup(Optional ByVal x As Object = Nothing, Optional ByVal y As Object = Nothing)
             If PopupPicker IsNot Nothing Then
@@ -111,14 +112,56 @@ Namespace Microsoft.Office.Core
                 Dim at As System.Drawing.Point = Cursor.Position
                 If x IsNot Nothing AndAlso Not TypeOf x Is System.Reflection.Missing Then at.X = CInt(x)
                 If y IsNot Nothing AndAlso Not TypeOf y Is System.Reflection.Missing Then at.Y = CInt(y)
-                menu.Show(at)
-                Do While Not closed
-                    Application.DoEvents()
-                    System.Threading.Thread.Sleep(10)
-                Loop
+                Dim closer As New PopupCloser(menu)
+                Application.AddMessageFilter(closer)
+                Try
+                    menu.Show(at)
+                    ' until the menu has closed and the click that closed it is over
+                    Do While Not closed OrElse Control.MouseButtons <> MouseButtons.None
+                        Application.DoEvents()
+                        System.Threading.Thread.Sleep(10)
+                    Loop
+                Finally
+                    Application.RemoveMessageFilter(closer)
+                End Try
             End Using
             If picked IsNot Nothing Then picked()
         End Sub
+
+        ''' <summary>
+        ''' While a popup is up (the loop above pumps past the menu's own key and click handling),
+        ''' Escape or a mouse button outside its menus closes it, and goes no further.
+        ''' </summary>
+        Private Class PopupCloser
+            Implements IMessageFilter
+            Private Const WM_KEYDOWN As Integer = &H100, WM_LBUTTONDOWN As Integer = &H201, WM_MBUTTONDBLCLK As Integer = &H209
+            Private ReadOnly menu As ContextMenuStrip
+
+            Public Sub New(ByVal menu As ContextMenuStrip)
+                Me.menu = menu
+            End Sub
+
+            Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+                If m.Msg = WM_KEYDOWN AndAlso m.WParam.ToInt32() = Keys.Escape Then
+                    CloseMenu()
+                    Return True
+                End If
+                If m.Msg < WM_LBUTTONDOWN OrElse m.Msg > WM_MBUTTONDBLCLK OrElse TypeOf Control.FromChildHandle(m.HWnd) Is ToolStripDropDown Then Return False
+                CloseMenu()
+                Return True
+            End Function
+
+            ''' <summary>
+            ''' Escape given to the menu's own key handling lets go of the keyboard the menu took when
+            ''' shown; Close then shuts it, and a submenu that has the keyboard instead.
+            ''' </summary>
+            Private Sub CloseMenu()
+                If Not menu.Visible Then Return
+                Dim esc As Message = Message.Create(menu.Handle, WM_KEYDOWN, New IntPtr(Keys.Escape), IntPtr.Zero)
+                menu.PreProcessMessage(esc)
+                menu.Close()
+            End Sub
+        End Class
 
         Private Shared Sub FillMenu(ByVal items As ToolStripItemCollection, ByVal ctrls As CommandBarControls, ByVal pick As Action(Of Action))
             For Each c As CommandBarControl In ctrls

@@ -549,6 +549,9 @@ Public Class FormUtility
                 Me.AllFormClose(0)
             Else
                 If Not appclass.frmLayoutDialog Is Nothing Then
+                    ' Under Mono a tab holding the focus passes it on while it is removed, when the selected index may still
+                    ' point past the last tab; the tab control takes the focus first.
+                    appclass.frmLayoutDialog.TabControl1.Select()
                     appclass.frmLayoutDialog.TabControl1.SelectedTab.Dispose()
                     ' Mono keeps the index when the selected tab was not the last: the tab that takes its
                     ' place stays hidden and no SelectedIndexChanged loads its definition, so select it anew.

@@ -101,17 +101,24 @@ Public Class DefinitionJobTests
         Assert.True(IO.File.Exists(Path.Combine(host.DataDir, "_library", "public", "Filed regions", "Regions to file.def")))
     End Sub
 
-    ' Job 16: closing an unsaved definition asks whether to save it; No closes it without saving.
+    ' Job 16: closing an unsaved definition asks whether to save it; No closes it without saving. Its layout tab, the last one and
+    ' holding the focus, goes and leaves the other definition's tab shown and current.
     <Fact>
     Public Sub CloseAsksAndClosesTheDefinition()
+        host.NewDefinition("Sales", {1, 3}, {3, 5})
         Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
         Dim name = host.Run(Function() doc.GetTeiFileName())
         Dim ask = host.Run(Function() "'" & name & "' " & host.App.cSub.GetDrsumString("MSG_106"))
+        If host.Run(Function() host.App.frmLayoutDialog Is Nothing) Then host.Click("toggleBtn_Layout")
+        Dim tabs = host.Run(Function() AddinHost.Find(Of TabControl)(host.App.frmLayoutDialog, "TabControl1"))
+        host.Run(Sub() AddinHost.Find(Of ListView)(tabs.SelectedTab, "ListView1").Select())
         host.Reply = Function(m) DialogResult.No
         Try
             host.Click("button_Close")
+            Assert.True(host.Run(Function() tabs.SelectedTab.Visible AndAlso tabs.SelectedTab.Name = host.App.cNowDoc.GetFileId()))
         Finally
             host.Reply = Nothing
+            host.Run(Sub() host.App.frmUtility.AllFormClose(0))
         End Try
         Assert.Equal({"MessageBoxForm: " & ask}, host.Messages)
         Assert.DoesNotContain(name, OpenNames())

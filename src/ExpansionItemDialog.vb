@@ -195,6 +195,8 @@ Public Class ExpansionItemDialog
         End If
 
         TabControl1.TabPages(1).Dispose()
+        ' Mono raises no SelectedIndexChanged for the page left selected, so the stored join is shown here.
+        Call TabControl1_SelectedIndexChanged(TabControl1, EventArgs.Empty)
     End Sub
 
     Private Sub InitCalc()

@@ -402,7 +402,8 @@ Public Class DesignJobTests
         Assert.Equal({"Region|RegionName|Amount", "East|Eastern area|209.5", "North|Northern area|1007.1"}, host.SheetText(host.Run(Function() doc.GetDspSheetName())).Take(3).ToArray())
     End Sub
 
-    ' Job 31: an outside table picked in the expansion items window, with one of its fields checked and applied, joins the definition as an item the item list offers.
+    ' Job 31: an outside table picked in the expansion items window, with one of its fields checked and applied, joins the definition as an item the item list offers;
+    ' the window opened again shows the join.
     <Fact>
     Public Sub ExternalTableFieldIsJoined()
         host.NewDefinition("Sales", {1, 2}, {3, 5})
@@ -427,6 +428,14 @@ Public Class DesignJobTests
         CloseWindows()
         Assert.Equal({"ExpansionItemDialog", "ExtlistDialog"}, host.Messages.Select(Function(m) m.Split(":"c)(0)).ToArray())
         Assert.Contains("RegionName(Sum)", items)
+        Dim shown As String() = Nothing
+        host.Dialog = Sub(f)
+                          shown = {"Server", "DataBase", "Table"}.Select(Function(n) AddinHost.Find(Of TextBox)(f, "TextBox_Outside_" & n).Text).Concat(
+                              AddinHost.Find(Of ListView)(f, "ListView_Outside").CheckedItems.Cast(Of ListViewItem).Select(Function(i) i.Text)).ToArray()
+                          f.Close()
+                      End Sub
+        host.Run(Sub() host.App.cmdutil.EXparam())
+        Assert.Equal({"LOCAL", "SalesDB", "Region", "RegionName"}, shown)
     End Sub
 
     ''' <summary>Picks a table of the sample database in the outside-table list, as a click on the database and then on the table does.</summary>

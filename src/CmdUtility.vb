@@ -437,7 +437,7 @@ Public Class CmdUtility
         Else
             ' A copy onto the open book's own path is refused with MSG_197. The comparison is a
             ' plain string match.
-            If result.Equals(appclass.WorkBookPath + "\" + appclass.Name) Then
+            If result.Equals(IO.Path.Combine(appclass.WorkBookPath, appclass.Name)) Then
                 MsgBox("'" & appclass.Name & "' " & appclass.cSub.GetDrsumString("MSG_197"), vbOKOnly Or vbExclamation, appclass.cSub.GetDrsumString("MSG_000"))
             Else
                 ' SaveCopyAs leaves the active workbook's name and path unchanged. The custom

@@ -90,32 +90,46 @@ Public Class RuleTests
         Assert.Equal({"3,1,-4105", "5,1,-4105", "19,1,-4105", "3,1,-4105", "5,1,-4105", "19,1,-4105"}, kept)
     End Sub
 
-    ' Job 46: the copy holds none of the add-in's properties; the book gets them back and stays saved.
+    ' Job 46: the copy holds none of the add-in's properties; the book gets them back and stays saved. A copy onto the book's own file is refused.
     <Fact>
     Public Sub SaveCopyAsLeavesTheAddinPropertiesOutOfTheCopy()
         Dim copy = Path.Combine(Path.GetTempPath(), "DatalizerTests.copy." & Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim own = Path.Combine(Path.GetTempPath(), "DatalizerTests.own." & Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim start = host.Run(Function() host.App.WorkBookPath)
         Try
+            host.Run(Sub()
+                         Dim book = host.Excel.ActiveWorkbook
+                         host.App.cSub.SetCustomDocument("DsmRsDocName", "Sales report")
+                         host.App.cSub.SetCustomDocument("Author note", "kept")
+                         book.SaveAs(own)
+                         ' The book's folder, as the add-in reads it at start from a book opened from its file.
+                         host.App.WorkBookPath = book.Path
+                     End Sub)
+            host.Dialog = Sub(f) AddinHost.PickFile(f, copy)
+            host.Click("button_ExcelSave")
             Dim r = host.Run(Function()
-                                 Dim app = host.App
                                  Dim book = host.Excel.ActiveWorkbook
-                                 app.cSub.SetCustomDocument("DsmRsDocName", "Sales report")
-                                 app.cSub.SetCustomDocument("Author note", "kept")
-                                 book.Saved = True
-                                 app.cSub.CustomDocumentSave()
-                                 book.SaveCopyAs(copy)
-                                 app.cSub.CustomDocumentLoad()
                                  Dim saved = book.Saved
                                  Dim copied = host.Excel.Workbooks.Open(copy)
                                  Dim names = copied.CustomDocumentProperties.Cast(Of Microsoft.Office.Core.DocumentProperty).Select(Function(p) p.Name).ToArray()
                                  copied.Close()
                                  book.Activate()
-                                 Return New Object() {names, app.cSub.GetCustomDocumentEx("DsmRsDocName"), saved}
+                                 Return New Object() {names, host.App.cSub.GetCustomDocumentEx("DsmRsDocName"), saved}
                              End Function)
             Assert.Equal({"Author note"}, DirectCast(r(0), String()))
             Assert.Equal("Sales report", r(1))
             Assert.True(CBool(r(2)))
+            Dim before = File.ReadAllBytes(own)
+            Dim refused = host.Run(Function() "MessageBoxForm: '" & host.App.Name & "' " & host.App.cSub.GetDrsumString("MSG_197"))
+            host.Messages.Clear()
+            host.Dialog = Sub(f) AddinHost.PickFile(f, own)
+            host.Click("button_ExcelSave")
+            Assert.Equal(refused, host.Messages.Last())
+            Assert.Equal(before, File.ReadAllBytes(own))
         Finally
+            host.Run(Sub() host.App.WorkBookPath = start)
             File.Delete(copy)
+            File.Delete(own)
         End Try
     End Sub
 

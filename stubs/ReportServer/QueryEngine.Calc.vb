@@ -181,7 +181,7 @@ Partial Public Class QueryEngine
             Dim key As String = KeyOf(x, row, gIds) & ChrW(2) & KeyOf(x, row, rIds)
             Dim g As Group = Nothing
             If Not calc.TryGetValue(key, g) Then
-                g = New Group() With {.Row = row, .Sums = New Decimal(x.Names.Count - 1) {}, .Counts = New Integer(x.Names.Count - 1) {}, .Maxs = New Decimal(x.Names.Count - 1) {}, .Mins = New Decimal(x.Names.Count - 1) {}}
+                g = Group.Empty(row, x.Names.Count)
                 calc(key) = g
             End If
             AddRow(g, row)

@@ -99,11 +99,7 @@ Partial Public Class QueryEngine
                     Dim k As String = gList(a) & ChrW(2) & rList(b)
                     Dim m As Group = Nothing
                     If Not merged.TryGetValue(k, m) Then
-                        m = New Group() With {.Row = pair.Value.Row}
-                        ReDim m.Sums(t.Names.Count - 1)
-                        ReDim m.Counts(t.Names.Count - 1)
-                        ReDim m.Maxs(t.Names.Count - 1)
-                        ReDim m.Mins(t.Names.Count - 1)
+                        m = Group.Empty(pair.Value.Row, t.Names.Count)
                         merged(k) = m
                     End If
                     Dim g As Group = pair.Value

@@ -603,6 +603,11 @@ Partial Public Class QueryEngine
         Public Maxs() As Decimal
         Public Mins() As Decimal
         Public Row As Object()
+
+        ''' <summary>An empty group of a table of the given number of fields, row its first row.</summary>
+        Public Shared Function Empty(ByVal row As Object(), ByVal fields As Integer) As Group
+            Return New Group() With {.Row = row, .Sums = New Decimal(fields - 1) {}, .Counts = New Integer(fields - 1) {}, .Maxs = New Decimal(fields - 1) {}, .Mins = New Decimal(fields - 1) {}}
+        End Function
     End Class
 
     ''' <summary>Counts a row's values (not NULL) in its group, notes them and sums the numbers, with their largest and smallest.</summary>
@@ -719,12 +724,7 @@ Partial Public Class QueryEngine
             Dim rk As String = KeyOf(t, row, rIds)
             Dim g As Group = Nothing
             If Not groups.TryGetValue(gk & ChrW(2) & rk, g) Then
-                g = New Group()
-                ReDim g.Sums(t.Names.Count - 1)
-                ReDim g.Counts(t.Names.Count - 1)
-                ReDim g.Maxs(t.Names.Count - 1)
-                ReDim g.Mins(t.Names.Count - 1)
-                g.Row = row
+                g = Group.Empty(row, t.Names.Count)
                 groups(gk & ChrW(2) & rk) = g
             End If
             AddRow(g, row)
@@ -788,14 +788,11 @@ Partial Public Class QueryEngine
             For Each row As Object() In rows
                 If Not kept.ContainsKey(KeyOf(t, row, gIds) & ChrW(2) & KeyOf(t, row, rIds)) OrElse KeyOf(t, row, If(sDir = 1, rIds, gIds)) <> bk Then Continue For
                 For n As Integer = 1 To ids.Count - 1
+                    Dim key As String = KeyOf(t, row, ids.GetRange(0, n))
                     Dim grp As Group = Nothing
-                    If Not subtotals.TryGetValue(KeyOf(t, row, ids.GetRange(0, n)), grp) Then
-                        grp = New Group() With {.Row = row}
-                        ReDim grp.Sums(t.Names.Count - 1)
-                        ReDim grp.Counts(t.Names.Count - 1)
-                        ReDim grp.Maxs(t.Names.Count - 1)
-                        ReDim grp.Mins(t.Names.Count - 1)
-                        subtotals(KeyOf(t, row, ids.GetRange(0, n))) = grp
+                    If Not subtotals.TryGetValue(key, grp) Then
+                        grp = Group.Empty(row, t.Names.Count)
+                        subtotals(key) = grp
                     End If
                     AddRow(grp, row)
                 Next

@@ -1030,7 +1030,7 @@ Public Class AddinDatalizerClass
                 cSub.SetCustomDocument("DsmRsDocName", msgstr) 'Doc名(すべて、起動後ドリルスルー処理を行うため)
             Else
                 cSub.SetCustomDocument("DsmRsDocName", Left(msgstr, 254)) 'Doc名(すべて、起動後ドリルスルー処理を行うため)
-                cSub.SetCustomDocument("DsmRsDocName2", Mid(msgstr, 254)) 'Doc名(すべて、起動後ドリルスルー処理を行うため)
+                cSub.SetCustomDocument("DsmRsDocName2", Mid(msgstr, 255)) 'Doc名(すべて、起動後ドリルスルー処理を行うため)
             End If
             ' Set when at least one written document has auto-run. AllDocumentBookClear removes it
             ' only when DsmRsDocName is present.

@@ -60,7 +60,7 @@ Public Class AfterCaclRatioDialog
         End If
 
         If bError = True Then
-            If ListView1.Items.Count <> 0 Then
+            If ListView1.Items.Count <> 0 Or ListView2.Items.Count <> 0 Then
                 If TextBox_SumTotal.Text.Length > 0 Then
                     msg = TextBox_SumTotal.Text
                     inspos = InStr(msg, "(")

@@ -249,6 +249,8 @@ Public Class AfterCalcCtl
             Exit Sub
         End If
 
+        Call AfterCalcInit()
+
         scrpara1 = 0
         scrpara2 = ""
         scrpara3 = ""
@@ -659,7 +661,7 @@ Public Class AfterCalcCtl
     End Function
 
     ''' <summary>
-    ''' This must run before anything reads postdata. The Ratio1, Edit, Manual and Delete paths call
+    ''' This must run before anything reads postdata. The Ratio1, Ratio2, Edit, Manual and Delete paths call
     ''' it first.
     ''' </summary>
     Private Sub AfterCalcInit()
@@ -716,7 +718,7 @@ Public Class AfterCalcCtl
     Private Function ShikiToDisplayData(ByVal Data As String) As String
 
         ' The checks are substring matches run in order and the first hit returns. A token that
-        ' contains "D" anywhere is read as a D token. Unmatched tokens return "".
+        ' starts with "D" is read as a D token. Unmatched tokens return "".
         Dim tmp1 As String
         Dim tmp2 As String
         Dim poss As Integer
@@ -724,7 +726,7 @@ Public Class AfterCalcCtl
         ShikiToDisplayData = ""
 
         '全データ
-        If InStr(Data, "D") Then
+        If Left(Data, 1) = "D" Then
             poss = InStr(Data, "D")
             tmp1 = Mid(Data, poss + 1)
             ShikiToDisplayData = appclass.cSub.GetDrsumString("SCRIPTM_001")

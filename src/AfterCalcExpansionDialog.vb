@@ -171,8 +171,8 @@ Public Class AfterCalcExpansionDialog
         l = ListView_Item.GetItemAt(p.X, p.Y)
 
         ' Only a double-click that lands on an item adds it, as a plain reference to the current
-        ' selection.
-        If Not l Is Nothing Then
+        ' selection when that variant is allowed.
+        If Not l Is Nothing AndAlso Button_Add_Normal.Enabled Then
             Call SetCalcItem(0)
         End If
 
@@ -289,7 +289,7 @@ Public Class AfterCalcExpansionDialog
             list = Split(appclass.cNowDoc.GetExtPostInfo, "*@/-*")
             If list.Length > 1 Then
                 For l = 1 To UBound(list)
-                    If list.Length < 1 Then Continue For
+                    If list(l).Length < 1 Then Continue For
                     data = Split(list(l), vbTab)
                     If t.Equals(data(1)) Then
                         flag = True
@@ -317,7 +317,7 @@ Public Class AfterCalcExpansionDialog
         list = Split(appclass.cNowDoc.GetExtPostInfo, "*@/-*")
         If list.Length > 1 Then
             For l = 1 To UBound(list)
-                If list.Length < 1 Then Continue For
+                If list(l).Length < 1 Then Continue For
                 data = Split(list(l), vbTab)
                 If value.Equals(data(1)) Then
                     f = True
@@ -1390,9 +1390,8 @@ Public Class AfterCalcExpansionDialog
 
             For p4 = 0 To appclass.cMDoc.GetAllMultiJoinFieldCount - 1
                 If joinID.Equals(appclass.cMDoc.GetMultiJoinFieldData(p4).Id) Then
-                    ' The shown position is the join field's 1-based index in the full join field
-                    ' list.
-                    seq = p4 + 1
+                    ' The shown position is the position of the matching item in the dialog list.
+                    seq = GetListPosition_Join(joinID)
 
                     ' The self reference gets the COMMON_106 caption so it matches the self entry
                     ' in the list.
@@ -1422,6 +1421,18 @@ Public Class AfterCalcExpansionDialog
 
         Return joinResult
 
+    End Function
+
+    Private Function GetListPosition_Join(ByVal id As String) As Integer
+        Dim ss() As String
+        If commonCalcId.Equals(id) Then id = JIKOUMOKU
+        For Each item As ListViewItem In ListView_Item.Items
+            ss = Split(item.Tag, "*@/-*-*")
+            If id.Equals(ss(1)) Then
+                Return Integer.Parse(ss(0))
+            End If
+        Next
+        Return 0
     End Function
 
     ''' <summary>

@@ -1027,7 +1027,7 @@ Public Class AfterCalcManualDialog
         If Me.ListView1.SelectedItems.Count <> 0 Then
             If Me.ListDataInputCheck = 0 Then
                 Str1 = Me.ListView1.SelectedItems.Item(0).Text
-                Str2 = Str1
+                Str2 = "<" & Str1 & ">"
                 ' The argument template depends on the row: rows 0, 1 and 8 take two arguments,
                 ' row 2 takes three, row 7 takes none and the rest take one.
                 Select Case Me.ListView1.SelectedItems.Item(0).Index
@@ -1320,8 +1320,11 @@ Public Class AfterCalcManualDialog
         pos = 1
         Do While True
             num = InStr(pos, Data, "(")
-            If num <= 1 Then
+            If num = 0 Then
                 Exit Do
+            ElseIf num = 1 Then
+                pos = num + 1
+                Continue Do
             End If
             Str = Microsoft.VisualBasic.Mid(Data, num - 1, 1)
             ' 65 to 90 are the character codes of "A" to "Z".
@@ -1351,7 +1354,7 @@ Public Class AfterCalcManualDialog
 
     End Function
 
-    Private Sub ListView_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView2.MouseDown, ListView3.MouseMove, ListView4.MouseMove
+    Private Sub ListView_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView2.MouseMove, ListView3.MouseMove, ListView4.MouseMove
         If ToolTip1 IsNot Nothing Then
             Dim listView As ListView = DirectCast(sender, ListView)
             Dim item As ListViewItem = listView.GetItemAt(e.X, e.Y)

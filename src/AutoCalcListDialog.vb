@@ -97,6 +97,7 @@ Public Class AutoCalcListDialog
                 MsgBox(calcname + " = " + res, MsgBoxStyle.OkOnly, appclass.cSub.GetDrsumString("MSG_000"))
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, appclass.cSub.GetDrsumString("MSG_000"))
         End Try
     End Sub
 
@@ -144,6 +145,7 @@ Public Class AutoCalcListDialog
                     Me.Close()
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.OkOnly, appclass.cSub.GetDrsumString("MSG_000"))
             End Try
         End If
         ' A trailing newline gives an empty last entry, which the loop skips.

@@ -55,7 +55,7 @@ Partial Class CellWidthDialog
 		resources.ApplyResources(Me.NumericUpDown1, "NumericUpDown1")
 		Me.NumericUpDown1.Cursor = System.Windows.Forms.Cursors.Default
 		Me.NumericUpDown1.Font = Nothing
-		Me.NumericUpDown1.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
+		Me.NumericUpDown1.Maximum = New Decimal(New Integer() {255, 0, 0, 0})
 		Me.NumericUpDown1.Name = "NumericUpDown1"
 		'
 		'GroupBox1

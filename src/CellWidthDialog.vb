@@ -112,7 +112,7 @@ Public Class CellWidthDialog
             NumericUpDown1.Text = 0
 
         Else
-            If (CInt(NumericUpDown1.Text) > 255) Then
+            If (CInt(str.ToString) > 255) Then
                 MsgBox(appclass.cSub.GetDrsumString("MSG_177"), MsgBoxStyle.Exclamation, appclass.cSub.GetDrsumString("MSG_000"))
                 NumericUpDown1.Text = 255
             Else

@@ -91,6 +91,7 @@ Public Class CmdUtility
             'Dialog Show
             frmShowDialog.ShowDialog()
         Catch ex As Exception
+        Finally
             If frmShowDialog Is Nothing = False Then
                 frmShowDialog.Dispose()
             End If
@@ -210,7 +211,9 @@ Public Class CmdUtility
             ' the result False.
             WebDefinitionExcute = frmw.CommonStatus
         Catch ex As Exception
+        Finally
             If frmw Is Nothing = False Then
+                frmw.Dispose()
                 frmw = Nothing
             End If
         End Try
@@ -258,6 +261,7 @@ Public Class CmdUtility
                 Dim API As DatalizerApi = New DatalizerApi(appclass, appclass.cNowDoc)
                 Dim SaveFilePath As String = String.Empty
                 SaveFilePath = appclass.cNowDoc.GetTeiFilePath() + appclass.cNowDoc.GetTeiFileName()
+                API.Dispose()
                 API = New DatalizerApi(appclass, appclass.cNowDoc)
                 'データモード保存
                 If value = 1 Then
@@ -333,6 +337,7 @@ Public Class CmdUtility
                     End If
 
                 Catch ex As Exception
+                    MsgBox(ex.Message, vbOKOnly Or vbExclamation, appclass.cSub.GetDrsumString("MSG_000"))
                 Finally
                     '集計シート非表示
                     appclass.cSub.SheetDisplayOrHidden(1)
@@ -402,6 +407,7 @@ Public Class CmdUtility
                     appclass.cSub.ShortcutOfMake(".xls", result, "Datalizer Book", -1)
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message, vbOKOnly Or vbExclamation, appclass.cSub.GetDrsumString("MSG_000"))
             Finally
                 'Sheet Hidden
                 appclass.cSub.SheetDisplayOrHidden(1)
@@ -493,14 +499,16 @@ Public Class CmdUtility
         ' Output type 1 is set only for this run. The previous type is put back afterwards.
         appclass.cNowDoc.SetViewParamOutType(1)
 
-        '定義実行
-        Select Case appclass.cNowDoc.RunCheck(1)
-            Case 1, 2
-                appclass.cSub.SheetDisplayPro(id, type, appclass.cNowDoc)
-        End Select
-
-        '出力方法を戻す
-        appclass.cNowDoc.SetViewParamOutType(outType)
+        Try
+            '定義実行
+            Select Case appclass.cNowDoc.RunCheck(1)
+                Case 1, 2
+                    appclass.cSub.SheetDisplayPro(id, type, appclass.cNowDoc)
+            End Select
+        Finally
+            '出力方法を戻す
+            appclass.cNowDoc.SetViewParamOutType(outType)
+        End Try
     End Sub
 
     ''マルチ定義PDF出力
@@ -645,6 +653,7 @@ Public Class CmdUtility
             Try
                 frmShowDialog.ShowDialog()
             Catch ex As Exception
+            Finally
                 If frmShowDialog Is Nothing = False Then
                     frmShowDialog.Dispose()
                 End If
@@ -684,6 +693,7 @@ Public Class CmdUtility
         Try
             frmShowDialog.ShowDialog()
         Catch ex As Exception
+        Finally
             If frmShowDialog Is Nothing = False Then
                 frmShowDialog.Dispose()
             End If
@@ -726,6 +736,7 @@ Public Class CmdUtility
             Try
                 frmShowDialog.ShowDialog()
             Catch ex As Exception
+            Finally
                 If frmShowDialog Is Nothing = False Then
                     frmShowDialog.Dispose()
                 End If
@@ -769,6 +780,7 @@ Public Class CmdUtility
             Try
                 frmShowDialog.ShowDialog()
             Catch ex As Exception
+            Finally
                 If frmShowDialog Is Nothing = False Then
                     frmShowDialog.Dispose()
                 End If
@@ -806,6 +818,10 @@ Public Class CmdUtility
                 ret = frm.commonData
             End If
         Catch ex As Exception
+        Finally
+            If frm Is Nothing = False Then
+                frm.Dispose()
+            End If
         End Try
         Return ret
     End Function
@@ -837,6 +853,7 @@ Public Class CmdUtility
             ' The dialog's data is returned. An exception returns "".
             ret = frm.CommonData
         Catch ex As Exception
+        Finally
             If frm Is Nothing = False Then
                 frm.Dispose()
             End If
@@ -857,6 +874,7 @@ Public Class CmdUtility
             Try
                 frmShowDialog.ShowDialog()
             Catch ex As Exception
+            Finally
                 If frmShowDialog Is Nothing = False Then
                     frmShowDialog.Dispose()
                 End If
@@ -1037,8 +1055,11 @@ Public Class CmdUtility
                 ' written file carries that name. The original name is put back afterwards.
                 wrk = appclass.cNowDoc.GetTeiFileName()
                 appclass.cNowDoc.SetTeiFileName(System.IO.Path.GetFileName(frmShowDialog.FileName))
-                appclass.cNowDoc.YoushikiFileWrite1(frmShowDialog.FileName)
-                appclass.cNowDoc.SetTeiFileName(wrk)
+                Try
+                    appclass.cNowDoc.YoushikiFileWrite1(frmShowDialog.FileName)
+                Finally
+                    appclass.cNowDoc.SetTeiFileName(wrk)
+                End Try
             End If
         Finally
             If frmShowDialog Is Nothing = False Then

@@ -179,9 +179,9 @@ Public Class CommandBarCtl
             End If
         Else
             If id = 0 Then
-                If appclass.ExcelCommandBar.TBExeInfo IsNot Nothing Then appclass.ExcelCommandBar.TBTotalSort.State = Microsoft.Office.Core.MsoButtonState.msoButtonDown
+                If appclass.ExcelCommandBar.TBTotalSort IsNot Nothing Then appclass.ExcelCommandBar.TBTotalSort.State = Microsoft.Office.Core.MsoButtonState.msoButtonDown
             Else
-                If appclass.ExcelCommandBar.TBExeInfo IsNot Nothing Then appclass.ExcelCommandBar.TBTotalSort.State = Microsoft.Office.Core.MsoButtonState.msoButtonUp
+                If appclass.ExcelCommandBar.TBTotalSort IsNot Nothing Then appclass.ExcelCommandBar.TBTotalSort.State = Microsoft.Office.Core.MsoButtonState.msoButtonUp
             End If
         End If
     End Sub
@@ -342,9 +342,9 @@ Public Class CommandBarCtl_Excel2003
     '
     Public Sub SortTotal(ByVal id As Integer)
         If id = 0 Then
-            If appclass.ExcelCommandBar.TBExeInfo IsNot Nothing Then appclass.ExcelCommandBar.TBTotalSort.State = Microsoft.Office.Core.MsoButtonState.msoButtonDown
+            If appclass.ExcelCommandBar.TBTotalSort IsNot Nothing Then appclass.ExcelCommandBar.TBTotalSort.State = Microsoft.Office.Core.MsoButtonState.msoButtonDown
         Else
-            If appclass.ExcelCommandBar.TBExeInfo IsNot Nothing Then appclass.ExcelCommandBar.TBTotalSort.State = Microsoft.Office.Core.MsoButtonState.msoButtonUp
+            If appclass.ExcelCommandBar.TBTotalSort IsNot Nothing Then appclass.ExcelCommandBar.TBTotalSort.State = Microsoft.Office.Core.MsoButtonState.msoButtonUp
         End If
     End Sub
     '

@@ -76,7 +76,7 @@ Partial Public Class CommonSub
                         i3 = InStr(s1, "&")
                         ' An "|" or nothing ahead gives false, because false is neutral for OR. An
                         ' "&" first gives true, because true is neutral for AND.
-                        If i2 < i3 Or i3 = 0 Then
+                        If i3 = 0 Or (i2 > 0 And i2 < i3) Then
                             s1 = "false"
                         Else
                             s1 = "true"
@@ -623,10 +623,10 @@ Partial Public Class CommonSub
         Dim Ret As Boolean
 
         Ret = False
-        If AppClass.cNowDoc.GetJigenKata2(Id).Equals("DATE") _
-                    Or AppClass.cNowDoc.GetJigenKata2(Id).Equals("TIME") _
-                    Or AppClass.cNowDoc.GetJigenKata2(Id).Equals("TIMESTAMP") _
-                    Or AppClass.cNowDoc.GetJigenKata2(Id).Equals("INTERVAL") Then
+        If Doc.GetJigenKata2(Id).Equals("DATE") _
+                    Or Doc.GetJigenKata2(Id).Equals("TIME") _
+                    Or Doc.GetJigenKata2(Id).Equals("TIMESTAMP") _
+                    Or Doc.GetJigenKata2(Id).Equals("INTERVAL") Then
             Ret = True
         End If
         Return Ret

@@ -70,7 +70,7 @@ Partial Public Class CommonSub
 
         'ファイル名称の作成
         filename = ""
-        filename = "Datalizer" & Format(Now, "yyyyMMddHHmmss")
+        filename = "Datalizer" & Format(Now, "yyyyMMddHHmmss") & Guid.NewGuid().ToString("N")
         filename = filename & System.IO.Path.GetExtension(Fname)
         'フルパス名称の作成
         filefullpath = Path.Combine(Path.GetTempPath(), filename)
@@ -488,10 +488,16 @@ Partial Public Class CommonSub
         ms.Position = 0
 
         Dim ds As New DeflateStream(ms, CompressionMode.Decompress, True)
+        Dim outMs As New MemoryStream()
         Dim readLen As Int32 = ds.Read(data2, 0, BLOCKZIZE)
+        Do While readLen > 0
+            outMs.Write(data2, 0, readLen)
+            readLen = ds.Read(data2, 0, BLOCKZIZE)
+        Loop
         ds.Close()
 
-        Dim str As String = System.Text.Encoding.UTF8.GetString(data2, 0, readLen)
+        Dim str As String = System.Text.Encoding.UTF8.GetString(outMs.ToArray())
+        outMs.Close()
 
         ms.Close()
 

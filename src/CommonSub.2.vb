@@ -273,7 +273,7 @@ Partial Public Class CommonSub
         For i = 0 To UBound(srv)
             If i = Index Then
                 work = Split(srv(i), ",")
-                buf = work(1)
+                If UBound(work) >= 1 Then buf = work(1)
                 Exit For
             End If
         Next
@@ -390,9 +390,9 @@ Partial Public Class CommonSub
                 End Select
 
             End If
-            ' Condition 2 is only examined once condition 1 has already marked the pattern for
-            ' clearing.
-            If SortTarget = True Then
+            ' Condition 2 is only examined when condition 1 has not already marked the pattern
+            ' for clearing.
+            If SortTarget = False Then
 
                 '抽出条件２のチェック
                 str = cs(2)
@@ -501,46 +501,49 @@ Partial Public Class CommonSub
         Call ActiveWorkBookCheck()
 
         'Clearに合わせてイベントを消す
-        AppClass.ThisApplication.EnableEvents = False
-        AppClass.cNowDoc.SetShChEvent(True)
+        Try
+            AppClass.ThisApplication.EnableEvents = False
+            AppClass.cNowDoc.SetShChEvent(True)
 
-        '処理中に、画面を見せない
-        AppClass.ThisApplication.ScreenUpdating = False
+            '処理中に、画面を見せない
+            AppClass.ThisApplication.ScreenUpdating = False
 
-        ' データのみクリア
-        Select Case cClientSettings.Instance.SysSheetClearType
-            Case 0
-                Call SheetAddToDelete()
-            Case 1
-                Call SheetObjectDelete()
-                AppClass.ThisApplication.ActiveWindow.FreezePanes = False
-            Case 2
-                AppClass.ThisApplication.ActiveSheet.Cells.Clear()
-                AppClass.ThisApplication.ActiveSheet.Cells.ColumnWidth = 8.38
-                AppClass.ThisApplication.ActiveSheet.Cells.rows.autofit()
-                AppClass.ThisApplication.ActiveWindow.FreezePanes = False
-        End Select
+            ' データのみクリア
+            Select Case cClientSettings.Instance.SysSheetClearType
+                Case 0
+                    Call SheetAddToDelete()
+                Case 1
+                    Call SheetObjectDelete()
+                    AppClass.ThisApplication.ActiveWindow.FreezePanes = False
+                Case 2
+                    AppClass.ThisApplication.ActiveSheet.Cells.Clear()
+                    AppClass.ThisApplication.ActiveSheet.Cells.ColumnWidth = 8.38
+                    AppClass.ThisApplication.ActiveSheet.Cells.rows.autofit()
+                    AppClass.ThisApplication.ActiveWindow.FreezePanes = False
+            End Select
 
-        bname = AppClass.ThisApplication.ActiveWorkbook.Name
-        sname = AppClass.ThisApplication.ActiveSheet.Name
-        ' Every document shown on this book and sheet has its sort control data reset and its busy
-        ' flag cleared, because what it displayed has just been removed.
-        For i = 0 To AppClass.GetDocumentCount - 1
-            dc = AppClass.GetDocument(i)
-            If bname.Equals(dc.GetDspBookName) = True Then
-                If sname.Equals(dc.GetDspSheetName) = True Then
-                    dc.SSortCtlDataReset()
-                    dc.SetDispBusy(False)
+            bname = AppClass.ThisApplication.ActiveWorkbook.Name
+            sname = AppClass.ThisApplication.ActiveSheet.Name
+            ' Every document shown on this book and sheet has its sort control data reset and its busy
+            ' flag cleared, because what it displayed has just been removed.
+            For i = 0 To AppClass.GetDocumentCount - 1
+                dc = AppClass.GetDocument(i)
+                If bname.Equals(dc.GetDspBookName) = True Then
+                    If sname.Equals(dc.GetDspSheetName) = True Then
+                        dc.SSortCtlDataReset()
+                        dc.SetDispBusy(False)
+                    End If
                 End If
-            End If
-        Next
+            Next
 
-        '画面を戻す
-        AppClass.ThisApplication.ScreenUpdating = True
+        Finally
+            '画面を戻す
+            AppClass.ThisApplication.ScreenUpdating = True
 
-        'イベント復活
-        AppClass.ThisApplication.EnableEvents = True
-        AppClass.cNowDoc.SetShChEvent(False)
+            'イベント復活
+            AppClass.ThisApplication.EnableEvents = True
+            AppClass.cNowDoc.SetShChEvent(False)
+        End Try
 
     End Sub
 
@@ -742,9 +745,8 @@ Partial Public Class CommonSub
 
         targetString = New String() {":", "\", "/", "?", "*", "[", "]", "'", "’"}
         res = name
-        ' Only one repair is applied. A name of 32 or more characters is cut to 31 without
-        ' replacing characters; a shorter one gets each listed character replaced by "_", e.g.
-        ' "a:b/c" becomes "a_b_c". An empty name is returned as is.
+        ' A name of 32 or more characters is cut to 31, and each listed character is replaced
+        ' by "_", e.g. "a:b/c" becomes "a_b_c". An empty name is returned as is.
         If name.Length <> 0 Then
             If name.Length < 32 Then
                 '使用不可文字チェック
@@ -755,6 +757,9 @@ Partial Public Class CommonSub
                 Next
             Else
                 res = VB.Left(name, 31)
+                For i = 0 To targetString.Length - 1
+                    res = Replace(res, targetString(i), "_", 1, -1, CompareMethod.Text)
+                Next
             End If
         End If
 

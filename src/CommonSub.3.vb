@@ -53,6 +53,7 @@ Partial Public Class CommonSub
         Dim i, Ko, Dori, Bangou As Integer
         Dim tmpVar, tmpVal As String
         Dim abend As Boolean
+        Dim rowNo As Long
         CellNoInputCheck = False
         abend = False
         Ko = 0
@@ -110,17 +111,17 @@ Partial Public Class CommonSub
         If CellNoInputCheck = True Then
             '   行名のチェック
             tmpVal = Mid(v, Bangou)
-            If CInt(tmpVal) > RowCountMax Then
+            If Long.TryParse(tmpVal, rowNo) = False OrElse rowNo > RowCountMax Then
                 CellNoInputCheck = False
             End If
             tmpVal = Mid(v, 2, Bangou - 2)
             '   列名のチェック
             If ExcelApi.GetExcelAppMode(AppClass) = False Then
-                If tmpVal.Length = 2 And tmpVal.ToUpper().CompareTo("IV") > 0 Then
+                If tmpVal.Length > 2 Or (tmpVal.Length = 2 And tmpVal.ToUpper().CompareTo("IV") > 0) Then
                     CellNoInputCheck = False
                 End If
             Else
-                If tmpVal.Length = 3 And tmpVal.ToUpper().CompareTo("XFD") > 0 Then
+                If tmpVal.Length > 3 Or (tmpVal.Length = 3 And tmpVal.ToUpper().CompareTo("XFD") > 0) Then
                     CellNoInputCheck = False
                 End If
             End If
@@ -402,6 +403,7 @@ Partial Public Class CommonSub
         Dim version As String
         Dim Appversion As String
         Dim i As Integer
+        Dim selSystems() As String = Nothing
 
         Try
             line = ""
@@ -421,6 +423,7 @@ Partial Public Class CommonSub
                         ' the greatest string wins.
                         If line.CompareTo(Systems(0)) <= 0 Then
                             line = Systems(0)
+                            selSystems = Systems
                         End If
                     End If
                 End If
@@ -463,11 +466,11 @@ Partial Public Class CommonSub
                 line = ""
             End If
 
-            ' The result is the raw version text, plus a tab and field 4 when the last split line
+            ' The result is the raw version text, plus a tab and field 4 when the chosen line
             ' had five fields; "" means no update.
             If line.Length <> 0 Then
-                If Systems.Length = 5 Then
-                    line = line + vbTab + Systems(4)
+                If selSystems.Length = 5 Then
+                    line = line + vbTab + selSystems(4)
                 End If
             End If
 
@@ -545,6 +548,7 @@ Partial Public Class CommonSub
                 ' none, OSLcid stays 0, giving "General" and "0".
                 For Each objMO In objMOC
                     OSLcid = CInt(objMO("OSLanguage"))
+                    objMO.Dispose()
                 Next objMO
                 ' The OS language overrides only FormatLocal; FontStyle and DispLocal stay as
                 ' chosen from Office. If the query throws, FormatLocal and OSLcid keep the
@@ -559,6 +563,13 @@ Partial Public Class CommonSub
                 sysinfo.OSLcid = CStr(OSLcid)
             Catch ex As Exception
 
+            Finally
+                If objMOC IsNot Nothing Then
+                    objMOC.Dispose()
+                End If
+                If objMC IsNot Nothing Then
+                    objMC.Dispose()
+                End If
             End Try
         End If
 
@@ -806,10 +817,10 @@ Partial Public Class CommonSub
                 MsgBox(GetDrsumString("MSG_243"), vbExclamation, GetDrsumString("MSG_000"))
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbExclamation, GetDrsumString("MSG_000"))
         End Try
 
-        ' An exception stops the remaining documents without a message; the saved document is
+        ' An exception stops the remaining documents and its message is shown; the saved document is
         ' restored either way.
         AppClass.cNowDoc = savdocu
 

@@ -36,7 +36,7 @@ Partial Public Class CommonSub : Implements IDisposable
         Debug.Print("Call " + vbCrLf + "   Function:AutoRunPro" + vbCrLf + "   Module:CommonSub" + vbCrLf + "   Path:CommonSub.vb")
 #End If
         Dim loginFlg As Boolean
-        Dim udobj As DatalizerApi
+        Dim udobj As DatalizerApi = Nothing
         Dim doc As Document
         Dim docInfo As Boolean
         Dim teiPath As String
@@ -51,6 +51,7 @@ Partial Public Class CommonSub : Implements IDisposable
             cmMultiRunMode = 2
             cmRunSheetName.Clear()
             cmRunSheetCtl.Clear()
+            Dim org_disp As Boolean = AppClass.ThisApplication.DisplayStatusBar
 
             Try
                 udobj = New DatalizerApi(AppClass, AppClass.cNowDoc)
@@ -83,6 +84,7 @@ Partial Public Class CommonSub : Implements IDisposable
                 End If
 
                 udobj.Dispose()
+                udobj = Nothing
 
                 ' The property is read again after login, and the documents run only when
                 ' cmLoginStatus is 2.
@@ -121,6 +123,7 @@ Partial Public Class CommonSub : Implements IDisposable
                                                         docInfo = False
                                                     End If
                                                     udobj.Dispose()
+                                                    udobj = Nothing
                                                 Else
                                                     docInfo = False
                                                 End If
@@ -153,12 +156,22 @@ Partial Public Class CommonSub : Implements IDisposable
                                 End If
                             Next
                         Catch ex As Exception
+                            If udobj IsNot Nothing Then
+                                udobj.Dispose()
+                                udobj = Nothing
+                            End If
                         End Try
                         AppClass.cNowDoc = nowdoc
                         NowDocSheetActivate()
                     End If
                 End If
             Catch ex As Exception
+                If udobj IsNot Nothing Then
+                    udobj.Dispose()
+                End If
+                AppClass.ThisApplication.StatusBar = False
+                AppClass.ThisApplication.DisplayStatusBar = org_disp
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, GetDrsumString("MSG_000"))
             End Try
 
             ' This is reached even after a swallowed exception, so the multi-run mode is always
@@ -225,9 +238,9 @@ Partial Public Class CommonSub : Implements IDisposable
 
                     AppClass.cNowDoc.YoushikiFileRead2("", 3, runsheet(DO_CNT))
 
-                    ' Versions are compared as strings, character by character. "4.2" sorts after
-                    ' "4.15", and "10.00" sorts before it.
-                    If AppClass.cNowDoc.GetReadVersion().CompareTo("4.15") < 0 Then
+                    ' Versions are compared as numbers. "4.2" counts as newer than "4.15", and
+                    ' so does "10.00".
+                    If Val(AppClass.cNowDoc.GetReadVersion()) < 4.15 Then
                         ' The output mode is saved and restored around the conversion so the
                         ' conversion does not change it.
                         clientVersion = AppClass.cNowDoc.GetViewParamOutMode
@@ -859,7 +872,7 @@ Partial Public Class CommonSub : Implements IDisposable
             op = VBStrings.InStr(data, ":")
             If op > 0 And op < ord Then
                 '検索文字列がtrueなら
-                If gop.Equals("1") Then
+                If gop.Equals("1") And dataCnt > 0 Then
                     'and検索ならor検索に、or検索ならand検索にする
                     dd = ChangeOperator2(":")
                     dd = ddd + dd + ddd

@@ -33,7 +33,7 @@ Partial Public Class CommonSub
         Else
             pe = InStr(v, "NOT IN")
             If pe > 0 And pe < j Then
-                i = pe + 5
+                i = pe + 6
             Else
                 pe = InStr(v, "!*=*")
                 If pe > 0 And pe < j Then
@@ -142,7 +142,7 @@ Partial Public Class CommonSub
         Else
             pe = InStr(v, "NOT IN")
             If pe > 0 And pe < j Then
-                i = pe + 5
+                i = pe + 6
             Else
                 pe = InStr(v, "!*=*")
                 If pe > 0 And pe < j Then

@@ -411,7 +411,7 @@ Partial Public Class CommonSub
                 If sRow >= sRange1.Row And sCol >= sRange1.Column And _
                    sRow <= eRange1.Row And sCol <= eRange1.Column Then rFlag = True
                 '単項目終了状態
-                If sRange2.Row >= sRange1.Row And eCol >= sRange1.Column And _
+                If sRange2.Row >= sRange1.Row And sRange2.Column >= sRange1.Column And _
                    sRange2.Row <= eRange1.Row And sRange2.Column <= eRange1.Column Then rFlag = True
                 '開始～終了単項目包含チェック   
                 If sRow <= sRange1.Row And sCol <= sRange1.Column And _
@@ -728,7 +728,7 @@ Partial Public Class CommonSub
         rtn = ""
         '拡張子の種類(.txt -> txtfile)
         Dim extKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(ExtName)
-        If Not extKey Is Nothing Then ext = extKey.GetValue("")
+        If Not extKey Is Nothing Then ext = extKey.GetValue("", "")
         If Not extKey Is Nothing Then extKey.Close()
         If Not ext.Length = 0 Then
             '拡張子の種類に対応する実行ファイル情報(txtfile -> ShellOpen)
@@ -736,7 +736,7 @@ Partial Public Class CommonSub
             If Not cmdKey Is Nothing Then
                 rtn = cmdKey.GetValue("")
                 '実行ファイル部分だけ取り出し
-                rtn = Left(rtn, InStr(rtn, "EXE") + 3)
+                rtn = Left(rtn, InStr(1, rtn, "EXE", CompareMethod.Text) + 3)
             End If
             If Not cmdKey Is Nothing Then cmdKey.Close()
         End If

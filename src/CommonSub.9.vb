@@ -177,12 +177,15 @@ Partial Public Class CommonSub
 
             Next
 
-            ' Datalizer_Sheet1 is made visible before the others are hidden, but count still holds
-            ' the number taken before this.
+            ' Datalizer_Sheet1 is made visible before the others are hidden, and count is raised
+            ' when it was not visible before.
             If Id = 2 Then
                 '隠されているSheetを表示
                 For i = 1 To AppClass.ThisApplication.ActiveWorkbook.Sheets.Count()
                     If AppClass.ThisApplication.ActiveWorkbook.Sheets(i).Name.Equals("Datalizer_Sheet1") = True Then
+                        If AppClass.ThisApplication.ActiveWorkbook.Sheets(i).Visible <> Excel.XlSheetVisibility.xlSheetVisible Then
+                            count = count + 1
+                        End If
                         AppClass.ThisApplication.ActiveWorkbook.Sheets(i).Visible = Excel.XlSheetVisibility.xlSheetVisible
                         Exit For
                     End If

@@ -98,6 +98,8 @@ Public Class ConditionInput_ItemAppointment
 
         Catch ex As Exception
 
+        Finally
+            Guide.Dispose()
         End Try
 
     End Sub

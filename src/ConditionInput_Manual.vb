@@ -191,7 +191,7 @@ Public Class ConditionInput_Manual
 
             ToolStripButton_Datalist.Enabled = True
             ToolStripButton_Autocalc.Enabled = True
-            ToolStripButton_DataPattern.Enabled = True
+            ToolStripButton_DataPattern.Enabled = "7".Equals(sOperator) Or "8".Equals(sOperator) Or "9".Equals(sOperator) Or "10".Equals(sOperator)
             inputMode = 0
         Else
             TextBox_Start.Visible = False

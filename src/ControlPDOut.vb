@@ -374,6 +374,9 @@ Public Class CompressionExtension
                 '受信したデータがgzip形式(データ圧縮を行っている)かチェック
                 If message.ContentEncoding = "gzip" Then
                     BeforeDeserialize()
+                Else
+                    Copy(oldStream, newStream)
+                    newStream.Position = 0
                 End If
             Case System.Web.Services.Protocols.SoapMessageStage.AfterDeserialize
                 ' 受信したSOAPエンベロープをデシリアライズした後

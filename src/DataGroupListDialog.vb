@@ -237,6 +237,7 @@ Public Class DataGroupListDialog
             ' changed.
             DocumentLoad()
         Catch ex As Exception
+        Finally
             If Dialog IsNot Nothing Then
                 Dialog.Dispose()
             End If
@@ -253,6 +254,7 @@ Public Class DataGroupListDialog
             Dialog.ShowDialog()
             DocumentLoad()
         Catch ex As Exception
+        Finally
             If Dialog IsNot Nothing Then
                 Dialog.Dispose()
             End If
@@ -269,6 +271,7 @@ Public Class DataGroupListDialog
             Dialog.ShowDialog()
             DocumentLoad()
         Catch ex As Exception
+        Finally
             If Dialog IsNot Nothing Then
                 Dialog.Dispose()
             End If
@@ -330,6 +333,7 @@ Public Class DataGroupListDialog
             Try
                 dialog.ShowDialog()
             Catch ex As Exception
+            Finally
                 If dialog IsNot Nothing Then
                     dialog.Dispose()
                 End If

@@ -167,10 +167,17 @@ Public Class DataLinkDialog
             issortway = "DESC"
         End If
 
-        ' The row count must parse as an integer here; InputCheck only checks that it is not
-        ' empty.
+        ' The row count must parse as an integer, or no preview is shown; InputCheck only checks
+        ' that it is not empty.
+        Dim getCol As Integer
+        Try
+            getCol = CInt(TextBox_GetCol.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MsgBox(appclass.cSub.GetDrsumString("DataDialog_002") & " " & appclass.cSub.GetDrsumString("MSG_257"), MsgBoxStyle.Critical, appclass.cSub.GetDrsumString("MSG_000"))
+            Return
+        End Try
         Dim strReturn() As String = dataUtility.GetDataLink(TextBox_Server.Text, TextBox_DataBase.Text, TextBox_Table.Text, TextBox_Field.Text, _
-                                                            TextBox_SortField.Text, issortway, TextBox_SQL.Text, CInt(TextBox_GetCol.Text), _
+                                                            TextBox_SortField.Text, issortway, TextBox_SQL.Text, getCol, _
                                                             "", ComboBox_TopTarget.SelectedIndex)
 
         If strReturn.Length > 0 Then

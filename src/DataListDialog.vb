@@ -72,8 +72,8 @@ Public Class DataListDialog
             ' With no tab part, the values are read from the current document by ID.
             If retdatas.Length < 2 Then
                 Dim api As New DatalizerApi(appclass, appclass.cNowDoc)
-                api.Dispose()
                 copyBuf = api.RsDataPattern(1, strBuf(0), 0, 0)
+                api.Dispose()
                 Me.TextBox_Datalist.Text = copyBuf
             Else
                 Me.TextBox_Datalist.Text = Replace(retdatas(1), "*@/-*", System.Environment.NewLine)

@@ -155,6 +155,8 @@ Public Class DataPaste
                     End If
                     Mdata = Mdata & data
                     If (LF = 2) Then Exit For
+                Else
+                    Mdata = Mdata & data
                 End If
             Next
             My.Computer.Clipboard.SetText(Mdata)
@@ -449,7 +451,7 @@ Public Class DataPaste
         End If
 
         If GetGyo <> 0 Then
-            If PageCnt >= GetGyo Then
+            If PageCnt > GetGyo Then
                 ' データ取得済みなので終了
                 Application.DoEvents()
                 Return 0

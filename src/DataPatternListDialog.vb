@@ -296,6 +296,8 @@ Public Class DataPatternListDialog
             Call DocumentLoad()
 
         Catch ex As Exception
+
+        Finally
             If (Not mForm Is Nothing) Then mForm.Dispose()
 
         End Try
@@ -311,6 +313,8 @@ Public Class DataPatternListDialog
             Call DocumentLoad()
 
         Catch ex As Exception
+
+        Finally
             If (Not mForm Is Nothing) Then mForm.Dispose()
 
         End Try
@@ -327,6 +331,8 @@ Public Class DataPatternListDialog
             Call DocumentLoad()
 
         Catch ex As Exception
+
+        Finally
             If (Not mForm Is Nothing) Then mForm.Dispose()
 
         End Try
@@ -379,7 +385,7 @@ Public Class DataPatternListDialog
 
             Case Else
                 '' 何もしない
-                ReDim Preserve sData(0)
+                ReDim sData(-1)
 
         End Select
 
@@ -397,6 +403,8 @@ Public Class DataPatternListDialog
                 mForm.ShowDialog()
 
             Catch ex As Exception
+
+            Finally
                 If (Not mForm Is Nothing) Then mForm.Dispose()
 
             End Try

@@ -151,6 +151,7 @@ Partial Public Class DatalizerApi
         Dim polNo As Integer
         Dim calWhere As String
         Dim calSearch() As String
+        Dim filterSearch As String = ""
 
         ' MdiCancelId stays 4 while the request runs and goes back to 0 after the loop.
         ' MdiCancelData keeps the last request text sent.
@@ -171,8 +172,9 @@ Partial Public Class DatalizerApi
                 cDoc.SetFilterDetailsAfter(0)
             Else
                 calWhere = cDoc.GetFilterSearch
-                ' The one-shot filter search is cleared once it has been copied. A pass repeated
-                ' after re-login therefore builds its WHERE from GetCLMDIConditionMake instead.
+                ' The one-shot filter search is cleared once it has been copied. It is kept in
+                ' filterSearch and restored before a pass repeated after re-login.
+                filterSearch = calWhere
                 cDoc.SetFilterSearch("")
                 cDoc.SetFilterDetailsAfter(1)
             End If
@@ -220,6 +222,9 @@ Partial Public Class DatalizerApi
                     If Status.Length <> 0 Then
                         If RsApiErrorMsgDisplay(Status) = True Then
                             '-- 再ログイン処理成功 --
+                            If filterSearch.Length <> 0 Then
+                                cDoc.SetFilterSearch(filterSearch)
+                            End If
                             Continue Do
                         Else
                             '-- 再ログイン処理失敗 --

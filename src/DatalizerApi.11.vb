@@ -751,15 +751,15 @@ Partial Public Class DatalizerApi
                             ' The names are joined with "*@/-*" in the order of the results. For
                             ' example, books A and B become "A*@/-*B". The three lists stay
                             ' aligned by position.
-                            If BookName.Length <> 0 Then
+                            If i <> 0 Then
                                 BookName = BookName + "*@/-*"
                             End If
                             BookName = BookName + dObj(dCnt).DocName
-                            If FileName.Length <> 0 Then
+                            If i <> 0 Then
                                 FileName = FileName + "*@/-*"
                             End If
                             FileName = FileName + dObj(dCnt).GetDspBookName
-                            If SheetName.Length <> 0 Then
+                            If i <> 0 Then
                                 SheetName = SheetName + "*@/-*"
                             End If
                             SheetName = SheetName + dObj(dCnt).GetDspSheetName

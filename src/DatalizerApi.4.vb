@@ -40,10 +40,8 @@ Partial Public Class DatalizerApi
             request = request & RS_STARTNO & cDoc.GetJDataBigenLow & System.Environment.NewLine
             request = request & RS_ROWCOUNT & AppClass.cSub.GetSystemDataLow & System.Environment.NewLine
             request = request & RS_LIKE & cDoc.GetJDataRSLike & System.Environment.NewLine
-            ' The like value is consumed by this call. It is cleared right after being read, so a
-            ' repeated pass of the loop, and any later call, sends it empty unless it is set
-            ' again.
-            cDoc.SetJDataRSLike("")
+            ' The like value is consumed by this call. It is cleared once the loop ends, so any
+            ' later call sends it empty unless it is set again.
 
             request = request & RS_SORT_FIELD & cDoc.GetJDataSortId & System.Environment.NewLine
             If (cDoc.GetJDataSort = 0) Then
@@ -66,7 +64,6 @@ Partial Public Class DatalizerApi
             End If
             ' The search id is cleared in the same way as the like value. RsColumnData2 reads the
             ' same search id but leaves it in place.
-            cDoc.SetJDataSearchId("")
 
             If (cDoc.GetNullDispReplace().Length <> 0) Then
                 request = request & RS_REPLACE_NULL & cDoc.GetNullDispReplace() & System.Environment.NewLine
@@ -122,6 +119,8 @@ Partial Public Class DatalizerApi
             End Try
         Loop
 
+        cDoc.SetJDataRSLike("")
+        cDoc.SetJDataSearchId("")
         ' This runs on every outcome, so the next call starts from row 1 unless the start row is
         ' set again.
         cDoc.SetJDataBigenLow(1)
@@ -507,6 +506,7 @@ Partial Public Class DatalizerApi
         ApiRcnt = 0
         Do
             'パラメータ設定
+            reqstr = ""
             If (dir.Length <> 0) Then
                 reqstr = RS_STARTDIR & dir & System.Environment.NewLine
             End If

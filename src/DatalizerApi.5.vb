@@ -550,6 +550,9 @@ ContinueFor:
                         Case 5  '削除
                             selectStr = ""
                             Exit While
+                        Case 6  'コピー
+                            selectStr = ""
+                            Exit While
                     End Select
                     Exit While
                 End If
@@ -1024,9 +1027,6 @@ ContinueFor:
                         Exit While
                     End If
                 Else
-                    MsgBox(parser.getCDataEx("title", ""))
-                    MsgBox(parser.getCDataEx("calc", ""))
-                    MsgBox(parser.getCDataEx("returnType", ""))
                     EncodeData = parser.getCDataEx("param", "")
                     RsGetSqlPatternId = EncodeData
                     Exit While

@@ -791,7 +791,7 @@ Partial Public Class DatalizerApi
                 ' replacement, ahead of all document blocks.
                 cXmlData += RS_INFO + AppClass.cMDoc.MultiInfoMakeXml + System.Environment.NewLine 'ディスク使用データ
                 If cDoc.GetNullDispReplace().Length <> 0 Then
-                    cXmlData += RS_REPLACE_NULL + docs(0).GetNullDispReplace + System.Environment.NewLine
+                    cXmlData += RS_REPLACE_NULL + cDoc.GetNullDispReplace + System.Environment.NewLine
                 End If
                 cXmlData += RS_END + System.Environment.NewLine
 

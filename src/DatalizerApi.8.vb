@@ -59,7 +59,7 @@ Partial Public Class DatalizerApi
                 If Not Pb(cnt1) Is Nothing Then
                     work_str = work_str & RS_START & vbCrLf
                     work_str = work_str & Pb(cnt1).YoushikiFileWrite2(0)
-                    cDoc.PdfInfoDataMakeForExcel()
+                    Pb(cnt1).PdfInfoDataMakeForExcel()
                     work_str = work_str & RS_VIEW_PARAM & Pb(cnt1).GetViewParamDataXml() & vbCrLf
                     work_str = work_str & RS_END & vbCrLf
                     cnt2 = cnt2 + 1

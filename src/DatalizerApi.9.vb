@@ -988,6 +988,7 @@ RE_EXEC:
                         ' Other types return a copy of the parsed list.
                         If PtnType = 0 Then			'	 20130917
                             mkxml.GuideDataXmlReadListAll(Res)
+                            mkxml.Dispose()
                         Else
                             valTemp = parser.getCDataXml("data")
                             valTemp = "<" & "data" & ">" & valTemp & "</" & "data" & ">"

@@ -371,8 +371,9 @@ Partial Public Class DatalizerApi
             Return "-907"
         End If
 
-        ' Saved only after the -907 early return, so that return has no cursor to restore.
-        preCursor = Cursor.Current
+        ' Saved only after the -907 early return, so that return has no cursor to restore. It is
+        ' kept in a local, as the calls below save and restore the preCursor field themselves.
+        Dim loginCursor As Cursor = Cursor.Current
         Cursor.Current = Cursors.WaitCursor
 
         '2009/04/23 ツールバーダイレクト再表示暫定措置
@@ -621,7 +622,6 @@ Partial Public Class DatalizerApi
             'ドキュメントファイル内のシート、チャートの存在をサーバーに問い合わせる
             'ドキュメントファイルに関連付いたＤＳＩ項目の登録
 
-            preCursor = Cursor.Current
             Cursor.Current = Cursors.WaitCursor
             'ステータスバーに表示
             If sts = True Then
@@ -657,7 +657,7 @@ Partial Public Class DatalizerApi
         cClientSettings.Instance.SetDefault2()
 
 
-        Cursor.Current = preCursor
+        Cursor.Current = loginCursor
 
         ' Empty on success. Otherwise the result is -907, -909, C2140 when the password change was
         ' not completed, P0040, or the server's status code.

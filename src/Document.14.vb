@@ -544,7 +544,7 @@ Partial Public Class Document
         ' placeholders, R tags to G, placeholders to R.
         For s = 0 To dispinfo.PostInfo.ListCount - 1
             For pos = 0 To dispinfo.SyuukeiSuu - 1
-                If dispinfo.PostInfo.PostList(s).ListName = dispinfo.Syuukei(pos) Then
+                If dispinfo.PostInfo.PostList(s).ListName = Split(dispinfo.Syuukei(pos), vbTab)(0) Then
                     'cal変更
                     wshiki = dispinfo.PostInfo.PostList(s).ListShiki
                     wshiki2 = Replace(wshiki, "GA", "AA", 1, -1, CompareMethod.Text)

@@ -107,8 +107,7 @@ Partial Public Class Document
                         cnt = InStrRev(sstr, "[")
                         iid = CInt(VB.Mid(sstr, cnt + 1))
                         If AppClass.cSub.IsCustomAllItemId(iid) Then
-                            sstr = GetSqlFunctionCustomItemName(iid)
-                            If sstr.Length = 0 Then
+                            If GetSqlFunctionCustomItemName(iid).Length = 0 Then
                                 Info(Id) = ""
                                 delcnt = True
                                 Exit Do

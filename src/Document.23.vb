@@ -503,7 +503,7 @@ Partial Public Class Document
         Dim rt As String
         Dim Syosiki As String
         Dim RangeAddress As String
-        Dim RangeWidth As Integer
+        Dim RangeWidth As Double
         Dim jk As String
 
         rt = ""

@@ -84,7 +84,6 @@ Partial Class Document
                                         beforeConditionType = CInt(VB.Mid(wkArray(i), 2 + keyCnt, 1))
                                     End If
                                 Else
-                                    groupYear = VB.Mid(wkArray(i), 1, 1)
                                     If (beforeConditionType = CInt(VB.Mid(wkArray(i), 2, 1))) Then
                                         If groupYear.Equals(VB.Mid(wkArray(i), 1, 1)) Then
                                             beforeYear = ""
@@ -112,6 +111,7 @@ Partial Class Document
                                         End If
                                     End If
                                     beforeConditionType = CInt(VB.Mid(wkArray(i), 2, 1))
+                                    groupYear = VB.Mid(wkArray(i), 1, 1)
                                 End If
                             Else
                                 ' A piece without an operator starts directly with its level

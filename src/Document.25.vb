@@ -767,7 +767,7 @@ Partial Public Class Document
                         split2 = Microsoft.VisualBasic.Split(split(idx), szDelimiter2 & ":")
                         idx4 = VB.InStr(split2(0), "[")
                         szSearchCal = Microsoft.VisualBasic.Mid(split2(0), idx4)
-                        szSearchCal = Replace(szSearchCal, "!=", "<", 1, -1, CompareMethod.Text)
+                        szSearchCal = Replace(szSearchCal, "!=", "<", 1, 1, CompareMethod.Text)
                         szSearchCal = Microsoft.VisualBasic.Left(split2(0), idx4 - 1) & szSearchCal
 
                         idx2 = VB.InStr(split2(0), "]")

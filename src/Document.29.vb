@@ -512,8 +512,13 @@ Partial Public Class Document
                 End If
             Else
                 If kword9.Length <> 0 Then
-                    MainSearch = kword9
-                    kword4 = kword10
+                    If MainSearch.Length <> 0 Then
+                        MainSearch = "(" & MainSearch & ")&(" & kword9 & ")"
+                        kword4 = kword4 & delimSearch & kword10
+                    Else
+                        MainSearch = kword9
+                        kword4 = kword10
+                    End If
                 End If
             End If
         End If

@@ -161,6 +161,8 @@ Partial Public Class Document : Implements IDisposable
             ' put in front of it below becomes field 0.
             SqlSearchItem = Split(dispinfo.SqlFunctionCustom, "*@/-*") 'Zone 1 @/-@
             SqlSearchItemAdd = Split(dispinfo.SqlFunctionPattern, "*@/-*") 'Zone 2 @/-@
+            If SqlSearchItem(0).Length = 0 Then SqlSearchItem(0) = "0"
+            If SqlSearchItemAdd(0).Length = 0 Then SqlSearchItemAdd(0) = "0"
 
             'Max. Anzahl aus beiden Funktionsbereichen ermitteln
             If CInt(SqlSearchItem(0)) > 0 Or CInt(SqlSearchItemAdd(0)) > 0 Then
@@ -240,6 +242,7 @@ Partial Public Class Document : Implements IDisposable
                 Exit For
             End If
         Next
+        If I > CInt(SqlSearchItem(0)) Then Exit Sub
 
         Buff = ""
         For I = 1 To CInt(SqlSearchItem(0))
@@ -470,6 +473,7 @@ Partial Public Class Document : Implements IDisposable
                 Exit For
             End If
         Next
+        If I > CInt(SqlSearchItem(0)) Then Exit Sub
 
         Buff = ""
         For I = 1 To CInt(SqlSearchItem(0))
@@ -497,7 +501,7 @@ Partial Public Class Document : Implements IDisposable
         Ret = 0
 
         SqlSearchItem = Split(dispinfo.SqlFunctionCustom, "*@/-*")
-        If CInt(SqlSearchItem(0)) <> 0 Then
+        If SqlSearchItem(0).Length <> 0 AndAlso CInt(SqlSearchItem(0)) <> 0 Then
             For I = 1 To CInt(SqlSearchItem(0))
                 SqlSearchItemLine = Split(SqlSearchItem(I), vbTab)
                 ' The entry's own ItemId is skipped, so keeping an unchanged name is not a clash.

@@ -336,6 +336,7 @@ Partial Public Class Document
                         Exit For
                     End If
                 Next
+                If idx > CInt(vsp4(0)) Then Return rt
             Else
                 idx = Index + 1
             End If
@@ -419,6 +420,7 @@ Partial Public Class Document
                         Exit For
                     End If
                 Next
+                If idx > CInt(vsp3(0)) Then Exit Sub
             Else
                 vsp3(Index + 1) = ""
             End If
@@ -470,6 +472,7 @@ Partial Public Class Document
                         Exit For
                     End If
                 Next
+                If idy > CInt(sp2(0)) Then Exit Sub
             Else
                 idy = Index + 1
             End If

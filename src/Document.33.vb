@@ -134,7 +134,9 @@ Partial Public Class Document
         Dim strData() As String
         Dim strKeyData() As String
         Dim postinfo() As String
+        Dim kflg As Boolean
 
+        kflg = False
         If dispinfo.PostCalPatterInfo.Length <> 0 Then
             postinfo = Split(dispinfo.PostCalPatterInfo, "*@/-*")
             If CInt(postinfo(0)) <> 0 Then
@@ -142,6 +144,7 @@ Partial Public Class Document
                     strKeyData = Split(postinfo(i), vbTab)
                     If ItemId = CInt(strKeyData(0)) Then
                         postinfo(i) = ""
+                        kflg = True
                         Exit For
                     End If
                 Next
@@ -155,10 +158,13 @@ Partial Public Class Document
                         sdata = sdata & postinfo(i)
                     End If
                 Next
-                ' Blank slots are dropped in the rebuild and the count is lowered by one. Example:
+                ' Blank slots are dropped in the rebuild and the count is lowered by one when a
+                ' record was removed. Example:
                 ' removing A from "2*@/-*A*@/-*B" leaves "1*@/-*B"; removing the only record
                 ' leaves "0".
-                postinfo(0) = CStr(CInt(postinfo(0)) - 1)
+                If kflg = True Then
+                    postinfo(0) = CStr(CInt(postinfo(0)) - 1)
+                End If
                 dispinfo.PostCalPatterInfo = postinfo(0)
                 If sdata.Length <> 0 Then
                     dispinfo.PostCalPatterInfo = dispinfo.PostCalPatterInfo & "*@/-*" & sdata

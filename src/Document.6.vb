@@ -1097,7 +1097,7 @@ Partial Public Class Document
         ' If the saved pattern is flagged as selected in field 8, selecting it with 1 clears
         ' the flag on every other pattern, so at most one stays selected.
         k = Split(lt(0), vbTab)
-        If (k(8).Equals("1")) Then
+        If (UBound(k) >= 8) AndAlso (k(8).Equals("1")) Then
             SelectFilterPattern(k(0), k(8))
         End If
         SetDocumentSavedEx(True)
@@ -1115,6 +1115,7 @@ Partial Public Class Document
         Dim k() As String
         Dim ptn() As String
         Dim ptn3 As String
+        Dim bDel As Boolean = False
 
         'フィルター一覧よりファイルパターンを一つ削除する
         If (dispinfo.FilterPattern.Length) Then
@@ -1125,11 +1126,13 @@ Partial Public Class Document
                     If (PatternId.Length) Then
                         If (PatternId.Equals(ptn(0))) Then
                             k(i) = ""
+                            bDel = True
                             DeleteFiliterData(ptn(3))
                             Exit For
                         End If
                     ElseIf (ptn(8).Equals("1")) Then
                         k(i) = ""
+                        bDel = True
                         DeleteFiliterData(ptn(3))
                         Exit For
                     End If
@@ -1142,9 +1145,9 @@ Partial Public Class Document
                         ptn3 = ptn3 & k(i)
                     End If
                 Next
-                ' The count is lowered by one and the remaining entries are rejoined after it.
-                ' Removing the only entry leaves just "0".
-                k(0) = CInt(k(0)) - 1
+                ' When an entry was removed, the count is lowered by one. The remaining entries
+                ' are rejoined after it. Removing the only entry leaves just "0".
+                If (bDel) Then k(0) = CInt(k(0)) - 1
                 dispinfo.FilterPattern = k(0)
                 If (ptn3.Length) Then dispinfo.FilterPattern = dispinfo.FilterPattern & "*@/-*" & ptn3
             End If

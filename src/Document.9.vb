@@ -385,13 +385,13 @@ Partial Public Class Document
 
         ' When SyuukeiGyoSuu is nonzero it fixes the number of rows per column. Otherwise
         ' SyuukeiRetuSuu fixes the number of columns per row. Either limit is clamped to the item
-        ' count.
+        ' count, except that the column limit is kept while there are no items.
         If Me.dispinfo.SyuukeiGyoSuu <> 0 Then
             If Me.dispinfo.SyuukeiGyoSuu > Me.dispinfo.SyuukeiSuu Then
                 Me.dispinfo.SyuukeiGyoSuu = Me.dispinfo.SyuukeiSuu
             End If
         Else
-            If Me.dispinfo.SyuukeiRetuSuu > Me.dispinfo.SyuukeiSuu Then
+            If Me.dispinfo.SyuukeiRetuSuu > Me.dispinfo.SyuukeiSuu AndAlso Me.dispinfo.SyuukeiSuu > 0 Then
                 Me.dispinfo.SyuukeiRetuSuu = Me.dispinfo.SyuukeiSuu
             End If
         End If

@@ -122,7 +122,7 @@ Partial Public Class Document
     '------- 書式種類桁数取得
 #Region "書式種類桁数取得"
     ''' <summary>
-    ''' Axis positions are always looked up in MaskItemIdList here, with no DJigenSuu split, so pos
+    ''' Axis positions below DJigenSuu are looked up in MaskItemIdList here, so such a pos
     ''' must be a valid index into that list. The same holds for SetSyoShikiKeta1.
     ''' </summary>
     Public Function GetSyoShikiKeta1(ByVal id As Integer, ByVal pos As Integer) As Integer
@@ -135,7 +135,11 @@ Partial Public Class Document
         ElseIf id = 3 Then '分析
             kkpos = dispinfo.JigenTotal + 64 + 64 + pos
         ElseIf id = 0 Then '主軸項目
-            kkpos = dispinfo.MaskItemIdList(pos) - 1
+            If pos < dispinfo.DJigenSuu Then
+                kkpos = dispinfo.MaskItemIdList(pos) - 1
+            Else
+                kkpos = dispinfo.JigenTotal + 64 + 64 + 64 + pos - dispinfo.DJigenSuu
+            End If
         Else
             kkpos = id
         End If
@@ -161,7 +165,11 @@ Partial Public Class Document
         ElseIf id = 3 Then '分析
             kkpos = dispinfo.JigenTotal + 64 + 64 + pos
         ElseIf id = 0 Then '主軸項目
-            kkpos = dispinfo.MaskItemIdList(pos) - 1
+            If pos < dispinfo.DJigenSuu Then
+                kkpos = dispinfo.MaskItemIdList(pos) - 1
+            Else
+                kkpos = dispinfo.JigenTotal + 64 + 64 + 64 + pos - dispinfo.DJigenSuu
+            End If
         Else
             kkpos = id
         End If
@@ -202,7 +210,6 @@ Partial Public Class Document
             End If
         End If
         ' Any PosId other than 0 to 3 leaves both positions at 0, so slot 6 is copied onto itself.
-        dispinfo.FormSet(Tpos + 6) = dispinfo.FormSet(Fpos + 6)
         ' SId picks which group of fields is copied; 7 copies the digit count in KetaSuu rather
         ' than a FormSet field.
         Select Case SId
@@ -378,9 +385,9 @@ Partial Public Class Document
             Case 3
                 r = dispinfo.SdtPatternInfo.PatternList(posR).DColorIndex
         End Select
-        ' Only a DColorIndex of zero or less is converted; a positive value returns an empty
+        ' Only a positive DColorIndex is converted; a value of zero or less returns an empty
         ' string.
-        If r <= 0 Then
+        If r > 0 Then
             sData = AppClass.cSub.ColorIndexToRgbConvert(r)
         End If
         Return sData

@@ -336,7 +336,8 @@ Partial Public Class Document
 
                         ' The detail condition is skipped when it equals the filter text already
                         ' added for this dimension.
-                        If GetDSearchId2(i4).Equals(strConAliasDetails) = False Then
+                        If GetDSearchId2(i4).Equals(strConAliasDetails) = False OrElse _
+                           (dispinfo.ShiboriCtl <> 0 AndAlso dispinfo.ShiboriCtl <> 2) Then
                             If hit_start = True Then
                                 If strConDetails.Length <> 0 Then strConDetails = strConDetails & "&"
                                 strConDetails = strConDetails & "(" & SearchConditionConvert(GetDSearchId2(i4), i4) & ")"

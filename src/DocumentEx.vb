@@ -37,7 +37,7 @@ Partial Class Document
             dispinfo.EKiten = wdispinfo.EKiten
             dispinfo.JKiten = wdispinfo.JKiten
             dispinfo.JSyoshikiAll = wdispinfo.JSyoshikiAll
-            dispinfo.CSyoshikiAll = wdispinfo.JSyoshikiAll
+            dispinfo.CSyoshikiAll = wdispinfo.CSyoshikiAll
             dispinfo.SSyoshikiAll = wdispinfo.SSyoshikiAll
             dispinfo.GSyoshiki = wdispinfo.GSyoshiki
             dispinfo.BaseEdit = wdispinfo.BaseEdit
@@ -308,7 +308,7 @@ Partial Class Document
                         If wdispinfo.RDrillCtl = 0 Then
                             Call UpdateDrillDownAllReset(2)
                         ElseIf i > 0 Then
-                            If wdispinfo.JigenCtl(64 + i - 1) <> 0 Then
+                            If wdispinfo.JigenCtl(64 + i - 1) > 0 Then
                                 SetwDSearchId(wdispinfo.RJigenId(i - 1), GetwWSearchId(wdispinfo.RJigenId(i - 1)))
                             End If
                         End If

@@ -139,9 +139,12 @@ Public Class DrSumRSEncryption
 
 
         encryptor = desp.CreateEncryptor()
-        bytesEncrypted = encryptor.TransformFinalBlock(data, 0, data.Length)
-
-        encryptor.Dispose()
+        Try
+            bytesEncrypted = encryptor.TransformFinalBlock(data, 0, data.Length)
+        Finally
+            encryptor.Dispose()
+            desp.Clear()
+        End Try
 
         Return Convert.ToBase64String(bytesEncrypted)
     End Function
@@ -185,11 +188,15 @@ Public Class DrSumRSEncryption
 
         Dim sr As New StreamReader(ReadPlaneStream, Encoding.UTF8)
         Dim streamOut As String
-        streamOut = sr.ReadToEnd()
-
-        sr.Close()
-        ReadPlaneStream.Close()
-        ms.Close()
+        Try
+            streamOut = sr.ReadToEnd()
+        Finally
+            sr.Close()
+            ReadPlaneStream.Close()
+            ms.Close()
+            decryptor.Dispose()
+            desp.Clear()
+        End Try
 
         Return streamOut
     End Function

@@ -115,6 +115,9 @@ Public Class DrillPatternDialog
                 Next
                 '登録
                 index = wgroupinfo.GroupCount
+                If index > UBound(wgroupinfo.DrillList) Then
+                    Exit Sub
+                End If
                 ' The new entry goes into the slot at the old count.
                 wgroupinfo.GroupCount = wgroupinfo.GroupCount + 1
                 wgroupinfo.DrillList(index).GroupName = Me.TextBox1.Text

@@ -572,6 +572,7 @@ Partial Public Class DrillThroughDialog
                     lvw.Items.Insert(dropIndex, newItem)
                     ' ドラッグしてきたコントロールから削除
                     items(0).Remove()
+                    dropIndex = newItem.Index + 1
                 Next
             End If
 
@@ -995,7 +996,7 @@ Partial Public Class DrillThroughDialog
                     ' 条件を保存する
                     wTempStr = wthroughinfo.DthSearch
                     wthroughinfo.DthSearch = ""
-                    If CheckBox2.Checked Then
+                    If CheckBox1.Checked Then
                         If CheckBox2.Checked Then
                             If wTempStr.Length <> 0 Then
                                 DocClass.SetMeisaiSearch(wTempStr)
@@ -1034,6 +1035,10 @@ Partial Public Class DrillThroughDialog
 
 
         Catch wex As Exception
+            If CheckBox1.Checked = False Then
+                DocClass.SetDrillThroughInfoDBIReset()
+            End If
+            MsgBox(wex.Message, MsgBoxStyle.Exclamation, AppClass.cSub.GetDrsumString("MSG_000"))
         Finally
             Button_Submit.Enabled = True
             Button_Cancel.Enabled = True

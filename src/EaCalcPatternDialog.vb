@@ -165,9 +165,9 @@ Public Class EaCalcPatternDialog
 
                 'ソートして仮にする
                 calcArray = Strings.Split(buff, System.Environment.NewLine)
-                ' Holds one slot fewer than the split pieces, so the list is expected to end with
-                ' a newline whose empty trailing piece is skipped.
-                Dim sortarray(calcArray.Length - 2) As String
+                ' Holds one slot per split piece. Empty pieces, such as the one after a trailing
+                ' newline, leave their slot unset and are skipped below.
+                Dim sortarray(calcArray.Length - 1) As String
                 For count = 0 To UBound(calcArray)
                     If calcArray(count).Length < 1 Then
                         Continue For
@@ -185,7 +185,7 @@ Public Class EaCalcPatternDialog
 
                 For count = 0 To UBound(sortarray)
 
-                    If sortarray(count).Length < 1 Then
+                    If String.IsNullOrEmpty(sortarray(count)) Then
                         Continue For
                     End If
 
@@ -240,10 +240,11 @@ Public Class EaCalcPatternDialog
             End If
             Exit Sub
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message)
+            Me.Button_Ok.Enabled = False
         Finally
-            ' Runs even after an error. Errors are swallowed, so the list may show only the
-            ' buttons created before the failure.
+            ' Runs even after an error. Errors are reported and saving is disabled, since the
+            ' list may show only the buttons created before the failure.
             eaApi.Dispose()
         End Try
 
@@ -324,7 +325,9 @@ Public Class EaCalcPatternDialog
         datas = Strings.Split(data, ControlChars.Tab)
 
         Me.TextBox_Title.Text = datas(1)            'タイトル
-        SetSelectCalcPattern(Integer.Parse(datas(2)))
+        If datas(2).Length > 0 Then
+            SetSelectCalcPattern(Integer.Parse(datas(2)))
+        End If
 
         '単位のセット
         st = -1

@@ -262,7 +262,7 @@ Public Class ExcelApi
                                 FormatSub = Split(FormatData(sCount), vbTab)
                                 app.ThisApplication.Selection.FormatConditions(1).ColorScaleCriteria(sCount).Type = CInt(FormatSub(0))
                                 app.ThisApplication.Selection.FormatConditions(1).ColorScaleCriteria(sCount).FormatColor.Color = CInt(FormatSub(1))
-                                app.ThisApplication.Selection.FormatConditions(1).ColorScaleCriteria(sCount).FormatColor.TintAndShade = CInt(FormatSub(2))
+                                app.ThisApplication.Selection.FormatConditions(1).ColorScaleCriteria(sCount).FormatColor.TintAndShade = CDbl(FormatSub(2))
                             Next
                             rtn = 1
                         Case Excel.XlFormatConditionType.xlDatabar
@@ -275,7 +275,7 @@ Public Class ExcelApi
                             app.ThisApplication.Selection.FormatConditions(1).MinPoint.Modify(newtype:=CInt(FormatData(0)), newvalue:=CInt(FormatData(1)))
                             app.ThisApplication.Selection.FormatConditions(1).MaxPoint.Modify(newtype:=CInt(FormatData(2)), newvalue:=CInt(FormatData(3)))
                             app.ThisApplication.Selection.FormatConditions(1).BarColor.Color = CInt(FormatData(4))
-                            app.ThisApplication.Selection.FormatConditions(1).BarColor.TintAndShade = CInt(FormatData(5))
+                            app.ThisApplication.Selection.FormatConditions(1).BarColor.TintAndShade = CDbl(FormatData(5))
                             rtn = 1
                         Case Excel.XlFormatConditionType.xlIconSet
                             sCond = app.ThisApplication.Selection.FormatConditions.AddIconSetCondition()
@@ -286,6 +286,15 @@ Public Class ExcelApi
                             ' The stored icon set ID is used as the index into the workbook's
                             ' IconSets.
                             sCond.IconSet = app.ThisApplication.ActiveWorkbook.IconSets(CInt(FormatData(2)))
+                            ' The first icon criterion has no threshold of its own, so the
+                            ' stored criteria are applied from the second one on.
+                            FormatData = Split(FormatInfo.FormatDataSub, ",")
+                            For sCount = 2 To CInt(FormatData(0))
+                                FormatSub = Split(FormatData(sCount), vbTab)
+                                app.ThisApplication.Selection.FormatConditions(1).IconCriteria(sCount).Type = CInt(FormatSub(0))
+                                app.ThisApplication.Selection.FormatConditions(1).IconCriteria(sCount).Value = FormatSub(1)
+                                app.ThisApplication.Selection.FormatConditions(1).IconCriteria(sCount).Operator = CInt(FormatSub(2))
+                            Next
                             rtn = 1
                     End Select
                 End If

@@ -2063,6 +2063,10 @@ Public Class ExcelCommandBar
             MenuBar_Import.Visible = True
             MenuBar_Update.Visible = True
             MenuBar_Help.Visible = True
+            MenuBar_PdfOutput.Visible = True
+            MenuBar_PdfOutputSetting.Visible = True
+            MenuBar_WebOpen.Visible = True
+            MenuBar_WebRun.Visible = True
 
             ToolBar_New.Visible = True
             ToolBar_NewMulti.Visible = True
@@ -2324,8 +2328,16 @@ Public Class ExcelCommandBar
 
         ' Every caller assigns index 0 to Picture and index 1 to Mask, so the order of these two
         ' lines must stay as it is.
-        strRet(0) = MyAxHost.IPictureDisp(System.Drawing.Image.FromStream(picIm))
-        strRet(1) = MyAxHost.IPictureDisp(System.Drawing.Image.FromStream(maskIm))
+        Using picIm
+            Using picImage As System.Drawing.Image = System.Drawing.Image.FromStream(picIm)
+                strRet(0) = MyAxHost.IPictureDisp(picImage)
+            End Using
+        End Using
+        Using maskIm
+            Using maskImage As System.Drawing.Image = System.Drawing.Image.FromStream(maskIm)
+                strRet(1) = MyAxHost.IPictureDisp(maskImage)
+            End Using
+        End Using
 
         Return strRet
 
@@ -2565,7 +2577,7 @@ Public Class ExcelCommandBar
         MenuBar_Update.Caption = appclass.cSub.GetDrsumString("MenuBar_039")
         MenuBar_Version.Caption = appclass.cSub.GetDrsumString("MenuBar_040")
 
-        ToolBar_Login.Caption = appclass.cSub.GetDrsumString("ToolBar_002")
+        ToolBar_Login.Caption = appclass.cSub.GetDrsumString("ToolBar_001")
         ToolBar_New.Caption = appclass.cSub.GetDrsumString("RIBBON_007")
         ToolBar_NewMulti.Caption = appclass.cSub.GetDrsumString("RIBBON_054")
         ToolBar_FileOpen.Caption = appclass.cSub.GetDrsumString("ToolBar_005")

@@ -63,12 +63,12 @@ Public Class ExecutionResultDialog
             Exit Sub
         End If
         If boolTime = True Then
-            Me.Label_ServerTime.Text = appclass.cNowDoc.GetDRunTime()
-            Me.Label_DisplayTime.Text = appclass.cNowDoc.GetDDispTime()
+            Me.Label_ServerTime.Text = If(Me.docIndex >= 0, appclass.GetDocument(Me.docIndex).GetDRunTime(), appclass.cNowDoc.GetDRunTime())
+            Me.Label_DisplayTime.Text = If(Me.docIndex >= 0, appclass.GetDocument(Me.docIndex).GetDDispTime(), appclass.cNowDoc.GetDDispTime())
             boolTime = False
         Else
-            Me.Label_ServerTime.Text = CStr(Me.ChangeHHMMSS(CInt(appclass.cNowDoc.GetDRunTime)))
-            Me.Label_DisplayTime.Text = CStr(Me.ChangeHHMMSS(CInt(appclass.cNowDoc.GetDDispTime)))
+            Me.Label_ServerTime.Text = CStr(Me.ChangeHHMMSS(CInt(If(Me.docIndex >= 0, appclass.GetDocument(Me.docIndex).GetDRunTime(), appclass.cNowDoc.GetDRunTime()))))
+            Me.Label_DisplayTime.Text = CStr(Me.ChangeHHMMSS(CInt(If(Me.docIndex >= 0, appclass.GetDocument(Me.docIndex).GetDDispTime(), appclass.cNowDoc.GetDDispTime()))))
             boolTime = True
         End If
     End Sub
@@ -192,7 +192,7 @@ Public Class ExecutionResultDialog
             h = Int(time \ 3600)
             m = Int(Int(time - h * 3600) \ 60)
             s = time - Int(h * 3600) - Int(m * 60)
-            Return CDate(CStr(h) & ":" & CStr(m) & ":" & CStr(s))
+            Return CDate(CStr(h Mod 24) & ":" & CStr(m) & ":" & CStr(s)).AddDays(h \ 24)
         ElseIf time < 3600 And time >= 60 Then
             h = 0
             m = Int(time \ 60)
@@ -220,12 +220,16 @@ Public Class ExecutionResultDialog
                 Me.docIndex = i
             End If
         Next
-        ' ReLoad only disables the buttons. Only the Back and Next handlers enable them again.
+        ' ReLoad sets both buttons from the position of the current document.
         If Me.docIndex < 1 Then
             Me.Button_Back.Enabled = False
+        Else
+            Me.Button_Back.Enabled = True
         End If
         If Me.docIndex >= appclass.GetDocumentCount() - 1 Then
             Me.Button_Next.Enabled = False
+        Else
+            Me.Button_Next.Enabled = True
         End If
     End Sub
 

@@ -44,6 +44,7 @@ Public Class ExpansionItemDialog
 
         'clear page 1 data
         TextBox_Outside_Server.Clear()
+        TextBox_Outside_DataBase.Clear()
         TextBox_Outside_Table.Clear()
 
         'guide outside data if having define
@@ -312,8 +313,8 @@ Public Class ExpansionItemDialog
             Dim lvi As New ListViewItem(postdata.ListName, 0)
             lvi.ImageIndex = 0
             lvi.Group = ListView_Calc.Groups.Item(0)
-            ListView_Calc.Items.Add(lvi)
-            ListView_Calc.Items(ListView_Calc.Items.Count - 1).Selected = True
+            ListView_Calc.Items.Insert(Me.postdata.ListCount - 1, lvi)
+            lvi.Selected = True
             ListView_Calc.Focus()
         End If
         Call CalcAnapplication()
@@ -386,8 +387,8 @@ Public Class ExpansionItemDialog
             Dim lvi As New ListViewItem(postdata.ListName)
             lvi.ImageIndex = 0
             lvi.Group = ListView_Calc.Groups.Item(0)
-            ListView_Calc.Items.Add(lvi)
-            ListView_Calc.Items(ListView_Calc.Items.Count - 1).Selected = True
+            ListView_Calc.Items.Insert(Me.postdata.ListCount - 1, lvi)
+            lvi.Selected = True
             ListView_Calc.Focus()
         End If
 
@@ -399,6 +400,7 @@ Public Class ExpansionItemDialog
         Dim frm As AfterCalcManualDialog = New AfterCalcManualDialog(appclass)
 
         If CheckCalcShow() = True Then
+            frm.Dispose()
             Exit Sub
         End If
 

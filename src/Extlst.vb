@@ -30,6 +30,7 @@ Public Class Extlst
         tv.Nodes.Clear()
         '۰
         Dim wk As New DatalizerApi(appclass, appclass.cNowDoc)
+        Try
         dsql = wk.RsGetExServerList(type)
         p = Split(dsql, System.Environment.NewLine)
 
@@ -68,7 +69,9 @@ Public Class Extlst
 
         Next
 
-        wk.Dispose()
+        Finally
+            wk.Dispose()
+        End Try
 
     End Sub
 
@@ -86,6 +89,7 @@ Public Class Extlst
         Dim ts As TreeNode
 
         Dim wk As New DatalizerApi(appclass, appclass.cNowDoc)
+        Try
         dsql = wk.RsGetExDataBaseList(svr)
 
         p = Split(dsql, System.Environment.NewLine)
@@ -114,7 +118,9 @@ Public Class Extlst
 
         Next
 
-        wk.Dispose()
+        Finally
+            wk.Dispose()
+        End Try
 
     End Sub
     '<summary>
@@ -130,6 +136,7 @@ Public Class Extlst
         Dim lvi As ListViewItem
 
         Dim wk As New DatalizerApi(appclass, appclass.cNowDoc)
+        Try
         dsql = wk.RsGetExTableList(svr, db)
 
         p = Split(dsql, System.Environment.NewLine)
@@ -152,7 +159,9 @@ Public Class Extlst
         lv.EndUpdate()
 
 
-        wk.Dispose()
+        Finally
+            wk.Dispose()
+        End Try
 
     End Sub
     '<summary>
@@ -168,6 +177,7 @@ Public Class Extlst
         Dim lvi As ListViewItem
 
         Dim wk As New DatalizerApi(appclass, appclass.cNowDoc)
+        Try
         dsql = wk.RsGetExFiledList(svr, db, tbl)
 
         p = Split(dsql, System.Environment.NewLine)
@@ -189,7 +199,9 @@ Public Class Extlst
         lv.EndUpdate()
 
 
-        wk.Dispose()
+        Finally
+            wk.Dispose()
+        End Try
 
     End Sub
 

@@ -780,17 +780,14 @@ Public Class ExtractionConditionInput
     ''' </summary>
     Private Sub SetDummyTreeViewTag(ByVal nd1 As TreeNode)
 
-        Dim strPath() As String
         Dim strArr() As String
         Dim strPadr() As String
         Dim nd2 As Windows.Forms.TreeNode
 
         Try
 
-            ' The depth is the number of FullPath parts minus one. For example, "SEARCH\AND\A / B
-            ' / C" gives 3 parts, so level 2. This holds only while no node text contains the path
-            ' separator.
-            strPath = Split(nd1.FullPath, "\")
+            ' The depth is the node's level in the tree. For example, "SEARCH\AND\A / B / C" is a
+            ' node two below the root, so level 2, whatever text the nodes hold.
             strArr = Split(nd1.Tag, appclass.cSub.GetSystemCondDelmit)
             ' nd1 is always below the SEARCH root here, so Parent is never Nothing on the first
             ' call.
@@ -799,11 +796,11 @@ Public Class ExtractionConditionInput
             ' Field 6 takes the parent's kind (AND/OR). Directly under the root, the node's own
             ' kind is used instead.
             If strPadr(0).Equals("SEARCH") Then
-                strArr(1) = strPath.Length - 1
+                strArr(1) = nd1.Level
                 strArr(6) = strArr(0)
                 nd1.Tag = String.Join(appclass.cSub.GetSystemCondDelmit, strArr)
             Else
-                strArr(1) = strPath.Length - 1
+                strArr(1) = nd1.Level
                 strArr(6) = strPadr(0)
                 nd1.Tag = String.Join(appclass.cSub.GetSystemCondDelmit, strArr)
             End If

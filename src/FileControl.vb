@@ -67,6 +67,8 @@ Public Class FileControl
             ' selected instead.
             If data1(0).Equals(appclass.cSub.GetSystemCondDelmit()) Then
                 tv.SelectedNode = tv.Nodes(0)
+                tv.EndUpdate()
+                lv.EndUpdate()
                 Exit Sub
             End If
 
@@ -87,6 +89,8 @@ Public Class FileControl
             tv.EndUpdate()
             lv.EndUpdate()
         Catch ex As Exception
+            tv.EndUpdate()
+            lv.EndUpdate()
 
         End Try
     End Sub
@@ -103,6 +107,7 @@ Public Class FileControl
         data1 = GetDirList(frm, sel_node.Tag(2), mode)
         If data1(0).Equals(appclass.cSub.GetSystemCondDelmit()) Then
             tv.SelectedNode = tv.Nodes(0)
+            tv.EndUpdate()
             Exit Sub
         End If
 
@@ -134,6 +139,7 @@ Public Class FileControl
             '接続分類がPROXYに切り替わったため、無操作のため閉塞された場合は
             'ルートノードを選択し、ダイアログを閉じる
             tv.SelectedNode = tv.Nodes(0)
+            tv.EndUpdate()
             Exit Sub
         End If
 
@@ -166,6 +172,7 @@ Public Class FileControl
             '接続分類がPROXYに切り替わったため、無操作のため閉塞された場合は
             'ルートノードを選択し、ダイアログを閉じる
             tv.SelectedNode = tv.Nodes(0)
+            lv.EndUpdate()
             Exit Sub
         End If
 
@@ -234,7 +241,7 @@ Public Class FileControl
             ' record has more than three fields. Otherwise the TreeView's default image applies.
             ' An exception anywhere in this Try leaves the node unadded.
             If appclass.cSub.OperationControlGroup(12) AndAlso data.Length > 3 Then
-                If data(3).ToString().Length < 1 AndAlso data(4).ToString().Length < 1 Then
+                If data(3).ToString().Length < 1 AndAlso (data.Length < 5 OrElse data(4).ToString().Length < 1) Then
                     '無所属アイコン
                     tnd.ImageIndex = 0
                     tnd.SelectedImageIndex = 1
@@ -588,6 +595,7 @@ Public Class FileControl
                 Return True
             End If
         Catch ex As Exception
+            Return True
         Finally
             If Not (drApi Is Nothing) Then
                 drApi.Dispose()
@@ -596,7 +604,7 @@ Public Class FileControl
     End Function
 
     ''' <summary>
-    ''' True means the server returned a negative code. FileCopy, FilePublicMove and FileAuthority
+    ''' True means the server returned a negative code or the call threw. FileCopy, FilePublicMove and FileAuthority
     ''' follow the same rule.
     ''' </summary>
     Public Function FileMove(ByVal dirID As String, ByVal fileID As String, ByVal filename As String) As Boolean
@@ -612,6 +620,7 @@ Public Class FileControl
 
 
         Catch ex As Exception
+            Return True
         Finally
             If Not (drApi Is Nothing) Then
                 drApi.Dispose()
@@ -631,6 +640,7 @@ Public Class FileControl
             End If
 
         Catch ex As Exception
+            Return True
         Finally
             If Not (drApi Is Nothing) Then
                 drApi.Dispose()
@@ -650,6 +660,7 @@ Public Class FileControl
             End If
 
         Catch ex As Exception
+            Return True
         Finally
             If Not (drApi Is Nothing) Then
                 drApi.Dispose()
@@ -669,6 +680,7 @@ Public Class FileControl
             End If
 
         Catch ex As Exception
+            Return True
         Finally
             If Not (drApi Is Nothing) Then
                 drApi.Dispose()

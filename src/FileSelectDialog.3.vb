@@ -273,7 +273,7 @@ Partial Public Class FileSelectDialog
 
         Me.ListView1.EndUpdate()
 
-        Me.fileCtrl.CreateDirectoryFileList1(Me, Me.TreeView_Public, Me.ListView1, e.Node, Me.comType, Me.comMulti, Me.comMode)
+        Me.fileCtrl.CreateDirectoryFileList1(Me, Me.TreeView_Private, Me.ListView1, e.Node, Me.comType, Me.comMulti, Me.comMode)
 
         Me.SetStatusbarValue(OBJ_TYPE_PRIVATE, e.Node)
 

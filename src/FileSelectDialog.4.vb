@@ -197,7 +197,8 @@ Partial Public Class FileSelectDialog
             appclass.cmdbarCtl.DesignStateChange()
 
         Catch ex As Exception
-
+            If (Me.Visible = False) Then Me.Visible = True
+            Button_OK.Enabled = True
         End Try
     End Sub
 #End Region
@@ -225,6 +226,7 @@ Partial Public Class FileSelectDialog
             Else
                 comNewTab = True
                 ret = DefinitionFileOpen(fileID, refer)
+                If (ret = False) Then Return False
                 'マルチリスト情報に追加
                 appclass.frmMultiLayout.AddMultiFileListInfo(fileID)
             End If
@@ -408,14 +410,11 @@ Partial Public Class FileSelectDialog
             If (appclass.cSub.DocumentFileIDCheck(1, fileID)) Then
                 Exit Function
             End If
-            For i As Integer = 0 To ListView1.SelectedItems.Count - 1
-                If (appclass.cNowDoc.GetJigenSuu(0) > 0) Then
-                    appclass.AddDocument()  'AddDocument内で表の追加も行っている
-                End If
-                '時点ファイルコントロール読み込み
-                ret = fileCtrl.FileCtrl(Me, 1, String.Empty, fileID)
-                If (ret = False) Then Exit For
-            Next
+            If (appclass.cNowDoc.GetJigenSuu(0) > 0) Then
+                appclass.AddDocument()  'AddDocument内で表の追加も行っている
+            End If
+            '時点ファイルコントロール読み込み
+            ret = fileCtrl.FileCtrl(Me, 1, String.Empty, fileID)
         Else
             '同じファイルがオープンされていて既に編集中のものがある場合はエラー
             If (appclass.cSub.DocumentFileIDCheck(1, fileID)) Then
@@ -578,7 +577,9 @@ Partial Public Class FileSelectDialog
             appclass.cMDoc.AddMultiInfo()
         Else
             'マルチファイルクローズ
-            appclass.mLayoutUtility.MultieFileClose()
+            If appclass.mLayoutUtility.MultieFileClose() = False Then
+                Exit Function
+            End If
             '新規レイアウト情報追加
             appclass.cMDoc.AddMultiInfo()
         End If

@@ -191,14 +191,14 @@ Partial Public Class FileSelectDialog
 
     End Sub
     Private Function FileSave2() As Boolean
+        '退避
+        Dim nowTire As String = appclass.cNowDoc.GetTeiFileName
+        Dim nowID As String = appclass.cNowDoc.GetFileId
+        Dim nowExplanation As String = appclass.cNowDoc.GetFormatFileDescription
         Try
 
             Dim l_fileID As String
 
-            '退避
-            Dim nowTire As String = appclass.cNowDoc.GetTeiFileName
-            Dim nowID As String = appclass.cNowDoc.GetFileId
-            Dim nowExplanation As String = appclass.cNowDoc.GetFormatFileDescription
             Dim l_newTitle As String = Me.TextBox_DefinitionName.Text
             Dim l_newExplanation As String = Me.TextBox_Explanation.Text
 
@@ -326,6 +326,9 @@ Partial Public Class FileSelectDialog
 
         Catch ex As Exception
             ' Any exception is reported to the caller as an unsaved result.
+            appclass.cNowDoc.SetTeiFileName(nowTire)
+            appclass.cNowDoc.SetFileId(nowID)
+            appclass.cNowDoc.SetFormatFileDescription(nowExplanation)
             Return False
         End Try
     End Function
@@ -334,12 +337,12 @@ Partial Public Class FileSelectDialog
     ''' the ID check and without scrolling to the match.
     ''' </summary>
     Private Function FileSaveMaruti2() As Boolean
+        '退避
+        Dim nowTire As String = appclass.cMDoc.GetMultiInfoFileName
+        Dim nowID As String = appclass.cMDoc.GetMultiInfoFileId
+        Dim nowExplanation As String = appclass.cMDoc.GetMultiInfoTitle
         Try
 
-            '退避
-            Dim nowTire As String = appclass.cMDoc.GetMultiInfoFileName
-            Dim nowID As String = appclass.cMDoc.GetMultiInfoFileId
-            Dim nowExplanation As String = appclass.cMDoc.GetMultiInfoTitle
             Dim l_newTitle As String = Me.TextBox_DefinitionName.Text
             Dim l_newExplanation As String = Me.TextBox_Explanation.Text
 
@@ -433,6 +436,9 @@ Partial Public Class FileSelectDialog
             Return l_flgOverwriteSave
 
         Catch ex As Exception
+            appclass.cMDoc.SetMultiInfoFileName(nowTire)
+            appclass.cMDoc.SetMultiInfoFileId(nowID)
+            appclass.cMDoc.SetMultiInfoTitle(nowExplanation)
             Return False
         End Try
     End Function

@@ -211,7 +211,7 @@ Public Class FilterTargetSetting
                         ' An index outside the combo's range falls back to the first item.
                         If Integer.Parse(SummaryItemInputData(1)) >= 0 AndAlso ComboBox_SummaryItem.Items.Count > Integer.Parse(SummaryItemInputData(1)) Then
                             ComboBox_SummaryItem.SelectedIndex = Integer.Parse(SummaryItemInputData(1))
-                        Else
+                        ElseIf ComboBox_SummaryItem.Items.Count > 0 Then
                             ComboBox_SummaryItem.SelectedIndex = 0
                         End If
 

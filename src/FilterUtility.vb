@@ -59,11 +59,11 @@ Public Class FilterUtility
             FILTER_Type.Clear()
             FILTER_LIST.Clear()
             FILTER_Mode.Clear()
-            ' Each child node is cast to XmlElement, so an XML comment among the children fails
-            ' the cast. The empty Catch then ends parsing, and entries added up to that point
-            ' stay.
+            ' Only child elements are read, so an XML comment among the children is skipped.
+            ' An error is written to the console and ends parsing, and entries added up to that
+            ' point stay.
             For Each xmlNode As XmlElement In xmlRoot.GetElementsByTagName("customFilter")
-                For Each xmINFO As XmlElement In xmlNode
+                For Each xmINFO As XmlElement In xmlNode.SelectNodes("*")
                     tagname = xmINFO.Name
                     Select Case tagname
                         Case "FilterType"
@@ -78,8 +78,9 @@ Public Class FilterUtility
                             ary(2) = xmINFO.GetAttribute("mode")
                             ary(3) = xmINFO.GetAttribute("sumTarget")
                             ary(4) = xmINFO.GetAttribute("Text")
+                            ary(5) = String.Empty
                             Dim mes As String
-                            For Each xmChild As XmlElement In xmINFO
+                            For Each xmChild As XmlElement In xmINFO.SelectNodes("*")
                                 mes = xmChild.GetAttribute("Type")
                                 Select Case mes
                                     Case "Explanation"
@@ -99,7 +100,7 @@ Public Class FilterUtility
             Next
 
         Catch ex As Exception
-
+            Console.WriteLine(ex.Message)
         End Try
 
     End Sub

@@ -273,7 +273,7 @@ Public Class FormUtility
         Dim dialog As New ExpansionItemDialog(appclass)
         Try
             dialog.ShowDialog()
-        Catch ex As Exception
+        Finally
             If dialog IsNot Nothing Then
                 dialog.Dispose()
             End If
@@ -1159,10 +1159,10 @@ Public Class FormUtility
             '0：定義選択　:シートID:レイアウト表示有無、アイテムリスト表示有無、プロパティ表示有無、条件式表示有無
             '1：集計　:シートID:レイアウト表示有無、アイテムリスト表示有無、プロパティ表示有無、条件式表示有無
 
-            strData1 = Split(cClientSettings.Instance.SysExeShowform, ":")
+            strData1 = Split(Split(cClientSettings.Instance.SysExeShowform, vbTab)(0), ":")
 
             '切り替えるシート動作とシートID
-            strData = Split(strData1(0), ",")
+            strData = Split(strData1(1), ",")
 
             If strData Is Nothing Then Exit Sub
 

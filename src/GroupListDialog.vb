@@ -193,7 +193,8 @@ Public Class GroupListDialog
                 Close()
             End If
         Catch ex As Exception
-            'エラーの時は無視する
+            'エラーの時は通知する
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
 

@@ -257,6 +257,7 @@ Public Class GuideDataListDialog
         'インスタンス作成
         dataListDialog = New DataGroupDialog(appclass, id, "")
         dataListDialog.ShowDialog()
+        dataListDialog.Dispose()
     End Sub
     Private Sub DataGroupDateShow(ByVal id As Integer)
         Dim groupDateDialog As DataGroupDateDialog
@@ -264,6 +265,7 @@ Public Class GuideDataListDialog
         'インスタンス作成
         groupDateDialog = New DataGroupDateDialog(appclass, 0, id, "")
         groupDateDialog.ShowDialog()
+        groupDateDialog.Dispose()
     End Sub
     Private Sub DataListShow(ByVal id As Integer, ByVal data As String)
         Dim listDialog As DataListDialog
@@ -271,6 +273,7 @@ Public Class GuideDataListDialog
         'インスタンス作成
         listDialog = New DataListDialog(appclass, id, data)
         listDialog.ShowDialog()
+        listDialog.Dispose()
     End Sub
     Private Sub DataLinkShow(ByVal id As Integer, ByVal data As String)
         Dim linkDialog As DataLinkDialog
@@ -278,6 +281,7 @@ Public Class GuideDataListDialog
         'インスタンス作成
         linkDialog = New DataLinkDialog(appclass, id, data)
         linkDialog.ShowDialog()
+        linkDialog.Dispose()
     End Sub
     Private Sub DataGroupPreviewShow(ByVal type As String, ByVal str() As String)
         Dim getData As String
@@ -317,6 +321,7 @@ Public Class GuideDataListDialog
             groupPreview.Location = New Point(MyBase.Location.X + 250, MyBase.Location.Y + 80)
             groupPreview.Owner = Me
             groupPreview.ShowDialog()
+            groupPreview.Dispose()
         End If
     End Sub
     Private Sub DataPatternPreviewShow(ByVal type As String, ByVal d() As String)
@@ -353,6 +358,7 @@ Public Class GuideDataListDialog
             dialog.Location = New Point(MyBase.Location.X + 250, MyBase.Location.Y + 80)
             dialog.Owner = Me
             dialog.ShowDialog()
+            dialog.Dispose()
         End If
     End Sub
     Private Sub DataGroupDel()

@@ -575,7 +575,7 @@ Public Class ItemListUtility
         rootnd = nd
 
         If rootnd IsNot Nothing Then
-            If d.Length < 2 Then
+            If d.Length < 3 Then
                 Exit Sub
             End If
 
@@ -613,8 +613,10 @@ Public Class ItemListUtility
                 ' Shows the number of direct children of nd, not every descendant.
                 comForm.ToolStripLabel_Count.Text = nd.GetNodeCount(False) & "/" & itemCount_Total
             Case 2
-                ' Counts only within the subtree of the first top-level node.
-                GetSelectItemCount(comForm.TreeView0.Nodes(0))
+                ' Counts within the subtrees of every top-level node.
+                For Each tnd As TreeNode In comForm.TreeView0.Nodes
+                    GetSelectItemCount(tnd)
+                Next
                 comForm.ToolStripLabel_Count.Text = itemCount_Select & "/" & itemCount_Total
             Case Else
                 comForm.ToolStripLabel_Count.Text = itemCount_Total & "/" & itemCount_Total

@@ -57,7 +57,8 @@ Partial Public Class SheetDisplay
                     ' top starts at -1 and advances only for dimensions whose status is 1, so the
                     ' first such dimension maps to sort index 0. j counts only displayed items
                     ' (sort id 0) and is the cell offset.
-                    If DocClass.GetMdiActionStatus(id + 3, j, 1) = 1 Then top += 1
+                    If DocClass.GetMdiActionStatus(id + 3, i, 1) = 1 Then top += 1
+                    If top < 0 Then Continue For
                     If DocClass.GetSortId(id, 1, top) = 0 Then
                         If DocClass.GetJigenCtl(id, top) > 0 Then
                             ' dspRow keeps the offset of the first item with a positive control

@@ -316,6 +316,7 @@ Partial Public Class LayoutBase
         Catch ex As Exception
             ' Any failure cancels the drop effect. Finally still ends the update.
             e.Effect = DragDropEffects.None
+            MsgBox("Error: " & ex.Source & System.Environment.NewLine & ex.Message, vbCritical, appclass.cSub.GetDrsumString("MSG_000"))           'データライザー
         Finally
             lvBase.EndUpdate()
         End Try

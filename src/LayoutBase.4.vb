@@ -624,8 +624,8 @@ Partial Public Class LayoutBase
         iTargetList = Microsoft.VisualBasic.Right(lvTarget.Name, 1)
 
         If lvTarget.SelectedItems.Count < 1 Then Return
-        ' The edited row is taken to be the first selected row.
-        Dim TempPos As Integer = lvTarget.SelectedItems(0).Index
+        ' The edited row is the one reported by the event.
+        Dim TempPos As Integer = e.Item
         ' The stored field is the original name, a tab, then the display name, e.g.
         ' "Code<TAB>Label". Renaming keeps part 0 and replaces the rest, and an empty label leaves
         ' only the original name.

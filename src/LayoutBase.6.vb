@@ -518,6 +518,7 @@ Partial Public Class LayoutBase
                 Next
                 Call SelectedListviewItem(lv2, movePosCnt)
             End If
+            ListviewColorChanged(cnt1)
 
             '//表示非表示の設定
             If cnt1 < 3 Then

@@ -292,13 +292,13 @@ Partial Public Class LayoutDialog
             strTeiFileName = appclass.GetDocument(cntDocument).GetTeiFileName
             ' This switches the current document before the tab is built. cNowDoc, read below,
             ' refers to this document.
-            Call appclass.SetNowDocumentObjectFileId(strTeiFileName)
+            Call appclass.SetNowDocumentObjectFileId(appclass.GetDocument(cntDocument).GetFileId)
             TabPage = New System.Windows.Forms.TabPage()
             TabPage.Controls.Add(obj.TableLayoutPanel1)
             TabPage.UseVisualStyleBackColor = True
             TabPage.Text = appclass.GetDocument(cntDocument).GetTeiFileName
-            TabPage.Name = appclass.GetDocument(cntDocument).GetTeiFileName
             strFileId = appclass.cNowDoc.GetFileId()
+            TabPage.Name = strFileId
             Call Me.SetTabImage(TabPage, appclass.GetDocument(cntDocument))
             Me.TabControl1.TabPages.Add(TabPage)
 

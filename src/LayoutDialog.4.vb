@@ -316,7 +316,16 @@ Partial Public Class LayoutDialog
         ' The current file id is captured before the loop, because the loop below repoints the
         ' current document at each book in turn.
         strFileId = appclass.cNowDoc.GetFileId
+        Dim oldTabs As New System.Collections.Generic.List(Of TabPage)
+        For Each oldTab As TabPage In TabControl1.TabPages
+            oldTabs.Add(oldTab)
+        Next
         TabControl1.TabPages.Clear() 'とりあえず、初期化
+        For Each oldTab As TabPage In oldTabs
+            Dim oldLB As IDisposable = TryCast(oldTab.Tag, IDisposable)
+            oldTab.Dispose()
+            If oldLB IsNot Nothing Then oldLB.Dispose()
+        Next
 
         For i = 0 To appclass.GetDocumentCount - 1
             ' フォーカスオンボタンを保持

@@ -116,8 +116,8 @@ Public Class LoginDialog
                 vServerList = cClientSettings.Instance.ServerSetting
                 For i = 0 To vServerList.Count - 1
                     vstr = Split(vServerList(i), ",")
-                    vstr(4) = String.Empty
-                    vstr(5) = String.Empty
+                    If vstr.Length > 4 Then vstr(4) = String.Empty
+                    If vstr.Length > 5 Then vstr(5) = String.Empty
                     vServerList(i) = String.Join(",", vstr)
                 Next
                 cClientSettings.Instance.ServerSetting = vServerList
@@ -128,7 +128,7 @@ Public Class LoginDialog
                 vServerList = cClientSettings.Instance.ServerSetting
                 For i = 0 To vServerList.Count - 1
                     vstr = Split(vServerList(i), ",")
-                    vstr(5) = String.Empty
+                    If vstr.Length > 5 Then vstr(5) = String.Empty
                     vServerList(i) = String.Join(",", vstr)
                 Next
                 cClientSettings.Instance.ServerSetting = vServerList
@@ -145,6 +145,7 @@ Public Class LoginDialog
         Dim vstr() As String
         Dim i As Integer
         Dim defName As String
+        Dim n As Integer = 0
 
         ComboBox1.Items.Clear()
         TextBox_User.Clear()
@@ -163,7 +164,7 @@ Public Class LoginDialog
             vstr = Split(vServerList(i), ",")
             If i = 0 Then defName = vstr(0)
             For j As Integer = 0 To UBound(vstr)
-                ServerList(i, j) = vstr(j)
+                ServerList(n, j) = vstr(j)
                 '一覧に追加
                 If j = 0 Then
                     ComboBox1.Items.Add(vstr(j))
@@ -171,10 +172,11 @@ Public Class LoginDialog
             Next
             '旧バージョンとの互換性を保持
             If vstr.Length < 5 Then
-                ServerList(i, 4) = "" 'User
-                ServerList(i, 5) = "" 'パスワード
-                ServerList(i, 6) = "1" '表示順序
+                ServerList(n, 4) = "" 'User
+                ServerList(n, 5) = "" 'パスワード
+                ServerList(n, 6) = "1" '表示順序
             End If
+            n += 1
         Next
 
         defName = cClientSettings.Instance.ServerName
@@ -289,7 +291,14 @@ Public Class LoginDialog
             End If
             Dim vServerList As ArrayList
             vServerList = cClientSettings.Instance.ServerSetting
-            vServerList(ComboBox1.SelectedIndex) = ServerList(target, 0) & "," & ServerList(target, 1) & "," & ServerList(target, 2) & "," & ServerList(target, 3) & "," & ServerList(target, 4) & "," & ServerList(target, 5) & "," & ServerList(target, 6)
+            Dim k As Integer = -1
+            For idx As Integer = 0 To vServerList.Count - 1
+                If vServerList(idx).ToString.Length > 0 Then k += 1
+                If k = target Then
+                    vServerList(idx) = ServerList(target, 0) & "," & ServerList(target, 1) & "," & ServerList(target, 2) & "," & ServerList(target, 3) & "," & ServerList(target, 4) & "," & ServerList(target, 5) & "," & ServerList(target, 6)
+                    Exit For
+                End If
+            Next
             Me.Close()
             Return
         ElseIf cApi.RsApiReturn.Equals("P0040") Then

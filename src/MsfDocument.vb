@@ -1328,10 +1328,9 @@ Public Class MsfDocument : Implements IDisposable
                                 If (JoinFieldInfo.FieldType.Equals("SUM")) Then
                                     ' SUM join field Ids are expected to start with a 1-based file
                                     ' list position followed by "_". For example, "3_..." belongs
-                                    ' to the entry at index 2. A non-numeric prefix makes CInt
-                                    ' throw.
+                                    ' to the entry at index 2. A non-numeric prefix is skipped.
                                     sp = Split(JoinFieldInfo.Id, "_")
-                                    If index = CInt(sp(0)) Then
+                                    If IsNumeric(sp(0)) AndAlso index = CInt(sp(0)) Then
                                         m.JoinField.RemoveAt(a)
                                         found = True
                                     End If
@@ -1785,8 +1784,8 @@ Public Class MsfDocument : Implements IDisposable
         End If
 
         For dtl = 0 To GetMultiInfoCount() - 1
-            For lst = 0 To GetMultiInfoFileListCount() - 1
-                search = GetMultiInfoFileList(lst)
+            For lst = 0 To DirectCast(Minfo.Item(dtl), CommonTypeDef.MultiInfo).FileList.Count - 1
+                search = DirectCast(DirectCast(Minfo.Item(dtl), CommonTypeDef.MultiInfo).FileList.Item(lst), CommonTypeDef.MultiFileListInfo)
                 If (search.FileName.Equals(info)) Then
                     Rtn = dtl
                     Exit For
@@ -1795,6 +1794,9 @@ Public Class MsfDocument : Implements IDisposable
                     Exit For
                 End If
             Next lst
+            If Rtn <> -1 Then
+                Exit For
+            End If
         Next dtl
         Return Rtn
 
@@ -1918,6 +1920,7 @@ Public Class MsfDocument : Implements IDisposable
         Dim i As Integer
         Dim id As Integer
         Dim doc As Document
+        Dim ldoc As Document
         Dim sheet As String
         Dim cells As String
         Dim filefind As Boolean
@@ -1984,12 +1987,12 @@ Public Class MsfDocument : Implements IDisposable
                             If (file.Execute.Equals("1")) Then
                                 filefind = False
                                 For i = 0 To AppClass.GetDocumentCount() - 1
-                                    doc = AppClass.GetDocument(i)
+                                    ldoc = AppClass.GetDocument(i)
                                     find = file.FileName
 
-                                    If find.Equals(doc.GetFileId) Then
+                                    If find.Equals(ldoc.GetFileId) Then
                                         filefind = True
-                                        AppClass.cNowDoc = doc
+                                        AppClass.cNowDoc = ldoc
                                         Exit For
                                     End If
                                 Next i
@@ -2324,8 +2327,7 @@ Public Class MsfDocument : Implements IDisposable
                     ' A definition whose XML fails to read is removed again.
                     If MultiInfoReadXmlData(sp2(0)) < 0 Then
                         DeleteMultiInfo()
-                    End If
-                    If sp2.Length > 1 Then
+                    ElseIf sp2.Length > 1 Then
                         SetMultiViewParamDataXml(sp2(1))
                     End If
 

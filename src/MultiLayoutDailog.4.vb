@@ -33,6 +33,7 @@ Partial Public Class MultiLayoutDailog
                     ' is rewritten only when the stored time differs from the document's current
                     ' last time.
                     If Not DataGridView1.Rows(i).Cells(4).Value.Equals(appclass.GetDocument(j).GetTeiLastTime.ToString) Then
+                        DataGridView1.Rows(i).Cells(4).Value = appclass.GetDocument(j).GetTeiLastTime.ToString
                         DataGridView1.Rows(i).Cells(5).Value = String.Empty
                         ' This reads back grid row i, so cell 5 is cleared before the copy is
                         ' stored.
@@ -148,6 +149,7 @@ Partial Public Class MultiLayoutDailog
 
         ' A mask of 0 ends here, before the join fields are rebuilt.
         If appclass.cSub.JoinFieldPostCalcMask = 0 Then
+            loadflag = False
             Exit Sub
         End If
 

@@ -89,7 +89,7 @@ Partial Public Class MultiLayoutDailog
 
         ' Open documents are matched by file id, not by row position. The first document with that
         ' id supplies the file name.
-        For SetNoDocument As Integer = 0 To Me.DataGridView1.RowCount
+        For SetNoDocument As Integer = 0 To Me.appclass.GetDocumentCount() - 1
 
             Dim cDocFID As String = Me.appclass.GetDocument(SetNoDocument).GetFileId
 

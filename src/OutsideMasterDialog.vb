@@ -257,8 +257,8 @@ Public Class OutsideMasterDialog
                 s(9) = s(9) & ",1"
             End If
         Next
-        s(5) = TextBox_SQL.Text
-        s(6) = TextBox_Shibori.Text
+        s(5) = TextBox_SQL.Text.Replace(vbTab, " ")
+        s(6) = TextBox_Shibori.Text.Replace(vbTab, " ")
         If RadioButton_Limit1.Checked = True Then
             s(7) = "1"
         Else

@@ -75,7 +75,10 @@ Public Class PDFSettingDialog
       End If
       PropertyGrid1.Refresh()
     Catch ex As Exception
+      MessageBox.Show(Me, ex.Message)
+    Finally
       If fpatternguidetemp IsNot Nothing Then
+        fpatternguidetemp.Dispose()
         fpatternguidetemp = Nothing
       End If
     End Try
@@ -159,8 +162,11 @@ Public Class PDFSettingDialog
     Dim guideApi As DatalizerApi
 
     guideApi = New DatalizerApi(appclass, appclass.cNowDoc)
-    guideApi.RsGetGuideDataAllList(2)
-    guideApi.Dispose()
+    Try
+      guideApi.RsGetGuideDataAllList(2)
+    Finally
+      guideApi.Dispose()
+    End Try
 
     Dim strpara() As String
     CommonString.PdfMdiTempList.Clear()

@@ -269,6 +269,7 @@ Public Class PropertyDialog
             comboFlg = False
 
             ComboBox1.SelectedIndex = Id - 1
+            comboFlg = True
             ComboBox2.Items.Clear()
 
             For i = 0 To appclass.cNowDoc.GetJigenSuu(Id) - 1

@@ -35,6 +35,7 @@ Public Class Property_Definition
             ' Value must not be Nothing.
             If Not Value.Equals(appclass.cSub.GetDrsumString("COMMON_023")) Then
                 ' When the name check fails, the stored sheet name is left as it was.
+                If MultiFileCheck() Then Exit Property
                 If Not appclass.cSub.SheetNameCheck(1, Value) Then Exit Property
                 appclass.cNowDoc.SetDspSheetName(Value)
             Else
@@ -162,9 +163,9 @@ Public Class Property_Definition
             Return appclass.cNowDoc.GetSheetDispWaitGyo
         End Get
         Set(ByVal Value As Integer)
-            ' The accepted range is 1 through RowCountMax, checked against the row limit and
-            ' reporting with the row-limit messages. Zero is rejected here.
-            If 0 < Value And Value <= appclass.cSub.RowCountMax Then  '10000015
+            ' The accepted range is 0 through RowCountMax, checked against the row limit and
+            ' reporting with the row-limit messages. Zero means unlimited display.
+            If 0 <= Value And Value <= appclass.cSub.RowCountMax Then  '10000015
                 appclass.cNowDoc.SetSheetDispWaitGyo(Value)
             Else
                 If ExcelApi.GetExcelAppMode(appclass) Then  '000233 アドインモードの分岐

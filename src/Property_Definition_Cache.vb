@@ -186,9 +186,9 @@ Public Class Property_Definition_Cache
         End Get
 
         Set(ByVal Value As Integer)
-            ' Accepts 1 to RowCountMax and reuses the row-count messages, so 0 is refused here.
+            ' Accepts 0 (unlimited) to RowCountMax and reuses the row-count messages.
             ' Unlike the size settings, this one is not blocked for multi-summary files.
-            If 0 < Value And Value <= appclass.cSub.RowCountMax Then
+            If 0 <= Value And Value <= appclass.cSub.RowCountMax Then
                 appclass.cNowDoc.SetSheetDispWaitGyo(Value)
             Else
                 If ExcelApi.GetExcelAppMode(appclass) Then

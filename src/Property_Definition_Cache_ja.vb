@@ -34,6 +34,9 @@ Public Class Property_Definition_Cache_ja
             ' sheet. Any other text is treated as a sheet name, checked by SheetNameCheck, and
             ' stored only if it passes.
             If Not Value.Equals(appclass.cSub.GetDrsumString("COMMON_023")) Then
+                If MultiFileCheck() Then
+                    Exit Property
+                End If
                 If appclass.cSub.SheetNameCheck(1, Value) = False Then
                     Exit Property
                 End If
@@ -42,8 +45,7 @@ Public Class Property_Definition_Cache_ja
                 ' 既存シートより選択する
                 Dim x(1) As Integer
                 Dim frmd As SheetSelectDialog
-                ' MultiFileCheck guards only the dialog path. A typed sheet name is not checked
-                ' against it.
+                ' MultiFileCheck guards both the dialog path and a typed sheet name.
                 If MultiFileCheck() Then
                     Exit Property
                 End If
@@ -168,9 +170,9 @@ Public Class Property_Definition_Cache_ja
             Return appclass.cNowDoc.GetSheetDispWaitGyo()
         End Get
         Set(ByVal Value As Integer)
-            ' Accepts 1 through RowCountMax, so 0 is rejected here like any out-of-range value.
+            ' Accepts 0 through RowCountMax, where 0 means the dialog is always shown.
             ' Unlike SizeLow, this setter does not call MultiFileCheck.
-            If 0 < Value And Value <= appclass.cSub.RowCountMax Then
+            If 0 <= Value And Value <= appclass.cSub.RowCountMax Then
                 appclass.cNowDoc.SetSheetDispWaitGyo(Value)
             Else
                 'Datalizerの行数制限値を超えている場合はエラーメッセージを表示

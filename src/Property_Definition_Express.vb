@@ -32,6 +32,9 @@ Public Class Property_Definition_Express
             ' A typed sheet name is checked with SheetNameCheck and stored. Only the COMMON_023
             ' selector entry opens the sheet dialog.
             If Value.Equals(appclass.cSub.GetDrsumString("COMMON_023")) = False Then
+                If MultiFileCheck() = True Then
+                    Exit Property
+                End If
                 If appclass.cSub.SheetNameCheck(1, Value) = False Then
                     Exit Property
                 End If
@@ -40,8 +43,7 @@ Public Class Property_Definition_Express
                 Dim point As Integer()
                 point = New Integer(1) {}
 
-                ' The multi-file lock is checked only on the dialog path. A typed sheet name is
-                ' stored even for a definition that MultiFileCheck would block.
+                ' The multi-file lock is checked on both the typed and the dialog path.
                 If MultiFileCheck() = True Then
                     Exit Property
                 End If
@@ -160,9 +162,9 @@ Public Class Property_Definition_Express
             Return appclass.cNowDoc.GetSheetDispWaitGyo
         End Get
         Set(ByVal value As Integer)
-            ' This setter accepts 1 through RowCountMax and reuses the row-count messages. It does
+            ' This setter accepts 0 through RowCountMax and reuses the row-count messages. It does
             ' not call MultiFileCheck.
-            If (0 < value) And (value <= appclass.cSub.RowCountMax) Then
+            If (0 <= value) And (value <= appclass.cSub.RowCountMax) Then
                 appclass.cNowDoc.SetSheetDispWaitGyo(value)
             ElseIf (ExcelApi.GetExcelAppMode(appclass)) Then
                 MsgBox(appclass.cSub.GetDrsumString("MSG_272"), MsgBoxStyle.Information, appclass.cSub.GetDrsumString("MSG_000"))
@@ -763,7 +765,7 @@ Public Class Property_Definition_Express
     Private Function MultiFileCheck() As Boolean
         ' Returns True, and shows its fixed message, when DefinfileToMultiFileCheck returns 0 or
         ' more. Callers must leave their setter without storing anything when it returns True.
-        ' Only Sheet (dialog path), StartKiten, SizeLow and SizeColumn call it.
+        ' Only Sheet, StartKiten, SizeLow and SizeColumn call it.
         If appclass.cMDoc.DefinfileToMultiFileCheck(0, "") >= 0 Then
             MsgBox("マルチ集計関連ファイルです。変更できません。")
             Return True

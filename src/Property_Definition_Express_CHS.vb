@@ -40,14 +40,18 @@ Public Class Property_Definition_Express_CHS
             ' COMMON_023 is the list entry that opens the sheet picker instead of naming a
             ' sheet. Any other text is treated as a sheet name, checked, and stored.
             If Not value.Equals(appclass.cSub.GetDrsumString("COMMON_023")) Then
+                If MultiFileCheck() = True Then
+                    '集計複数時は書き込み禁止
+                    Exit Property
+                End If
                 ' A failed check leaves the stored sheet name unchanged.
                 If appclass.cSub.SheetNameCheck(SheetCheckErrType.Critical, value) = False Then
                     Exit Property
                 End If
                 appclass.cNowDoc.SetDspSheetName(value)
             Else
-                ' The multi-file block is checked on the picker branch only. A typed sheet
-                ' name is stored without it.
+                ' The multi-file block is checked on the picker branch as well as for a typed
+                ' sheet name.
                 If MultiFileCheck() = True Then
                     '集計複数時は書き込み禁止
                     Exit Property
@@ -176,9 +180,9 @@ Public Class Property_Definition_Express_CHS
             Return appclass.cNowDoc.GetSheetDispWaitGyo()
         End Get
         Set(ByVal value As Integer)
-            ' Not blocked by MultiFileCheck, unlike the row and column limits. Accepts only 1
-            ' through RowCountMax, so 0 is rejected with the row-limit message.
-            If (0 < value And value <= appclass.cSub.RowCountMax) Then
+            ' Not blocked by MultiFileCheck, unlike the row and column limits. Accepts 0
+            ' through RowCountMax; other values are rejected with the row-limit message.
+            If (0 <= value And value <= appclass.cSub.RowCountMax) Then
                 appclass.cNowDoc.SetSheetDispWaitGyo(value)
             Else
                 If ExcelApi.GetExcelAppMode(appclass) Then

@@ -36,6 +36,7 @@ Public Class Property_Definition_Express_ja
             ' The COMMON_023 text is a command that opens the sheet selection dialog. Any other
             ' text is taken as a sheet name.
             If Not value.Equals(appclass.cSub.GetDrsumString("COMMON_023")) Then
+                If MultiFileCheck() Then : Exit Property : End If
                 ' A name that fails SheetNameCheck leaves the stored sheet name unchanged.
                 If appclass.cSub.SheetNameCheck(1, value) = False Then
                     Exit Property
@@ -45,7 +46,7 @@ Public Class Property_Definition_Express_ja
                 'シート選択ダイアログの表示
                 Dim ret_Point() As Integer = {0, 0}
                 Dim frm As SheetSelectDialog
-                ' The multi-file check guards only the dialog path. A typed sheet name skips it.
+                ' The multi-file check guards this path as well as a typed sheet name.
                 If MultiFileCheck() Then : Exit Property : End If '==> v2.9.0.2 新規追加 
                 frm = New SheetSelectDialog(appclass)
                 ret_Point = GetFormLocation(frm)
@@ -163,9 +164,9 @@ Public Class Property_Definition_Express_ja
             Return appclass.cNowDoc.GetSheetDispWaitGyo()
         End Get
         Set(ByVal value As Integer)
-            ' Only 1 to RowCountMax is stored. Any other value, including 0, shows the limit
+            ' Only 0 to RowCountMax is stored. Any other value shows the limit
             ' message and leaves the stored count unchanged.
-            If 0 < value And value <= appclass.cSub.RowCountMax Then
+            If 0 <= value And value <= appclass.cSub.RowCountMax Then
                 appclass.cNowDoc.SetSheetDispWaitGyo(value)
             Else
                 If ExcelApi.GetExcelAppMode(appclass) Then

@@ -272,9 +272,8 @@ Public Class Property_Definition_ja
             Return appclass.cNowDoc.GetSheetDispWaitGyo
         End Get
         Set(ByVal value As Integer)
-            ' Uses the same 1 to RowCountMax range and messages as the row size, so 0 is rejected
-            ' here.
-            If 0 < value And value <= appclass.cSub.RowCountMax Then
+            ' Accepts 0 (always show) up to RowCountMax, with the same messages as the row size.
+            If 0 <= value And value <= appclass.cSub.RowCountMax Then
                 appclass.cNowDoc.SetSheetDispWaitGyo(value)
             Else
                 If ExcelApi.GetExcelAppMode(appclass) Then

@@ -888,13 +888,12 @@ Public Class Ribbon
         Else
             BtnEnable = False
         End If
-        ' These four assignments run after every permission check above, so the values set here
-        ' are the ones the ribbon finally shows for Search, SummarySort, DrillPattern and
-        ' BookSave.
-        enableSearch = BtnEnable
-        enableSummarySort = BtnEnable
-        enableDrillPattern = BtnEnable
-        enableBookSave = BtnEnable
+        ' These four assignments run after every permission check above, and they keep any flag
+        ' those checks turned off for Search, SummarySort, DrillPattern and BookSave.
+        enableSearch = BtnEnable AndAlso enableSearch
+        enableSummarySort = BtnEnable AndAlso enableSummarySort
+        enableDrillPattern = BtnEnable AndAlso enableDrillPattern
+        enableBookSave = BtnEnable AndAlso enableBookSave
 
         ribbon.Invalidate()
         Me.OnLoad(ribbon)

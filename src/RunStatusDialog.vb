@@ -128,7 +128,10 @@ Public Class RunStatusDialog
         If sNum.Length <> 0 Then
             '文字列の","を除き数字に変換する
             sNum = Replace(sNum, ",", "", 1, -1, CompareMethod.Text)
-            iNum = CInt(sNum)
+            If Not Integer.TryParse(sNum, iNum) Then
+                Button_Ok.Enabled = False
+                Exit Sub
+            End If
         End If
 
         'Insert jump point

@@ -131,6 +131,7 @@ Public Class SQLFunctionDialog
 
 							Dim jigen_No As Integer
 							Dim JigenPtn As String = String.Empty
+							TempSQL = String.Empty
 							For jigen_No = 0 To appClass.cNowDoc.GetJigenSuu(99) - 1
 								JigenPtn = CStr(appClass.cNowDoc.GetJigenId(0, jigen_No))
 								If TempSt.Equals(JigenPtn) Then
@@ -283,7 +284,7 @@ Public Class SQLFunctionDialog
 			' correction.
 			Me.Close()
 		Catch ex As Exception
-
+			MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.appclass.cSub.GetDrsumString("MSG_000"))
 		End Try
 	End Sub
 

@@ -121,7 +121,7 @@ Partial Public Class SearchConditionDialog
     ' 実行     
     '*************************************
     Private Sub Button_Run_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Run.Click
-        ' Every exception, including an empty condition tree at Nodes.Item(0), is swallowed.
+        ' Every exception, including an empty condition tree at Nodes.Item(0), is caught and shown.
         ' Nothing after the failing step runs, and DefinitionExcute is not reached.
         Try
 
@@ -169,6 +169,7 @@ Partial Public Class SearchConditionDialog
             appclass.cmdutil.DefinitionExcute(1, 0)
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, appclass.cSub.GetDrsumString("MSG_000"))
         End Try
     End Sub
     '*************************************

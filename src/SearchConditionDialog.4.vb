@@ -447,6 +447,7 @@ Partial Public Class SearchConditionDialog
         DrillDownConditions_Restore()
 
         TreeView_Drilldown.ExpandAll()
+        TreeView_Drilldown.EndUpdate()
     End Sub
 
     Private Sub SummaryResultDataExtractionConditions_Load()

@@ -326,6 +326,7 @@ Public Class SearchOpenExecDialog
         For i = 0 To appclass.cMDoc.GetMultiInfoFileListCount - 1
             If fileId.Equals(appclass.cMDoc.GetMultiInfoFileList(i).FileId) Then
                 fname = appclass.cMDoc.GetMultiInfoFileList(i).FileName
+                fname = System.IO.Path.GetFileNameWithoutExtension(fname)
                 Exit For
             End If
         Next

@@ -98,11 +98,11 @@ Public Class SearchPatternDialog
                 ' Fields are split on this marker; field 1 fills the title column and field 2 the
                 ' item name, field 0 is not shown.
                 result_row = Split(result_line(i), "*@/-*")
-                dg.Rows.Add()
-                dg.Rows(i).Cells(0).Value = result_row(1)
-                dg.Rows(i).Cells(1).Value = result_row(2)
+                Dim rowIndex As Integer = dg.Rows.Add()
+                dg.Rows(rowIndex).Cells(0).Value = result_row(1)
+                dg.Rows(rowIndex).Cells(1).Value = result_row(2)
                 ' The tag keeps the whole line, not only the shown fields.
-                dg.Rows(i).Tag = result_line(i)
+                dg.Rows(rowIndex).Tag = result_line(i)
             Next
             dg.CurrentCell = Nothing
 

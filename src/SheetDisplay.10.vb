@@ -319,7 +319,7 @@ Partial Public Class SheetDisplay
             ' Flushes the run still open after each level. After the For loop DspRows is one
             ' past GetDspGyoSuu, for example 21 after 5 To 20.
             If vDispAbleFlag = True Then
-                ListUpdateCellMerge(1, KitenCellAdd, KcStartCol - 1, DspRows, VRowStart) '項目行のCellAddも取って置く
+                ListUpdateCellMerge(1, KitenCellAdd, StartCol, DspRows, VRowStart) '項目行のCellAddも取って置く
             End If
             Next ColLoop
         Else
@@ -544,7 +544,7 @@ Partial Public Class SheetDisplay
 
             If vDispAbleFlag = True Then
                 ' After the Step -1 loop ends, DspRows is StartRow - 1.
-                ListUpdateCellMerge1(1, KitenCellAdd, KcStartCol - 1, DspRows, VRowStart) '項目行のCellAddも取って置く
+                ListUpdateCellMerge1(1, KitenCellAdd, StartCol, DspRows, VRowStart) '項目行のCellAddも取って置く
             End If
             Next ColLoop
         End If

@@ -157,6 +157,7 @@ Partial Public Class SheetDisplay
                 ' the minus one used by the other modes.
                 If DocClass.GetSizeLow = AppClass.cSub.RowCountMax And
                     DocClass.GetSizeColumn = AppClass.cSub.ColumnCountMax Then
+                    RangeClearTypeValue = 3
                     ThisApplication.ActiveSheet.Cells.Clear()
                     ThisApplication.ActiveSheet.Cells.Entirerow.Hidden = False
                 Else
@@ -235,8 +236,8 @@ Partial Public Class SheetDisplay
             Try
                 ' The For bound is evaluated once, so the loop runs once for each shape present
                 ' before any deletion.
-                For cnt = 1 To ThisApplication.ActiveSheet.Shapes.count
-                    ShapeWork = ThisApplication.ActiveSheet.Shapes(1)
+                For cnt = ThisApplication.ActiveSheet.Shapes.count To 1 Step -1
+                    ShapeWork = ThisApplication.ActiveSheet.Shapes(cnt)
 
                     Select Case RangeClearTypeValue
                         Case 0, 1, 2, 4

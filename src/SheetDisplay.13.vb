@@ -348,6 +348,8 @@ Partial Public Class SheetDisplay
                             If OKflg = True Then
                                 ListUpdateCellMerge1(1, TopAddress, l + 1, i - 1, Mergeflg)
                             End If
+                            Mergeflg = i + 2
+                            OKflg = False
                         Else
                             RangeObj = AppClass.ThisApplication.ActiveSheet.Range(TopAddress).Cells(1 + i, 1 + l)
                             'データ比較
@@ -359,7 +361,7 @@ Partial Public Class SheetDisplay
                                     '高速表示
                                     ListUpdateCellMerge1(1, TopAddress, l + 1, i - 1, Mergeflg)
                                 End If
-                                Mergeflg = i
+                                Mergeflg = i + 1
                                 OKflg = False
                             End If
                         End If

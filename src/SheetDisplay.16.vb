@@ -30,6 +30,7 @@ Partial Public Class SheetDisplay
         Dim GridI As Integer
         Dim GridJ As Integer
         Dim GridK As Integer
+        Dim CtrlCnt As Integer
 
         '2014.01.07
         Dim sirow As Integer                  'Ž®‚ðŠi”[‚·‚é‚½‚ß‚Ìs‚ðŽw‚·
@@ -104,8 +105,9 @@ Partial Public Class SheetDisplay
                         End If
 
 
+                        CtrlCnt = 0
                         Do
-                            ControlCode = DocClass.GetControlData(1, GridI)
+                            ControlCode = DocClass.GetControlData(1, CtrlCnt)
 
                             If ControlCode = -999 Then
                                 Exit Do
@@ -122,6 +124,7 @@ Partial Public Class SheetDisplay
                             End If
 
                             sirow += 1
+                            CtrlCnt += 1
 
                         Loop
                     End If
@@ -193,9 +196,10 @@ Partial Public Class SheetDisplay
                                     End If
 
 
+                                    CtrlCnt = 0
                                     Do
 
-                                        ControlCode = DocClass.GetControlData(1, GridI)
+                                        ControlCode = DocClass.GetControlData(1, CtrlCnt)
 
                                         If ControlCode = -999 Then
                                             Exit Do
@@ -210,6 +214,7 @@ Partial Public Class SheetDisplay
                                             DocClass.ItemPatternStart2(1, Hairetu2, -1)
                                         End If
                                         sirow += 1
+                                        CtrlCnt += 1
                                     Loop
 
                                 End If
@@ -383,12 +388,13 @@ Partial Public Class SheetDisplay
                             gscnt = gscnt + 1
 
                         Case Is < 0              '¼s➋°›½Ý
-                            GridI = spcnt
-                            spcnt = spcnt + 1
-
                             If OldJigen1Cnt <> ControlCode Then
                                 spcnt = 0
                             End If
+                            OldJigen1Cnt = ControlCode
+
+                            GridI = spcnt
+                            spcnt = spcnt + 1
 
                     End Select
 

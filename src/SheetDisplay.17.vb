@@ -237,7 +237,7 @@ Partial Public Class SheetDisplay
                     Range2 = ThisApplication.ActiveSheet.Range(DocClass.GetStartkiten).cells(2, 1 + J)
 
                     Do
-                        Range2 = ThisApplication.ActiveSheet.Range(DocClass.GetStartkiten).cells(2, 1 + J)
+                        Range2 = ThisApplication.ActiveSheet.Range(DocClass.GetStartkiten).cells(2, J)
 
                         ' Cancelling keeps the columns already formatted and skips the header
                         ' alignment and shading below.

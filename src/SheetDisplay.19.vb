@@ -259,7 +259,7 @@ Partial Public Class SheetDisplay
                     RsMeisaiDisplaySheetNoClipBoard = 1
 
                     DrSheetMeisaiDisplayErrorNoClipBoard(DbErrorFlag, SheetTaisyouFlag)
-                    Exit Function
+                    Exit Try
                 End If
 
                 If retw = 0 Then
@@ -283,7 +283,7 @@ Partial Public Class SheetDisplay
 
                     DrSheetMeisaiDisplayErrorNoClipBoard(DbErrorFlag, SheetTaisyouFlag)
 
-                    Exit Function  ''　キャンセル時の異常処理
+                    Exit Try  ''　キャンセル時の異常処理
 
                 End If
 
@@ -321,11 +321,13 @@ Partial Public Class SheetDisplay
                     PeakMem.ToString() & "," & PeakVMem.ToString() & "," & (PeakMem + PeakVMem).ToString() & vbCrLf
 
                 ' The log is appended in code page 932 to a fixed path. If the folder is missing,
-                ' the constructor throws, and the outer Catch reports an error after the sheet is
-                ' already filled.
-                LogWriter = New System.IO.StreamWriter("C:\temp\DBI_ClipBoardOFF.txt", True, System.Text.Encoding.GetEncoding(932))
-                LogWriter.Write(LogText)
-                LogWriter.Close()
+                ' the log is skipped and the display continues.
+                Try
+                    LogWriter = New System.IO.StreamWriter("C:\temp\DBI_ClipBoardOFF.txt", True, System.Text.Encoding.GetEncoding(932))
+                    LogWriter.Write(LogText)
+                    LogWriter.Close()
+                Catch logEx As System.IO.IOException
+                End Try
             End If
 
             GyoKetsugou = 0
@@ -408,9 +410,8 @@ Partial Public Class SheetDisplay
 
         End Try
 
-        ' This runs after success or after a caught exception. The Exit Function paths inside the
-        ' paste loop return before it, so RunSheetUpdate and SyyukeiMultipleCheck are not reached
-        ' on those paths.
+        ' This runs after success, after a caught exception, and after a fetch error or cancel
+        ' inside the paste loop.
         AppClass.cSub.RunSheetUpdate() = 0
 
         If MeiRun = 1 Then

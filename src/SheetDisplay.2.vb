@@ -226,7 +226,7 @@ Partial Public Class SheetDisplay : Implements IDisposable
                     ErrorFlag = True
                     RsMdiDisplaySheetNoClipBoard = 1
                     Call DrSheetListDisplayErrorNoClipBoard(ErrorFlag)
-                    Exit Function
+                    Exit Try
                 ElseIf RowCnt = 0 Then
                     RsDM = Nothing
                     Exit While
@@ -248,7 +248,7 @@ Partial Public Class SheetDisplay : Implements IDisposable
                     ErrorFlag = True
                     RsMdiDisplaySheetNoClipBoard = 1
                     Call DrSheetListDisplayErrorNoClipBoard(ErrorFlag)
-                    Exit Function
+                    Exit Try
                 End If
                 '範囲アドレス作成
                 Dim Rng6 As String
@@ -393,8 +393,8 @@ Partial Public Class SheetDisplay : Implements IDisposable
             RsMdiDisplaySheetNoClipBoard = 1
             Call DrSheetListDisplayErrorNoClipBoard(ErrorFlag)
         End Try
-        ' Runs after normal completion or after the Catch; every Exit Function path, including the
-        ' two inside the paste loop, skips this reset and the check below.
+        ' Runs after normal completion, after the Catch, or after the two Exit Try paths inside the
+        ' paste loop; every Exit Function path skips this reset and the check below.
         Me.AppClass.cSub.RunSheetUpdate = 0  '作表開始
         Call AppClass.cSub.SyyukeiMultipleCheck(1, DocClass)
     End Function

@@ -171,9 +171,9 @@ Partial Public Class SheetDisplay
                             Else
                                 AppClass.cSub.RunSheetCtl(j) = "1"
                             End If
-                            chkFlg = True
-                            Exit For
                         End If
+                        chkFlg = True
+                        Exit For
                     End If
                 Next
                 ' A sheet with no entry is registered with "0" so the question is asked on its

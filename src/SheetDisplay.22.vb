@@ -197,7 +197,7 @@ Partial Public Class SheetDisplay
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function WebRunDisplay() As Integer
-        Dim Rs As Integer
+        Dim Rs As Integer = 1
         Dim OutType As Integer
         Dim ErrS As Integer = 0
 

@@ -366,7 +366,7 @@ Partial Public Class SheetDisplay
                             ' CGX 3 and block height 4 give k = 0, 4, 8, 12.
                             For k = 0 To DocClass.GetDspGyoSuu - CGX - DocClass.GetJigenJituDispSuu(4) Step DocClass.GetJigenJituDispSuu(4)
                                 If DisplayCancelPro() Then Return
-                                If DocClass.GetSortId(3, 2, i) <> 1 Then
+                                If DocClass.GetSortId(3, 2, i) <> 1 AndAlso j + DocClass.GetSyuukeiDY(i) < DocClass.GetDspRetuSuu Then
                                     ' The row is the row block start plus the item's row offset
                                     ' DX; the column is the column block start plus its column
                                     ' offset DY.

@@ -197,7 +197,7 @@ Partial Public Class SheetDisplay
                                 End If
                             Next
                         Else
-                            SheetNo = 0
+                            SheetNo = 0 : j = 0
                         End If
 
                         ' Formatting starts at the first split heading row. Otherwise it starts at
@@ -312,7 +312,7 @@ Partial Public Class SheetDisplay
                                 End If
                             Next
                         Else
-                            SheetNo = 0
+                            SheetNo = 0 : j = 0
                         End If
 
                         If cntColRow.Length <> 0 Then

@@ -284,7 +284,7 @@ Partial Public Class SheetDisplay
                     ' This branch is reached with GetJigenJituDispSuu(4) of at least 2, so
                     ' stepping mCount by it always moves forward. Blocks run down the rows, and
                     ' each entry is placed at the row GetSyuukeiDX gives.
-                    If GetJigenJituDispSuu(5) = 1 Then
+                    If GetJigenJituDispSuu(5) <= 1 Then
                         If GetSyuukeiLayout() = 1 Then
                             mCount = GetJigenJituDispSuu(2)
                         Else
@@ -616,7 +616,7 @@ Partial Public Class SheetDisplay
                     Loop
                 End If
             Else
-                If GetJigenJituDispSuu(5) = 1 Then
+                If GetJigenJituDispSuu(5) <= 1 Then
                     If GetSyuukeiLayout() = 1 Then
                         mCount = GetJigenJituDispSuu(2)
                     Else

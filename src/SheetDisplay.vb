@@ -649,7 +649,7 @@ Partial Public Class SheetDisplay
                     ' 複数ディスプレイ実行終了処理
                     Call DrSheetListDisplayError(bErrFlag)
 
-                    Return iRt
+                    Exit Try
                 End If
 
                 If iRet = 0 Then
@@ -665,7 +665,7 @@ Partial Public Class SheetDisplay
                     ' 複数ディスプレイ実行終了処理
                     Call DrSheetListDisplayError(bErrFlag)
 
-                    Return iRt
+                    Exit Try
                 End If
 
                 ' The column always comes from ApiClass.ColSPos.
@@ -703,10 +703,13 @@ Partial Public Class SheetDisplay
                              (peakWorkingSet + peakVirtualMemory).ToString & vbCrLf
 
                 ' The line is appended in code page 932.
-                Dim sw As New System.IO.StreamWriter( _
-                    "C:\temp\ClipBoardON.txt", True, System.Text.Encoding.GetEncoding(932))
-                sw.Write(mesg)
-                sw.Close()
+                Try
+                    Using sw As New System.IO.StreamWriter( _
+                        "C:\temp\ClipBoardON.txt", True, System.Text.Encoding.GetEncoding(932))
+                        sw.Write(mesg)
+                    End Using
+                Catch logEx As Exception
+                End Try
             End If
 
             iSpr = 0
@@ -863,9 +866,8 @@ Partial Public Class SheetDisplay
             Call DrSheetListDisplayError(bErrFlag)
         End Try
 
-        ' This cleanup runs after success and after the Catch, but the Return statements inside
-        ' the paste loop leave the method before it. In those cases RunSheetUpdate stays 1 and
-        ' SyyukeiMultipleCheck is not called.
+        ' This cleanup runs after success, after the Catch, and after the paste loop stops early
+        ' on an error or a cancel.
         AppClass.cSub.RunSheetUpdate = 0
         Call AppClass.cSub.SyyukeiMultipleCheck(1, DocClass)
 

@@ -385,9 +385,9 @@ Public Class SortTotalDialog
             If intSortCId = -1 Then intSortCId = 0
             appclass.cNowDoc.SetSyuukeiSSortCId4(intSortCId)
         Else
-            appclass.cNowDoc.SetSyuukeiSSortCId6(2)
-            appclass.cNowDoc.SetSyuukeiSSortCId6(3)
-            appclass.cNowDoc.SetSyuukeiSSortCId6(4)
+            appclass.cNowDoc.SetSyuukeiSSortCId2(0)
+            appclass.cNowDoc.SetSyuukeiSSortCId3(0)
+            appclass.cNowDoc.SetSyuukeiSSortCId4(0)
         End If
 
         If Not appclass.frmLayoutDialog Is Nothing Then

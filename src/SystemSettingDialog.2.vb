@@ -96,8 +96,9 @@ Partial Public Class SystemSettingDialog
     End Sub
 
     Private Sub Display_Button_ToolBarCustom_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Display_Button_ToolBarCustom.Click
-        Dim dlg As New ToolBarCustomDialog(appclass)
-        dlg.ShowDialog()
+        Using dlg As New ToolBarCustomDialog(appclass)
+            dlg.ShowDialog()
+        End Using
     End Sub
 
     Private Sub Load_WholePage()
@@ -278,9 +279,9 @@ Partial Public Class SystemSettingDialog
         Display_NumericUpDown_Width1.Text = CStr(cClientSettings.Instance.SysToolBarDText(0))
         Display_NumericUpDown_Width2.Text = CStr(cClientSettings.Instance.SysToolBarDText(1))
         Display_NumericUpDown_ListCount.Text = CStr(cClientSettings.Instance.SysToolBarDText(2))
-        ' SysOpacity is a fraction shown as a percentage, e.g. 0.5 becomes "50". The text box gets
-        ' the CStr value and the track bar gets CInt, which rounds.
-        Display_TextBox_Opacity.Text = CStr(cClientSettings.Instance.SysOpacity * 100)
+        ' SysOpacity is a fraction shown as a percentage, e.g. 0.5 becomes "50". The text box and
+        ' the track bar both get the CInt value, which rounds.
+        Display_TextBox_Opacity.Text = CStr(CInt(cClientSettings.Instance.SysOpacity * 100))
         Display_TrackBar_Opacity.Value = CInt(cClientSettings.Instance.SysOpacity * 100)
         ' Items are appended on every call, giving Color_000 to Color_003. SysDialogColor must
         ' therefore lie in 0..3 or setting SelectedIndex throws.

@@ -188,6 +188,9 @@ Public Class TableSelectDialog
     Private Sub ListView1_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
         ' The sorter is replaced on every list rebuild, so any column sort is lost when the list
         ' is reloaded.
+        If Me.listViewItemSorter Is Nothing Then
+            SetListViewItemSorter()
+        End If
         Me.listViewItemSorter.Column = e.Column
         Me.ListView1.Sort()
     End Sub
@@ -280,6 +283,7 @@ Public Class TableSelectDialog
                 Else
                     'サーバー作成
                     Dim vNode As New TreeNode(Ret(0))
+                    vNode.Name = CStr(i)
                     Me.TreeView1.Nodes.Add(vNode)
                     'vNode へサーバー接続状態の確認
                     sv_on = appclass.cSub.GetEaServerInfo(i)
@@ -394,7 +398,7 @@ Public Class TableSelectDialog
                         ' record.
                         If Me.ListView1.Items.Item(n).SubItems(1).Text.Equals(tableName) Then
                             Me.ListView1.Items.Item(n).Selected = True
-                            Me.ListView1.Items.Item(0).Focused = True
+                            Me.ListView1.Items.Item(n).Focused = True
                             Exit For
                         End If
                     Next
@@ -417,8 +421,9 @@ Public Class TableSelectDialog
     ''' EAサーバの一覧をget
     ''' </summary>
     Private Function GetServerList() As String()
-        ' Each list request creates a new DatalizerApi. The one from the last call is disposed
-        ' when the form closes.
+        ' Each list request creates a new DatalizerApi and disposes the previous one. The one from
+        ' the last call is disposed when the form closes.
+        If Not cApi Is Nothing Then cApi.Dispose()
         cApi = New DatalizerApi(appclass, appclass.cNowDoc)
         Dim ret() As String = Split(cApi.RsGetServerList, Environment.NewLine, , CompareMethod.Binary)
 
@@ -435,6 +440,7 @@ Public Class TableSelectDialog
     ''' </summary>
     ''' <param name="server">サーバ名</param>
     Private Function GetDataBaseList(ByVal server As String) As String()
+        If Not cApi Is Nothing Then cApi.Dispose()
         cApi = New DatalizerApi(appclass, appclass.cNowDoc)
         Dim Ret() As String = Split(cApi.RsGetDBList(server), Environment.NewLine, , CompareMethod.Binary)
         If cApi.RsApiReturn.Equals("P0040") Then
@@ -453,6 +459,7 @@ Public Class TableSelectDialog
                    ByVal database As String) As String()
         Dim tableList(0) As String
 
+        If Not cApi Is Nothing Then cApi.Dispose()
         cApi = New DatalizerApi(appclass, appclass.cNowDoc)
         tableList = Split(cApi.RsGetTableList(server, database), Environment.NewLine, , CompareMethod.Binary)
         If cApi.RsApiReturn.Equals("P0040") Then
@@ -474,6 +481,7 @@ Public Class TableSelectDialog
                         ByVal table As String) As String()
         Dim fieldList(0) As String
 
+        If Not cApi Is Nothing Then cApi.Dispose()
         cApi = New DatalizerApi(appclass, appclass.cNowDoc)
         fieldList = Split(CStr(cApi.RsGetFiledList(server, database, table)), Environment.NewLine, , CompareMethod.Binary)
         If cApi.RsApiReturn.Equals("P0040") Then
@@ -712,9 +720,10 @@ Public Class TableSelectDialog
         Dim SvName As String = String.Empty
         Dim svr_on As String = String.Empty
         SvName = selnd.Text
-        ' The connection state is stored under the node's current position in the tree.
-        Dim nodeidx As Integer = selnd.Index
+        ' The connection state is stored under the server's index in the raw server list.
+        Dim nodeidx As Integer = Integer.Parse(selnd.Name)
 
+        If Not cApi Is Nothing Then cApi.Dispose()
         cApi = New DatalizerApi(appclass, appclass.cNowDoc)
         svr_on = cApi.RsGetEAServerStatus(SvName)
         If cApi.RsApiReturn.Equals("P0040") Then

@@ -37,25 +37,25 @@ Partial Public Class ThisAddIn
     End Sub
 
     Private Sub ThisAddIn_Shutdown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shutdown
-        App.ThisAddin_Shutdown()
+        If App IsNot Nothing Then App.ThisAddin_Shutdown()
     End Sub
 
     Private Sub Application_SheetActivate(ByVal Sh As Object) Handles Application.SheetActivate
-        App.ThisWorkbook_SheetActivate(Sh)
+        If App IsNot Nothing Then App.ThisWorkbook_SheetActivate(Sh)
     End Sub
     Private Sub Application_SheetBeforeDoubleClick(ByVal Sh As Object, ByVal Target As Microsoft.Office.Interop.Excel.Range, ByRef Cancel As Boolean) Handles Application.SheetBeforeDoubleClick
-        App.ThisWorkbook_SheetBeforeDoubleClick(Sh, Target, Cancel)
+        If App IsNot Nothing Then App.ThisWorkbook_SheetBeforeDoubleClick(Sh, Target, Cancel)
     End Sub
     Private Sub Application_SheetBeforeRightClick(ByVal Sh As Object, ByVal Target As Microsoft.Office.Interop.Excel.Range, ByRef Cancel As Boolean) Handles Application.SheetBeforeRightClick
-        App.ThisWorkbook_SheetBeforeRightClick(Sh, Target, Cancel)
+        If App IsNot Nothing Then App.ThisWorkbook_SheetBeforeRightClick(Sh, Target, Cancel)
     End Sub
 
     Private Sub Application_SheetChange(ByVal Sh As Object, ByVal Target As Microsoft.Office.Interop.Excel.Range) Handles Application.SheetChange
-        App.ThisWorkbook_SheetChange(Sh, Target)
+        If App IsNot Nothing Then App.ThisWorkbook_SheetChange(Sh, Target)
     End Sub
 
     Private Sub Application_SheetSelectionChange(ByVal Sh As Object, ByVal Target As Microsoft.Office.Interop.Excel.Range) Handles Application.SheetSelectionChange
-        App.ThisWorkbook_SheetSelectionChange(Sh, Target)
+        If App IsNot Nothing Then App.ThisWorkbook_SheetSelectionChange(Sh, Target)
     End Sub
 
     Private Sub Application_WorkbookActivate(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook) Handles Application.WorkbookActivate
@@ -64,11 +64,11 @@ Partial Public Class ThisAddIn
             App = New AddinDatalizerClass(Me)
             Sinit = False
         End If
-        App.ThisWorkbook_WorkbookActivate(Wb)
+        If App IsNot Nothing Then App.ThisWorkbook_WorkbookActivate(Wb)
     End Sub
 
     Private Sub Application_WorkbookAddinInstall(ByVal Wb As Microsoft.Office.Interop.Excel.Workbook) Handles Application.WorkbookAddinInstall
-        App.ThisWorkbook_WorkbookAddinInstall(Wb)
+        If App IsNot Nothing Then App.ThisWorkbook_WorkbookAddinInstall(Wb)
     End Sub
 
     Private ribbon As Ribbon

@@ -455,6 +455,8 @@ Public Class ToolBarCustomDialog
         End If
 
 
+        buff = buff & "," & dict.Item("expansionitem")
+
         If dict.Item("filter").Equals("0") Then
             appclass.ExcelCommandBar.TBFilter().Visible = False
             buff = buff & ",0"
@@ -511,7 +513,7 @@ Public Class ToolBarCustomDialog
         End If
 
         ' The tail is padded with six zeros. With every toggle and constant field, the string has
-        ' 30 fields, for example "1,1,…,0", which is more than the 25 that CreateListview reads.
+        ' 31 fields, for example "1,1,…,0", which is more than the 25 that CreateListview reads.
         buff = buff & ",0,0,0,0,0,0"
 
         ' The setting is saved only here, so closing the dialog without applying discards the

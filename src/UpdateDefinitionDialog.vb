@@ -116,7 +116,7 @@ Public Class UpdateDefinitionDialog
             ' The whole entry is replaced, itemid included.
             upu.FormatUpdate(i) = upm.FormatUpdate(j)
 
-            ss = upu.FormatUpdate(i).ItemName
+            ss = upf.FormatUpdate(i).ItemName
             ss = ss + "  [" + upu.FormatUpdate(i).ItemKata + "]"
             If upu.FormatUpdate(i).MasterName.Length > 0 Then
                 ss = ss + "  <" + upu.FormatUpdate(i).MasterName + ">"

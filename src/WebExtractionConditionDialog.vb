@@ -33,7 +33,7 @@ Public Class WebExtractionConditionDialog
                  "&_outputType=" & Me.CommonOutputType & _
                  "&_locale=" & Me.CommonLocale
 
-        header = "Content-Type: application/x-www-form-urlencoded" & vbLf & vbCr
+        header = "Content-Type: application/x-www-form-urlencoded" & vbCrLf
         ' ASCII encoding turns any non-ASCII character into '?'.
         postBytes = System.Text.Encoding.ASCII.GetBytes(postString)
 

@@ -132,8 +132,11 @@ Public Class WebFormatDialog
         '*****************************
         If appclass.cSub.GuideFormatList.Count < 1 Then
             Dim objApi As New DatalizerApi(appclass, appclass.cNowDoc)
-            objApi.RsGetGuideDataAllList(1)
-            objApi.Dispose()
+            Try
+                objApi.RsGetGuideDataAllList(1)
+            Finally
+                objApi.Dispose()
+            End Try
         End If
 
     End Sub
@@ -237,7 +240,7 @@ Public Class WebFormatDialog
             args = Split(CStr(appclass.cSub.GuideDataCategoryIdList.Item(n)), "*@/-*")
             ' Maps a displayed name back to its id. With duplicate names the first entry wins, and
             ' no match returns "".
-            If key.Equals(args(1)) = True Then
+            If args.Length > 1 AndAlso key.Equals(args(1)) = True Then
                 GetCategoryKey = args(0)
                 Exit For
             End If

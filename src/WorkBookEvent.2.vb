@@ -75,17 +75,26 @@ Partial Public Class WorkBookEvent
                 If SheetOperationCellsCheck(Target) = False Then
                     '処理済み　
                     App_RightClick = True
+                    DocClass.SetShDfDbEvent(False)
+                    DocClass.SetSheetBusy(False)
                     Exit Function
                 End If
 
                 'ピポット様式の場合には、別処理
                 '（直接、項目内からのクリックを拾わない）
                 If (DocClass.SSortCtlDataInfo = True) Then
-                    If AppClass.cSub.OperationControlGroup(1) = True _
-                    Then Exit Function
+                    If AppClass.cSub.OperationControlGroup(1) = True Then
+                        DocClass.SetShDfDbEvent(False)
+                        DocClass.SetSheetBusy(False)
+                        Exit Function
+                    End If
                 End If
 
-                If DocClass.GetFilterDetailsAfter Then Exit Function
+                If DocClass.GetFilterDetailsAfter Then
+                    DocClass.SetShDfDbEvent(False)
+                    DocClass.SetSheetBusy(False)
+                    Exit Function
+                End If
 
                 '　使用変数定義
                 Dim Shikibetu As Integer

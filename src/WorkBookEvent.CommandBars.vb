@@ -250,6 +250,7 @@ DCondCopy_Click_End:
                 AppClass.cSub.GetDispListIndexId(AppClass.cSub.InpPara1, CId, DocClass.GetStartkiten())
                 ' Only cells whose dimension index lies in 0 to Jigen-1 produce conditions.
                 If JId >= 0 And JId < Jigen Then
+                    MaeId = 0
                     If DocClass.GetMdiActionStatus(AppClass.cSub.InpPara1, JId, 4) = 1 Then
                         Try
                             MaeId = DocClass.GetControlData(AppClass.cSub.InpPara1, CId)

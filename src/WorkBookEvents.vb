@@ -128,6 +128,7 @@ Partial Public Class WorkBookEvent
             If (SortSettingPro(Target) = True) Then
                 bReturnCode = True
                 Me.DocClass.SetShDfDbEvent(False)
+                Me.DocClass.SetSheetBusy(False)
                 Me.AppClass.ClickStatus = 1
                 Return True
             End If
@@ -550,7 +551,7 @@ App_DoubleClickExit:
                                 oCommandBarControl.Enabled = False
                             End If
                         End If
-                        If InStr(Me.DrCell.Address(False), ":") = 0 Or _
+                        If InStr(Me.DrCell.Address(False), ":") = 0 And _
                              InStr(Me.DrCell.Address(False), ";") = 0 Then
                         Else
                             oCommandBarControl.Enabled = False

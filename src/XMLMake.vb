@@ -1040,7 +1040,7 @@ Public Class XMLMake
             work2 = ele.Attributes.Item(j).Name
             If work2 = "id" Then
               MasterPatternXmlRead.Id = work
-            ElseIf work2 = "title" Then
+            ElseIf work2 = "title" OrElse work2 = "titel" Then
               MasterPatternXmlRead.Title = work
             End If
           Next j
@@ -1170,7 +1170,7 @@ Public Class XMLMake
               work2 = ele.Attributes.Item(j).Name
               If work2 = "id" Then
                 MasterPatternData.Id = work
-              ElseIf work2 = "title" Then
+              ElseIf work2 = "title" OrElse work2 = "titel" Then
                 MasterPatternData.Title = work
               End If
             Next j
@@ -3610,6 +3610,7 @@ Public Class XMLMake
               Case 1
                 Field(0) = ""
                 Field(1) = ""
+                Field(2) = "*@/-*"
                 For i = 0 To ele.Attributes.Count - 1
                   work = ele.Attributes.Item(i).Value
                   Select Case ele.Attributes.Item(i).Name

@@ -37,6 +37,7 @@ Public Class XMLParser
         ' index counts matches of tagname in document order from 0, across the whole tree. So
         ' index 1 is the second element with that name at any depth.
         node = getTargetNode(tagname, index)
+        If node Is Nothing Then Return ""
         Return getNodeData(node, System.Xml.XmlNodeType.Element)
     End Function
     '
@@ -47,7 +48,7 @@ Public Class XMLParser
     Function getCDataAll(ByVal tagname As String, ByVal index As Integer) As String
         Dim node As XmlNode
         node = getTargetNode(tagname, index)
-        Return getNodeData(node, System.Xml.XmlNodeType.Element)
+        Return getNodeDataAll(node, System.Xml.XmlNodeType.Element)
     End Function
     '
     Function getCDataXml(ByVal tagname As String) As String
@@ -81,7 +82,7 @@ Public Class XMLParser
         Dim nList As XmlNodeList
         Dim ReturnLine As String = ""
 
-        ' Each child of the first tagname element becomes one line, holding the values of the
+        ' Each element child of the first tagname element becomes one line, holding the values of the
         ' comma-separated AttributeName entries in the order asked. For "id,name" and children
         ' <r id="1" name="a"/><r id="2"/> the lines are "1*@/-*a" and "2*@/-*", each ending in
         ' vbNewLine.
@@ -91,6 +92,7 @@ Public Class XMLParser
             nList = node.ChildNodes
             For i = 0 To nList.Count - 1
                 node = nList.Item(i)
+                If node.NodeType <> XmlNodeType.Element Then Continue For
                 For j = 0 To UBound(nAttributes)
                     s = ""
                     ' The separator goes before every field but the first, so each line has

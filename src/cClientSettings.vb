@@ -1535,16 +1535,22 @@ Public Class cClientSettings
             If File.Exists(ConfigFile) Then
                 Dim bf As New BinaryFormatter()
                 Dim fs As New FileStream(ConfigFile, FileMode.Open)
-                Instance = CType(bf.Deserialize(fs), cClientSettings)
-                fs.Close()
+                Try
+                    Instance = CType(bf.Deserialize(fs), cClientSettings)
+                Finally
+                    fs.Close()
+                End Try
             End If
         Else
             If File.Exists(ConfigFile) Then
                 Dim fs As New FileStream(ConfigFile, FileMode.Open, FileAccess.Read)
                 Dim instancetemp As Object
-                Dim xs As XmlSerializer = New XmlSerializer(GetType(cClientSettings))
-                instancetemp = xs.Deserialize(fs)
-                fs.Close()
+                Try
+                    Dim xs As XmlSerializer = New XmlSerializer(GetType(cClientSettings))
+                    instancetemp = xs.Deserialize(fs)
+                Finally
+                    fs.Close()
+                End Try
                 Instance = CType(instancetemp, cClientSettings)
             End If
         End If
@@ -1581,13 +1587,19 @@ Public Class cClientSettings
         If BinaryFLG Then
             Dim bf As New BinaryFormatter()
             Dim fs As New FileStream(ConfigFile, FileMode.Create)
-            bf.Serialize(fs, Instance)
-            fs.Close()
+            Try
+                bf.Serialize(fs, Instance)
+            Finally
+                fs.Close()
+            End Try
         Else
             Dim fs As New FileStream(ConfigFile, FileMode.Create, FileAccess.Write)
-            Dim settingsXml As New XmlSerializer(GetType(cClientSettings))
-            settingsXml.Serialize(fs, Instance)
-            fs.Close()
+            Try
+                Dim settingsXml As New XmlSerializer(GetType(cClientSettings))
+                settingsXml.Serialize(fs, Instance)
+            Finally
+                fs.Close()
+            End Try
         End If
     End Sub
 

@@ -613,9 +613,9 @@ Public Class ExpansionItemDialog
 
         sResult = ""
 
-        ' Codes are matched as substrings in this fixed order, so a code containing "D" anywhere
-        ' takes the first branch. An unmatched code returns "".
-        If VBStrings.InStr(Data, "D") <> 0 Then
+        ' Codes are matched as substrings in this fixed order, so a code starting with "D" takes
+        ' the first branch. An unmatched code returns "".
+        If VBStrings.Left(Data, 1) = "D" Then
             iDfPosi = VBStrings.InStr(Data, "D")
             sRightA = VBStrings.Mid(Data, iDfPosi + 1)
             sResult = appclass.cSub.GetDrsumString("SCRIPTM_001")

@@ -519,11 +519,13 @@ Public Class CmdUtility
         ' The multi-page output type is switched to 1 only for this run and restored afterwards.
         appclass.cMDoc.SetMultViewParamOutType(1)
 
-        '定義実行
-        appclass.mLayoutUtility.MultiRun()
-
-        '出力方法を戻す
-        appclass.cMDoc.SetMultViewParamOutType(outType)
+        Try
+            '定義実行
+            appclass.mLayoutUtility.MultiRun()
+        Finally
+            '出力方法を戻す
+            appclass.cMDoc.SetMultViewParamOutType(outType)
+        End Try
     End Sub
 
     ''シート消去

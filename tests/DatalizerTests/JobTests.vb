@@ -79,6 +79,15 @@ Public Class JobTests
         Assert.Empty(host.Messages)
     End Sub
 
+    ' Job 36: a sheet name of more than 31 characters is cut, and a character Excel refuses in it becomes "_".
+    <Fact>
+    Public Sub RunMendsALongSheetName()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
+        host.Run(Sub() doc.SetDspSheetName("Amount by region: first half of 2024"))
+        host.Run(Sub() host.App.cmdutil.DefinitionExcute(1, 0))
+        Assert.Equal("Region|Amount", host.SheetText("Amount by region_ first half of")(0))
+    End Sub
+
     ' Jobs 15 and 12: save a new definition to the library as FileSelectDialog.FileSave2 does, then open it in a new tab as DefinitionFileOpen does.
     <Fact>
     Public Sub SaveAndOpenADefinition()

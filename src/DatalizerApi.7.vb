@@ -393,6 +393,7 @@ Partial Public Class DatalizerApi
         Dim cStatus As String
         Dim cRet As Int32
         Dim cWork As Int32
+        Dim filterSearch As String = ""
 
         ' 1 marks a single query in progress and RsMDIJoinExcute uses 2. Both set it back to 0
         ' after their loop.
@@ -422,8 +423,9 @@ Partial Public Class DatalizerApi
                 cDoc.SetFilterDetailsAfter(False)
             Else
                 datalizernow = cDoc.GetFilterSearch()
-                ' The pending filter search is used once and then cleared, so a repeated pass
-                ' takes the GetCLMDIConditionMake branch instead.
+                ' The pending filter search is used once and then cleared. It is kept in
+                ' filterSearch and restored before a pass repeated after re-login.
+                filterSearch = datalizernow
                 cDoc.SetFilterSearch("")
                 cDoc.SetFilterDetailsAfter(True)
             End If
@@ -477,6 +479,9 @@ Partial Public Class DatalizerApi
                 If cStatus.Length <> 0 Then
                     '受信
                     If RsApiErrorMsgDisplay(cStatus) = True Then
+                        If filterSearch.Length <> 0 Then
+                            cDoc.SetFilterSearch(filterSearch)
+                        End If
                         Exit Try
                     End If
                     'エラー作成

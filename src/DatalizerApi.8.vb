@@ -594,6 +594,7 @@ Partial Public Class DatalizerApi
         Dim rcnt As Integer
         Dim cSts() As String
         Dim EaRows As Integer
+        Dim filterSearch As String = ""
 
         AppClass.cSub.MdiCancelId = 1
         ApiRcnt = 0
@@ -612,6 +613,7 @@ Partial Public Class DatalizerApi
                 cDoc.SetFilterDetailsAfter(False)
             Else
                 ret_str = cDoc.GetFilterSearch()
+                filterSearch = ret_str
                 cDoc.SetFilterSearch("")
                 cDoc.SetFilterDetailsAfter(True)
             End If
@@ -661,7 +663,10 @@ Partial Public Class DatalizerApi
                     parser.create(Tres)
                     sts = parser.getCData("status")
                     If sts.Length Then
-                        If RsApiErrorMsgDisplay(sts) = True Then Continue Do
+                        If RsApiErrorMsgDisplay(sts) = True Then
+                            If filterSearch.Length <> 0 Then cDoc.SetFilterSearch(filterSearch)
+                            Continue Do
+                        End If
                         ret = -1
                         If sts.Equals("C5300") Then
                             ret = -120010

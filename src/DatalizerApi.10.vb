@@ -356,6 +356,7 @@ Partial Public Class DatalizerApi
         Dim polNo As Integer
         Dim calWhere As String
         Dim calSearch() As String
+        Dim filterSearch As String = ""
 
         AppClass.cSub.MdiCancelId = 4
         ApiRcnt = 0
@@ -374,6 +375,7 @@ Partial Public Class DatalizerApi
                 cDoc.SetFilterDetailsAfter(0)
             Else
                 calWhere = cDoc.GetFilterSearch
+                filterSearch = calWhere
                 cDoc.SetFilterSearch("")
                 cDoc.SetFilterDetailsAfter(1)
             End If
@@ -437,6 +439,9 @@ Partial Public Class DatalizerApi
                     If Status.Length <> 0 Then
                         If RsApiErrorMsgDisplay(Status) = True Then
                             '-- 再ログイン処理成功 --
+                            If filterSearch.Length <> 0 Then
+                                cDoc.SetFilterSearch(filterSearch)
+                            End If
                             Continue Do
                         Else
                             '-- 再ログイン処理失敗 --

@@ -406,6 +406,8 @@ Partial Public Class Document : Implements IDisposable
             ' written only into the pattern store.
             SqlSearchItem = Split(dispinfo.SqlFunctionCustom, "*@/-*") 'Zone 1 @/-@
             SqlSearchItemAdd = Split(dispinfo.SqlFunctionPattern, "*@/-*") 'Zone 2 @/-@
+            If SqlSearchItem(0).Length = 0 Then SqlSearchItem(0) = "0"
+            If SqlSearchItemAdd(0).Length = 0 Then SqlSearchItemAdd(0) = "0"
 
             'Max. Anzahl aus beiden Funktionsbereichen ermitteln
             If CInt(SqlSearchItem(0)) > 0 Or CInt(SqlSearchItemAdd(0)) > 0 Then
@@ -517,7 +519,7 @@ Partial Public Class Document : Implements IDisposable
         ' means the name is already used.
         If Ret = 0 Then
             SqlSearchItem = Split(dispinfo.SqlFunctionPattern, "*@/-*")
-            If CInt(SqlSearchItem(0)) <> 0 Then
+            If SqlSearchItem(0).Length <> 0 AndAlso CInt(SqlSearchItem(0)) <> 0 Then
                 For I = 1 To CInt(SqlSearchItem(0))
                     SqlSearchItemLine = Split(SqlSearchItem(I), vbTab)
                     If ItemId <> CInt(SqlSearchItemLine(0)) AndAlso ItemName.Equals(SqlSearchItemLine(1)) Then

@@ -385,9 +385,9 @@ Partial Public Class Document
 
         ' When SyuukeiGyoSuu is nonzero it fixes the number of rows per column. Otherwise
         ' SyuukeiRetuSuu fixes the number of columns per row. Either limit is clamped to the item
-        ' count, except that the column limit is kept while there are no items.
+        ' count, except that it is kept while there are no items.
         If Me.dispinfo.SyuukeiGyoSuu <> 0 Then
-            If Me.dispinfo.SyuukeiGyoSuu > Me.dispinfo.SyuukeiSuu Then
+            If Me.dispinfo.SyuukeiGyoSuu > Me.dispinfo.SyuukeiSuu AndAlso Me.dispinfo.SyuukeiSuu > 0 Then
                 Me.dispinfo.SyuukeiGyoSuu = Me.dispinfo.SyuukeiSuu
             End If
         Else
@@ -434,8 +434,7 @@ Partial Public Class Document
                 Me.dispinfo.SyuukeiRetuCnt = Me.dispinfo.SyuukeiSuu
             End If
 
-            ' SyuukeiRetuSuu must be nonzero here, or the \ raises DivideByZeroException. This
-            ' happens, for example, when SyuukeiSuu is 0 so SyuukeiGyoSuu was clamped to 0.
+            ' SyuukeiRetuSuu must be nonzero here, or the \ raises DivideByZeroException.
             Me.dispinfo.SyuukeiGyoCnt = Me.dispinfo.SyuukeiSuu \ Me.dispinfo.SyuukeiRetuSuu
             If Me.dispinfo.SyuukeiSuu Mod Me.dispinfo.SyuukeiRetuSuu <> 0 Then
                 Me.dispinfo.SyuukeiGyoCnt = Me.dispinfo.SyuukeiGyoCnt + 1

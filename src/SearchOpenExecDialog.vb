@@ -542,23 +542,22 @@ Public Class SearchOpenExecDialog
     End Sub
 
     ''' <summary>
-    ''' Recomputes field 1 as the depth below the root, taken from FullPath; for example,
+    ''' Recomputes field 1 as the depth below the root, the node's level; for example,
     ''' "SEARCH\AND\FIELD" gives 2. Field 6 becomes the parent's kind, or the node's own kind when
     ''' it sits directly under the root.
     ''' </summary>
     Private Sub SetDummyTreeViewTag(ByVal nd1 As TreeNode)
         Try
             Dim nd2 As TreeNode
-            Dim path() As String = Split(nd1.FullPath, "\")
             Dim seach() As String = Split(CStr(nd1.Tag), appclass.cSub.GetSystemCondDelmit, , CompareMethod.Binary)
             Dim p_seach() As String = Split(CStr(nd1.Parent.Tag), appclass.cSub.GetSystemCondDelmit, , CompareMethod.Binary)
 
             If p_seach(0).Equals("SEARCH") Then
-                seach(1) = CStr(path.Length - 1)
+                seach(1) = CStr(nd1.Level)
                 seach(6) = seach(0)
                 nd1.Tag = String.Join(appclass.cSub.GetSystemCondDelmit(), seach)
             Else
-                seach(1) = CStr(path.Length - 1)
+                seach(1) = CStr(nd1.Level)
                 seach(6) = p_seach(0)
                 nd1.Tag = String.Join(appclass.cSub.GetSystemCondDelmit(), seach)
             End If

@@ -1005,7 +1005,9 @@ Public Class FileControl
                         If appclass.cMDoc.GetMultiInfoCount < 1 Then
                             appclass.cMDoc.AddMultiInfo()
                         Else
-                            appclass.mLayoutUtility.MultieFileClose()
+                            If appclass.mLayoutUtility.MultieFileClose() = False Then
+                                Return linkReturn
+                            End If
                             appclass.cMDoc.AddMultiInfo()
                         End If
                         ' Only the form branch sets the return value. This branch returns False

@@ -115,8 +115,9 @@ Partial Public Class Document
                     If GetDSearchId2(dimid).Length <> 0 Then
                         ' The default condition is compared with the checked key condition,
                         ' not the raw one. An equal default condition is not added a second
-                        ' time.
-                        If Not GetDSearchId2(dimid).Equals(inportKWk) Then
+                        ' time when the key condition was added.
+                        If Not GetDSearchId2(dimid).Equals(inportKWk) _
+                                OrElse Not (dispinfo.ShiboriCtl = 0 Or dispinfo.ShiboriCtl = 2) Then
                             If flgOutSum Then
                                 If resSearchWk.Length <> 0 Then
                                     resSearchWk += "&"
@@ -310,7 +311,8 @@ Partial Public Class Document
                 End If
 
                 If GetDSearchId2(dimid).Length <> 0 Then
-                    If Not GetDSearchId2(dimid).Equals(inportKWk) Then
+                    If Not GetDSearchId2(dimid).Equals(inportKWk) _
+                            OrElse Not (dispinfo.ShiboriCtl = 0 Or dispinfo.ShiboriCtl = 2) Then
                         If flgOutSum Then
                             If resSearchWk.Length <> 0 Then
                                 resSearchWk += "&"

@@ -335,9 +335,10 @@ Partial Public Class Document
 
                 'Ground
                 If GetDSearchId2(k).Length <> 0 Then
-                    ' A Ground condition equal to the checked dimension condition is skipped so
-                    ' the same filter is not added twice.
-                    If Not GetDSearchId2(k).Equals(kword5) Then
+                    ' A Ground condition equal to the checked dimension condition is skipped when
+                    ' that condition was added, so the same filter is not added twice.
+                    If Not GetDSearchId2(k).Equals(kword5) _
+                            OrElse Not (dispinfo.ShiboriCtl = 0 Or dispinfo.ShiboriCtl = 2) Then
                         If JiPtn = True Then
                             If kword3.Length <> 0 Then
                                 kword3 = kword3 & "&"

@@ -271,7 +271,7 @@ Partial Public Class SheetDisplay
                         j = j + DocClass.GetJigenJituDispSuu(5)
                     Loop
                 End If
-            ElseIf DocClass.GetJigenJituDispSuu(5) = 1 Then
+            ElseIf DocClass.GetJigenJituDispSuu(5) <= 1 Then
                 '横軸複数行縦一列の帳票の時
                 belowLine = -1
                 If DocClass.GetSyuukeiLayout = 1 Then

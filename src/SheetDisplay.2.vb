@@ -286,9 +286,12 @@ Partial Public Class SheetDisplay : Implements IDisposable
                 Dim ValueStr As String
                 ValueStr = "clipOFF=" & cClientSettings.Instance.SysPasteRowSize.ToString & ":sec,b_mem,e_mem,b_vmem,e_vmem,b_total,e_total,max,vmax,maxtotal:" & StartTickCount.ToString & "," & StartWorkingSet.ToString & "," & EndWorkingSet.ToString & "," & StartVirtualSize.ToString & "," & EndVirtualSize.ToString & "," & (StartWorkingSet + StartVirtualSize).ToString & "," & (EndWorkingSet + EndVirtualSize).ToString & "," & StartPeakWorkingSet.ToString & "," & StartPeakVirtualSize.ToString & "," & (StartPeakWorkingSet + StartPeakVirtualSize).ToString & vbCrLf
                 ' Append mode adds one line per run; code page 932 is Shift_JIS.
-                Dim objWriter As New System.IO.StreamWriter("C:\temp\ClipBoardOFF.txt", True, System.Text.Encoding.GetEncoding(932))
-                objWriter.Write(ValueStr)
-                objWriter.Close()
+                Try
+                    Dim objWriter As New System.IO.StreamWriter("C:\temp\ClipBoardOFF.txt", True, System.Text.Encoding.GetEncoding(932))
+                    objWriter.Write(ValueStr)
+                    objWriter.Close()
+                Catch logEx As System.IO.IOException
+                End Try
             End If
             '計測設定はここまで
             '------------------

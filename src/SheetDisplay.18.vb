@@ -332,10 +332,7 @@ Partial Public Class SheetDisplay
                     PasteStopCheck = True
                     RsMeisaiDisplaySheet = 1
                     DrSheetMeisaiDisplayError(PasteStopCheck, SheetNameCopyCheck)
-                    ' Exit Function inside the Try skips the RunSheetUpdate reset and
-                    ' SyyukeiMultipleCheck that follow End Try, as do the exits below and the
-                    ' Catch path's return.
-                    Exit Function
+                    Exit Try
                 End If
                 If dataData = 0 Then  '処理終了
                     Exit Do
@@ -346,7 +343,7 @@ Partial Public Class SheetDisplay
                     PasteStopCheck = True
                     RsMeisaiDisplaySheet = 1
                     DrSheetMeisaiDisplayError(PasteStopCheck, SheetNameCopyCheck)
-                    Exit Function
+                    Exit Try
                 End If
                 CliPasteRange.Cells(dataData, 1).PasteSpecial()
                 ' The clipboard is emptied after every chunk, so each PasteSpecial only sees the
@@ -378,13 +375,15 @@ Partial Public Class SheetDisplay
                     (wPeakWorkingSet64 + wPeakVirtualMemorySize64).ToString & vbNewLine
 
                 ' The log is appended to, in code page 932 (Shift_JIS). If the folder is absent
-                ' the constructor throws, and the Catch below turns the whole display into a
-                ' failure returning 1.
-                Dim w As StreamWriter = _
-                    New StreamWriter("C:\temp\DBI_ClipBoardON.txt", True, Encoding.GetEncoding(932))
+                ' the log is skipped and the display continues.
+                Try
+                    Dim w As StreamWriter = _
+                        New StreamWriter("C:\temp\DBI_ClipBoardON.txt", True, Encoding.GetEncoding(932))
 
-                w.Write(LogText)
-                w.Close()
+                    w.Write(LogText)
+                    w.Close()
+                Catch logEx As IOException
+                End Try
             End If
 
             StartRow = 0

@@ -57,6 +57,10 @@ Public Class JobTests
         Assert.Equal(0, r(4))
         Assert.Equal({"SalesDate:DATE", "Region:VARCHAR", "Product:VARCHAR", "Quantity:INTEGER", "Amount:NUMERIC", "Note:VARCHAR"}, DirectCast(r(5), String()))
         Assert.Empty(host.Messages)
+        ' In the dialog, a click on a column header of the still empty table list fails nothing.
+        host.Dialog = Sub(f) GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(AddinHost.Find(Of ListView)(f, "ListView1"), {New ColumnClickEventArgs(1)})
+        host.Click("button_New")
+        Assert.Single(host.Messages)
     End Sub
 
     ' Job 36, list mode (CLDBI): fields on the row area only, one sheet column each, rows as the table holds them.

@@ -247,7 +247,7 @@ Public Class RunJobTests
         Finally
             CloseCompound()
         End Try
-        Dim sheet = host.SheetText("Joined quantities")
+        Dim sheet = host.SheetText("Joined amounts")
         Assert.Equal({"Region|RegionName|Amount|Quantity|AvgPrice", "East|Eastern area|209.5|55|3.8", "Grand total||2760.9|353|7.8"}, sheet.Take(2).Concat({sheet.Last()}).ToArray())
     End Sub
 
@@ -271,7 +271,7 @@ Public Class RunJobTests
         Finally
             CloseCompound()
         End Try
-        Assert.Equal("Region|Quantity|Amount", host.SheetText("Ordered quantities")(0))
+        Assert.Equal("Region|Quantity|Amount", host.SheetText("Ordered amounts")(0))
     End Sub
 
     ' Job 39: the web library lists the definitions saved for the web, not the others, and opens the one picked in view mode.

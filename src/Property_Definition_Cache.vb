@@ -42,9 +42,10 @@ Public Class Property_Definition_Cache
             Dim ifrmSheetSize(1) As Integer
 
             ' Any value other than the COMMON_023 string is taken as a sheet name. A name failing
-            ' SheetNameCheck leaves the stored name unchanged. The multi-file guard below applies
-            ' only to the dialog path, not to a typed name.
+            ' SheetNameCheck leaves the stored name unchanged. The multi-file guard applies to a
+            ' typed name and to the dialog path.
             If Not Value.Equals(appclass.cSub.GetDrsumString("COMMON_023")) Then
+                If MultiFileCheck() Then Exit Property
                 If Not appclass.cSub.SheetNameCheck(1, Value) Then Exit Property
                 appclass.cNowDoc.SetDspSheetName(Value)
             Else

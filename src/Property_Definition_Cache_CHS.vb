@@ -59,8 +59,7 @@ Public Class Property_Definition_Cache_CHS
                 Dim pos(1) As Integer
                 Dim frmForm As Form
 
-                ' This check runs only when choosing from the dialog. A typed sheet name skips it
-                ' and goes straight to SheetNameCheck.
+                ' This check runs for the dialog and for a typed sheet name.
                 If MultiFileCheck() Then
                     Return
                 End If
@@ -76,6 +75,9 @@ Public Class Property_Definition_Cache_CHS
 
             Else
 
+                If MultiFileCheck() Then
+                    Return
+                End If
                 ' If the check returns False, the previous sheet name is kept.
                 If appclass.cSub.SheetNameCheck(1, Value) = False Then
                     Return

@@ -119,6 +119,9 @@ Public Class Property_Definition_ja
             ' taken as a typed sheet name and stored only if SheetNameCheck accepts it.
             If Not Value.Equals(cSheet) Then
                 'シート名
+                If MultiFileCheck() Then
+                    Exit Property
+                End If
                 rtn = appclass.cSub.SheetNameCheck(1, Value)
                 If rtn = False Then
                     Exit Property

@@ -61,8 +61,7 @@ Public Class Property_Definition_CHS
                 Dim pos(1) As Integer
                 Dim frmForm As Form
 
-                ' This check runs only when choosing from the dialog. A typed sheet name skips it
-                ' and goes straight to SheetNameCheck.
+                ' This check runs for the dialog and for a typed sheet name.
                 If MultiFileCheck() Then
                     Return
                 End If
@@ -78,6 +77,9 @@ Public Class Property_Definition_CHS
 
             Else
 
+                If MultiFileCheck() Then
+                    Return
+                End If
                 ' If the check returns False, the previous sheet name is kept.
                 If appclass.cSub.SheetNameCheck(1, Value) = False Then
                     Return
@@ -233,9 +235,9 @@ Public Class Property_Definition_CHS
         End Get
         Set(ByVal Value As Integer)
 
-            ' 0 is rejected here, as is anything above RowCountMax. Unlike the row and column
-            ' limits, this setter does not call MultiFileCheck.
-            If 0 < Value And Value <= appclass.cSub.RowCountMax Then
+            ' 0 is accepted here, and anything above RowCountMax is rejected. Unlike the row and
+            ' column limits, this setter does not call MultiFileCheck.
+            If 0 <= Value And Value <= appclass.cSub.RowCountMax Then
                 appclass.cNowDoc.SetSheetDispWaitGyo(Value)
             Else
                 Dim msg As String

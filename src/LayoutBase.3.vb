@@ -306,6 +306,7 @@ Partial Public Class LayoutBase
                 End If
             End If
 
+            If lvStart IsNot Nothing Then ListviewColorChanged(intListNumberStart)
             DiplayChange_Meisai()                       '項目を移動したらリストが表示されない場合の回避策
 
             ' The item now at the insertion index is selected. After a multi-item drop this is the

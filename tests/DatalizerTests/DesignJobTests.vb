@@ -106,6 +106,23 @@ Public Class DesignJobTests
                                                              End Function))
     End Sub
 
+    ' Job 23: 0 display confirmation lines, which the property window describes as unlimited display, is kept without a message.
+    <Fact>
+    Public Sub PropertyWindowKeepsZeroConfirmationLines()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {3, 5})
+        Open("toggleBtn_Property")
+        Try
+            host.Run(Sub()
+                         Dim grid = AddinHost.Find(Of PropertyGrid)(host.App.frmPropertyDialog, "PropertyGrid0")
+                         TypeDescriptor.GetProperties(grid.SelectedObject)("SheetDispWaitGyo").SetValue(grid.SelectedObject, 0)
+                     End Sub)
+        Finally
+            CloseWindows()
+        End Try
+        Assert.Equal(0, host.Run(Function() doc.GetSheetDispWaitGyo()))
+        Assert.Empty(host.Messages)
+    End Sub
+
     ' Job 24: the search window keeps the definition's narrowing condition (Region in East, North); its condition (Region in North, South)
     ' saved as a search pattern, deleted and selected back from the pattern list returns, and its Run applies both to the report.
     <Fact>

@@ -57,6 +57,25 @@ Public Class DesignJobTests
         Assert.Equal({"Product", "Region", "Amount"}, Layout(doc))
     End Sub
 
+    ' Job 21: a row renamed in the layout window while the other row is selected too takes the new name; the other keeps its own.
+    <Fact>
+    Public Sub LayoutWindowRenamesTheEditedRow()
+        Dim doc = host.NewDefinition("Sales", {1, 2}, {1, 3}, {3, 5})
+        Open("toggleBtn_Layout")
+        Try
+            host.Run(Sub()
+                         Dim list = AddinHost.Find(Of ListView)(host.App.frmActiveLayoutBase, "ListView1")
+                         For Each i As ListViewItem In list.Items
+                             i.Selected = True
+                         Next
+                         GetType(ListView).GetMethod("OnAfterLabelEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(list, {New LabelEditEventArgs(1, "Item")})
+                     End Sub)
+        Finally
+            CloseWindows()
+        End Try
+        Assert.Equal({"Region,Product" & vbTab & "Item", "", "Amount"}, Layout(doc))
+    End Sub
+
     ' Job 21: closing the first tab from its context menu shows the tab that takes its place, loaded with its definition.
     <Fact>
     Public Sub LayoutWindowTabCloseShowsTheNextDefinition()

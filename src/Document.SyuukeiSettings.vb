@@ -262,7 +262,7 @@ Partial Public Class Document
 
     ''' <summary>
     ''' Ids below 2000 index the fixed arrays, 1-based; larger ids are kept in SQL search list kind
-    ''' 1 (K), 2 (D), 3 (W) or 4 (P), as in the wdispinfo twins of Document.22.
+    ''' 1 (K), 2 (D), 3 (W) or 4 (P), as in the wdispinfo twins of Document.SqlFunctionUpdate.vb.
     ''' </summary>
     Public Function GetKSearchId2(ByVal CId As Integer) As String
         If CId < 2000 Then

@@ -164,7 +164,7 @@ Partial Public Class Document
 
     ''' <summary>
     ''' kind 1 to 4 reads SortId1 to SortId4 at (id - 1) * 64 + pos, like the Dg copies in
-    ''' Document.9. SortId5 (kind 5) is kept for id 1 only; other ids and kinds return 0.
+    ''' Document.DspDeleteJigen.vb. SortId5 (kind 5) is kept for id 1 only; other ids and kinds return 0.
     ''' </summary>
     Public Function GetSortId(ByVal id As Integer, ByVal kind As Integer, ByVal pos As Integer) As Integer
         Dim idx As Integer = (id - 1) * 64 + pos

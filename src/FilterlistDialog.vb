@@ -196,7 +196,7 @@ Public Class FilterlistDialog
             columnlist = Split(filter(2), vbTab)
             DataGridView1.Rows.Add()
             '00 選択状態
-            If CStr("0").Equals(itemlist(8)) Then
+            If "0".Equals(itemlist(8)) Then
                 DataGridView1.Rows(index - 1).Cells(0).Value = My.Resources.null
             Else
                 DataGridView1.Rows(index - 1).Cells(0).Value = My.Resources.Ok
@@ -214,7 +214,7 @@ Public Class FilterlistDialog
                 DataGridView1.Rows(index - 1).Cells(3).Value = appclass.filterUtility.GetFilterMode(columnlist(2) + columnlist(3))
             End If
             '04 使用状況チェックボックス
-            If CStr("0").Equals(itemlist(2)) Then
+            If "0".Equals(itemlist(2)) Then
                 DataGridView1.Rows(index - 1).Cells(4).Value = False
             Else
                 DataGridView1.Rows(index - 1).Cells(4).Value = True

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports VB = Microsoft.VisualBasic
-Imports VBStrings = Microsoft.VisualBasic.Strings
 Imports Microsoft.Office.Interop
 Imports System.Collections
 

@@ -4,7 +4,6 @@ Imports Microsoft.Office.Interop.Excel
 Imports System.Windows.Forms
 
 Imports VB = Microsoft.VisualBasic
-Imports VBStrings = Microsoft.VisualBasic.Strings
 Imports Microsoft.Office.Interop
 Imports System.Collections
 

@@ -711,7 +711,8 @@ Partial Public Class SheetDisplay
 #End Region
 
 #Region " 呼び出し先の転送 "
-    ' SheetDisplay.9, .10, .12 and .17 call these without their owner; they go to AppClass and
+    ' This file, SheetDisplay.GroupSuppressDisplay.vb, .DispSheetCellsClear.vb and
+    ' .SpecialPatternHederFormat.vb call these without their owner; they go to AppClass and
     ' DocClass.
     Private ReadOnly Property ThisApplication() As Microsoft.Office.Interop.Excel.Application
         Get

@@ -116,7 +116,7 @@ Partial Public Class CommonSub
             ' SyoShikiDataEdit still writes. Font name and size are compared against Excel's
             ' current standard font, so the same format can count as default under one Excel
             ' setting and not under another.
-            If .HVerticalAlignment = -4160 AndAlso _
+            If .HVerticalAlignment = xlTop AndAlso _
               .HWrapText = False AndAlso _
               .HOrientation = 0 AndAlso _
               .HAddIndent = False AndAlso _
@@ -131,31 +131,31 @@ Partial Public Class CommonSub
               .FSubscript = False AndAlso _
               .FOutlineFont = False AndAlso _
               .FShadow = False AndAlso _
-              .FUnderline = -4142 AndAlso _
-              .FColorIndex = -4105 AndAlso _
-              .KDownLineStyle = -4142 AndAlso _
-              .KUpLineStyle = -4142 AndAlso _
-              .KTopLineStyle = 1 AndAlso _
-              .KTopWeight = 2 AndAlso _
-              .KTopColorIndex = -4105 AndAlso _
-              .KBottomLineStyle = 1 AndAlso _
-              .KBottomWeight = 2 AndAlso _
-              .KBottomColorIndex = -4105 AndAlso _
-              .KRightLineStyle = 1 AndAlso _
-              .KRightWeight = 2 AndAlso _
-              .KRightColorIndex = -4105 AndAlso _
-              .KLeftLineStyle = 1 AndAlso _
-              .KLeftWeight = 2 AndAlso _
-              .KLeftColorIndex = -4105 AndAlso _
-              .KVerticalLineStyle = 1 AndAlso _
-              .KVerticalWeight = 2 AndAlso _
-              .KVerticalColorIndex = -4105 AndAlso _
-              .KHorizontalLineStyle = 1 AndAlso _
-              .KHorizontalWeight = 2 AndAlso _
-              .KHorizontalColorIndex = -4105 AndAlso _
-              .PColorIndex = -4142 AndAlso _
+              .FUnderline = xlUnderlineStyleNone AndAlso _
+              .FColorIndex = xlColorIndexAutomatic AndAlso _
+              .KDownLineStyle = xlLineStyleNone AndAlso _
+              .KUpLineStyle = xlLineStyleNone AndAlso _
+              .KTopLineStyle = xlContinuous AndAlso _
+              .KTopWeight = xlThin AndAlso _
+              .KTopColorIndex = xlColorIndexAutomatic AndAlso _
+              .KBottomLineStyle = xlContinuous AndAlso _
+              .KBottomWeight = xlThin AndAlso _
+              .KBottomColorIndex = xlColorIndexAutomatic AndAlso _
+              .KRightLineStyle = xlContinuous AndAlso _
+              .KRightWeight = xlThin AndAlso _
+              .KRightColorIndex = xlColorIndexAutomatic AndAlso _
+              .KLeftLineStyle = xlContinuous AndAlso _
+              .KLeftWeight = xlThin AndAlso _
+              .KLeftColorIndex = xlColorIndexAutomatic AndAlso _
+              .KVerticalLineStyle = xlContinuous AndAlso _
+              .KVerticalWeight = xlThin AndAlso _
+              .KVerticalColorIndex = xlColorIndexAutomatic AndAlso _
+              .KHorizontalLineStyle = xlContinuous AndAlso _
+              .KHorizontalWeight = xlThin AndAlso _
+              .KHorizontalColorIndex = xlColorIndexAutomatic AndAlso _
+              .PColorIndex = xlColorIndexNone AndAlso _
               .PPattern = -4142 AndAlso _
-              .PPatternColorIndex = -4142 Then
+              .PPatternColorIndex = xlColorIndexNone Then
 
                 retflag = True
 

@@ -310,9 +310,9 @@ Partial Public Class Document
             If IPColorIndeSwitch >= 2 And IPColorIndeSwitch <= 4 Then
                 dispinfo.FormSet(i).HHorizontalAlignment = 1
             Else
-                dispinfo.FormSet(i).HHorizontalAlignment = -4131
+                dispinfo.FormSet(i).HHorizontalAlignment = xlLeft
             End If
-            dispinfo.FormSet(i).HVerticalAlignment = -4160
+            dispinfo.FormSet(i).HVerticalAlignment = xlTop
             dispinfo.FormSet(i).HWrapText = 0
             dispinfo.FormSet(i).HOrientation = 0
             dispinfo.FormSet(i).HAddIndent = 0
@@ -330,31 +330,31 @@ Partial Public Class Document
             dispinfo.FormSet(i).FSubscript = 0
             dispinfo.FormSet(i).FOutlineFont = 0
             dispinfo.FormSet(i).FShadow = 0
-            dispinfo.FormSet(i).FUnderline = -4142
-            dispinfo.FormSet(i).FColorIndex = -4105
-            dispinfo.FormSet(i).KDownLineStyle = -4142
-            dispinfo.FormSet(i).KUpLineStyle = -4142
-            dispinfo.FormSet(i).KTopLineStyle = 1
-            dispinfo.FormSet(i).KTopWeight = 2
-            dispinfo.FormSet(i).KTopColorIndex = -4105
-            dispinfo.FormSet(i).KBottomLineStyle = 1
-            dispinfo.FormSet(i).KBottomWeight = 2
-            dispinfo.FormSet(i).KBottomColorIndex = -4105
-            dispinfo.FormSet(i).KRightLineStyle = 1
-            dispinfo.FormSet(i).KRightWeight = 2
-            dispinfo.FormSet(i).KRightColorIndex = -4105
-            dispinfo.FormSet(i).KLeftLineStyle = 1
-            dispinfo.FormSet(i).KLeftWeight = 2
-            dispinfo.FormSet(i).KLeftColorIndex = -4105
-            dispinfo.FormSet(i).KVerticalLineStyle = 1
-            dispinfo.FormSet(i).KVerticalWeight = 2
-            dispinfo.FormSet(i).KVerticalColorIndex = -4105
-            dispinfo.FormSet(i).KHorizontalLineStyle = 1
-            dispinfo.FormSet(i).KHorizontalWeight = 2
-            dispinfo.FormSet(i).KHorizontalColorIndex = -4105
-            dispinfo.FormSet(i).PColorIndex = -4142
+            dispinfo.FormSet(i).FUnderline = xlUnderlineStyleNone
+            dispinfo.FormSet(i).FColorIndex = xlColorIndexAutomatic
+            dispinfo.FormSet(i).KDownLineStyle = xlLineStyleNone
+            dispinfo.FormSet(i).KUpLineStyle = xlLineStyleNone
+            dispinfo.FormSet(i).KTopLineStyle = xlContinuous
+            dispinfo.FormSet(i).KTopWeight = xlThin
+            dispinfo.FormSet(i).KTopColorIndex = xlColorIndexAutomatic
+            dispinfo.FormSet(i).KBottomLineStyle = xlContinuous
+            dispinfo.FormSet(i).KBottomWeight = xlThin
+            dispinfo.FormSet(i).KBottomColorIndex = xlColorIndexAutomatic
+            dispinfo.FormSet(i).KRightLineStyle = xlContinuous
+            dispinfo.FormSet(i).KRightWeight = xlThin
+            dispinfo.FormSet(i).KRightColorIndex = xlColorIndexAutomatic
+            dispinfo.FormSet(i).KLeftLineStyle = xlContinuous
+            dispinfo.FormSet(i).KLeftWeight = xlThin
+            dispinfo.FormSet(i).KLeftColorIndex = xlColorIndexAutomatic
+            dispinfo.FormSet(i).KVerticalLineStyle = xlContinuous
+            dispinfo.FormSet(i).KVerticalWeight = xlThin
+            dispinfo.FormSet(i).KVerticalColorIndex = xlColorIndexAutomatic
+            dispinfo.FormSet(i).KHorizontalLineStyle = xlContinuous
+            dispinfo.FormSet(i).KHorizontalWeight = xlThin
+            dispinfo.FormSet(i).KHorizontalColorIndex = xlColorIndexAutomatic
+            dispinfo.FormSet(i).PColorIndex = xlColorIndexNone
             dispinfo.FormSet(i).PPattern = -4142
-            dispinfo.FormSet(i).PPatternColorIndex = -4142
+            dispinfo.FormSet(i).PPatternColorIndex = xlColorIndexNone
 
             ' Every entry gets IPColorIndex 15 except index 4, which is then overwritten with 48,
             ' so these two assignments must stay in this order.
@@ -363,8 +363,8 @@ Partial Public Class Document
             If IPColorIndeSwitch = 4 Then
                 dispinfo.FormSet(i).IPColorIndex = 48
             End If
-            dispinfo.FormSet(i).IPPattern = 1
-            dispinfo.FormSet(i).IPPatternColorIndex = -4105
+            dispinfo.FormSet(i).IPPattern = xlSolid
+            dispinfo.FormSet(i).IPPatternColorIndex = xlColorIndexAutomatic
 
             '<2.0> Ç±ÇÍÇ …Ç¶ÇøÇÁÇÃÇÕïœÇ»ÇÊÇ§Ç»ãCÇ™Ç∑ÇÈÇ©Ç»
             dispinfo.KetaSuu(IPColorIndeSwitch) = -1

@@ -178,7 +178,7 @@ Partial Public Class Document
             End If
             If daflg Then
                 dispinfo.FormSet(dispinfo.JigenTotal + pos + 6).TNumberFormatLocal = AppClass.cSub.GetSystemFormatLocal()
-                dispinfo.FormSet(dispinfo.JigenTotal + pos + 6).HHorizontalAlignment = -4131 'xlLeft
+                dispinfo.FormSet(dispinfo.JigenTotal + pos + 6).HHorizontalAlignment = xlLeft
                 ' Text fields swap colour index 48 to 15. The data branch swaps 15 back to 48 for
                 ' numeric fields.
                 If dispinfo.FormSet(dispinfo.JigenTotal + pos + 6).IPColorIndex = 48 Then dispinfo.FormSet(dispinfo.JigenTotal + pos + 6).IPColorIndex = 15
@@ -363,7 +363,7 @@ Partial Public Class Document
             End If
             If daflg Then
                 dispinfo.FormSet(dispinfo.JigenTotal + 64 + pos + 6).TNumberFormatLocal = AppClass.cSub.GetSystemFormatLocal()
-                dispinfo.FormSet(dispinfo.JigenTotal + 64 + pos + 6).HHorizontalAlignment = -4131 'xlLeft
+                dispinfo.FormSet(dispinfo.JigenTotal + 64 + pos + 6).HHorizontalAlignment = xlLeft
                 If dispinfo.FormSet(dispinfo.JigenTotal + 64 + pos + 6).IPColorIndex = 48 Then dispinfo.FormSet(dispinfo.JigenTotal + 64 + pos + 6).IPColorIndex = 15
                 If dworkinfo.DgJigenKind = 3 Then
                     dispinfo.SortId1(64 + pos) = dworkinfo.DgSortId2
@@ -535,7 +535,7 @@ Partial Public Class Document
                     dispinfo.KetaSuu(dworkinfo.DgJigenId - 1 + 6) = dworkinfo.DgKetaSuu
                     If dworkinfo.DgJigenKind = 3 Then
                         dispinfo.FormSet(dworkinfo.DgJigenId - 1 + 6).TNumberFormatLocal = AppClass.cSub.GetSystemFormatLocal()
-                        dispinfo.FormSet(dworkinfo.DgJigenId - 1 + 6).HHorizontalAlignment = -4131 'xlLeft
+                        dispinfo.FormSet(dworkinfo.DgJigenId - 1 + 6).HHorizontalAlignment = xlLeft
                         If dispinfo.FormSet(dworkinfo.DgJigenId - 1 + 6).IPColorIndex = 48 Then dispinfo.FormSet(dworkinfo.DgJigenId - 1 + 6).IPColorIndex = 15
                     End If
                     'from V1.5.1.16 不具合対策

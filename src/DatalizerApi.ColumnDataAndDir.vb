@@ -40,8 +40,6 @@ Partial Public Class DatalizerApi
             request = request & RS_STARTNO & cDoc.GetJDataBigenLow & System.Environment.NewLine
             request = request & RS_ROWCOUNT & AppClass.cSub.GetSystemDataLow & System.Environment.NewLine
             request = request & RS_LIKE & cDoc.GetJDataRSLike & System.Environment.NewLine
-            ' The like value is consumed by this call. It is cleared once the loop ends, so any
-            ' later call sends it empty unless it is set again.
 
             request = request & RS_SORT_FIELD & cDoc.GetJDataSortId & System.Environment.NewLine
             If (cDoc.GetJDataSort = 0) Then
@@ -62,8 +60,6 @@ Partial Public Class DatalizerApi
             Else
                 request = request & RS_WHERE & AllWhere & System.Environment.NewLine
             End If
-            ' The search id is cleared in the same way as the like value. RsColumnData2 reads the
-            ' same search id but leaves it in place.
 
             If (cDoc.GetNullDispReplace().Length <> 0) Then
                 request = request & RS_REPLACE_NULL & cDoc.GetNullDispReplace() & System.Environment.NewLine
@@ -119,6 +115,9 @@ Partial Public Class DatalizerApi
             End Try
         Loop
 
+        ' The like value and the search id are consumed by this call, so any later call sends
+        ' them empty unless they are set again. RsColumnData2 reads the same search id but leaves
+        ' it in place.
         cDoc.SetJDataRSLike("")
         cDoc.SetJDataSearchId("")
         ' This runs on every outcome, so the next call starts from row 1 unless the start row is

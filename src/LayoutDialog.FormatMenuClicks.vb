@@ -279,7 +279,6 @@ Partial Public Class LayoutDialog
     Private Sub LoadTAB()
         Dim cntDocument As Integer
         Dim obj As LayoutBase
-        Dim strTeiFileName As String
         Dim strFileId As String
         Dim TabPage As System.Windows.Forms.TabPage
 
@@ -289,7 +288,6 @@ Partial Public Class LayoutDialog
 
             obj = New LayoutBase(appclass)
 
-            strTeiFileName = appclass.GetDocument(cntDocument).GetTeiFileName
             ' This switches the current document before the tab is built. cNowDoc, read below,
             ' refers to this document.
             Call appclass.SetNowDocumentObjectFileId(appclass.GetDocument(cntDocument).GetFileId)

@@ -111,7 +111,7 @@ Partial Public Class CommonSub
         If CellNoInputCheck = True Then
             '   行名のチェック
             tmpVal = Mid(v, Bangou)
-            If Long.TryParse(tmpVal, rowNo) = False OrElse rowNo > RowCountMax Then
+            If Long.TryParse(tmpVal, rowNo) = False Or rowNo > RowCountMax Then
                 CellNoInputCheck = False
             End If
             tmpVal = Mid(v, 2, Bangou - 2)

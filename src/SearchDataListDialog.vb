@@ -266,7 +266,7 @@ Public Class SearchDataListDialog
         Dim sSearchId As String = ""
 
         '検索設定
-        If ComboBox_Shibori_Ope.SelectedIndex <> -1 AndAlso ComboBox_Shibori_Item.SelectedIndex > 0 Then
+        If ComboBox_Shibori_Ope.SelectedIndex <> -1 And ComboBox_Shibori_Item.SelectedIndex > 0 Then
 
             Dim opNo As Integer = ComboBox_Shibori_Ope.SelectedIndex + 1
             Dim KeyStr As String

@@ -613,8 +613,8 @@ Public Class ExpansionItemDialog
 
         sResult = ""
 
-        ' Codes are matched as substrings in this fixed order, so a code starting with "D" takes
-        ' the first branch. An unmatched code returns "".
+        ' Codes are checked in this fixed order: a code starting with "D" takes the first branch,
+        ' and the others are matched as substrings. An unmatched code returns "".
         If VBStrings.Left(Data, 1) = "D" Then
             iDfPosi = VBStrings.InStr(Data, "D")
             sRightA = VBStrings.Mid(Data, iDfPosi + 1)

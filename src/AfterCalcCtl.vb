@@ -717,8 +717,8 @@ Public Class AfterCalcCtl
     '数式⇒表現
     Private Function ShikiToDisplayData(ByVal Data As String) As String
 
-        ' The checks are substring matches run in order and the first hit returns. A token that
-        ' starts with "D" is read as a D token. Unmatched tokens return "".
+        ' The checks run in order and the first hit returns. A token that starts with "D" is read
+        ' as a D token; the other checks are substring matches. Unmatched tokens return "".
         Dim tmp1 As String
         Dim tmp2 As String
         Dim poss As Integer

@@ -661,8 +661,8 @@ Public Class AfterCalcCtl
     End Function
 
     ''' <summary>
-    ''' This must run before anything reads postdata. The Ratio1, Ratio2, Edit, Manual and Delete paths call
-    ''' it first.
+    ''' This must run before anything reads postdata. The Ratio1, Ratio2, Edit, Manual and Delete
+    ''' paths call it first.
     ''' </summary>
     Private Sub AfterCalcInit()
 

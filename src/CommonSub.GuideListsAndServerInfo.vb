@@ -524,8 +524,8 @@ Partial Public Class CommonSub
 
             bname = AppClass.ThisApplication.ActiveWorkbook.Name
             sname = AppClass.ThisApplication.ActiveSheet.Name
-            ' Every document shown on this book and sheet has its sort control data reset and its busy
-            ' flag cleared, because what it displayed has just been removed.
+            ' Every document shown on this book and sheet has its sort control data reset and its
+            ' busy flag cleared, because what it displayed has just been removed.
             For i = 0 To AppClass.GetDocumentCount - 1
                 dc = AppClass.GetDocument(i)
                 If bname.Equals(dc.GetDspBookName) = True Then

@@ -487,9 +487,8 @@ Partial Public Class Document
                     If GetDSearchId2(FieldCnt).Length <> 0 Then
                         ' A detail condition equal to the validated background condition is
                         ' skipped when that background condition was added, so the same
-                        ' restriction is not added twice. When the
-                        ' background check returned empty, any non-empty detail condition
-                        ' passes.
+                        ' restriction is not added twice. When the background check returned
+                        ' empty, any non-empty detail condition passes.
                         If Not GetDSearchId2(FieldCnt).Equals(TestRng) _
                                 OrElse Not (dispinfo.ShiboriCtl = 0 Or dispinfo.ShiboriCtl = 2) Then
                             '有効な詳細条件があれば追加する

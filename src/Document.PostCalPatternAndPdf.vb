@@ -159,9 +159,8 @@ Partial Public Class Document
                     End If
                 Next
                 ' Blank slots are dropped in the rebuild and the count is lowered by one when a
-                ' record was removed. Example:
-                ' removing A from "2*@/-*A*@/-*B" leaves "1*@/-*B"; removing the only record
-                ' leaves "0".
+                ' record was removed. Example: removing A from "2*@/-*A*@/-*B" leaves "1*@/-*B";
+                ' removing the only record leaves "0".
                 If kflg = True Then
                     postinfo(0) = CStr(CInt(postinfo(0)) - 1)
                 End If

@@ -604,8 +604,8 @@ Public Class FileControl
     End Function
 
     ''' <summary>
-    ''' True means the server returned a negative code or the call threw. FileCopy, FilePublicMove and FileAuthority
-    ''' follow the same rule.
+    ''' True means the server returned a negative code or the call threw. FileCopy, FilePublicMove
+    ''' and FileAuthority follow the same rule.
     ''' </summary>
     Public Function FileMove(ByVal dirID As String, ByVal fileID As String, ByVal filename As String) As Boolean
         Dim drApi As DatalizerApi = Nothing

@@ -233,8 +233,8 @@ Public Class Property_Definition_Cache_CHS
         End Get
         Set(ByVal Value As Integer)
 
-            ' 0 is accepted here, and anything above RowCountMax is rejected. Unlike the row and column
-            ' limits, this setter does not call MultiFileCheck.
+            ' 0 is accepted here, and anything above RowCountMax is rejected. Unlike the row and
+            ' column limits, this setter does not call MultiFileCheck.
             If 0 <= Value And Value <= appclass.cSub.RowCountMax Then
                 appclass.cNowDoc.SetSheetDispWaitGyo(Value)
             Else

@@ -164,8 +164,8 @@ Public Class Property_Definition_Express_ja
             Return appclass.cNowDoc.GetSheetDispWaitGyo()
         End Get
         Set(ByVal value As Integer)
-            ' Only 0 to RowCountMax is stored. Any other value shows the limit
-            ' message and leaves the stored count unchanged.
+            ' Only 0 to RowCountMax is stored. Any other value shows the limit message and leaves
+            ' the stored count unchanged.
             If 0 <= value And value <= appclass.cSub.RowCountMax Then
                 appclass.cNowDoc.SetSheetDispWaitGyo(value)
             Else

@@ -82,8 +82,8 @@ Public Class XMLParser
         Dim nList As XmlNodeList
         Dim ReturnLine As String = ""
 
-        ' Each element child of the first tagname element becomes one line, holding the values of the
-        ' comma-separated AttributeName entries in the order asked. For "id,name" and children
+        ' Each element child of the first tagname element becomes one line, holding the values of
+        ' the comma-separated AttributeName entries in the order asked. For "id,name" and children
         ' <r id="1" name="a"/><r id="2"/> the lines are "1*@/-*a" and "2*@/-*", each ending in
         ' vbNewLine.
         node = getTargetNode(tagname, 0)

@@ -200,7 +200,7 @@ Partial Public Class CommonSub
 
         Try
             If filename.Length <> 0 Then
-                AppClass.ThisApplication.Workbooks(filename).Close(CType(False, Boolean))
+                AppClass.ThisApplication.Workbooks(filename).Close(False)
                 File.Delete(filefullpath) ' Bug#114対応
                 filename = ""
                 filefullpath = ""

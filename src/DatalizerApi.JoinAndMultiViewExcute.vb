@@ -58,7 +58,7 @@ Partial Public Class DatalizerApi
         execCnt = 0
         For i = 0 To AppClass.cMDoc.GetMultiInfoFileListCount - 1
             mfi = AppClass.cMDoc.GetMultiInfoFileList(i)
-            If mfi.Execute.Equals(CStr(1)) Then
+            If mfi.Execute.Equals("1") Then
                 For j = 0 To AppClass.GetDocumentCount - 1
                     ' The slot is filled with each candidate in turn and cleared again when the
                     ' file id does not match. It stays Nothing when no open document matches the
@@ -331,7 +331,7 @@ Partial Public Class DatalizerApi
         execCnt = 0
         For i = 0 To AppClass.cMDoc.GetMultiInfoFileListCount - 1
             mfi = AppClass.cMDoc.GetMultiInfoFileList(i)
-            If mfi.Execute.Equals(CStr(1)) Then
+            If mfi.Execute.Equals("1") Then
                 For j = 0 To AppClass.GetDocumentCount - 1
                     dObj(i) = AppClass.GetDocument(j)
                     If mfi.FileName.Equals(dObj(i).GetFileId) Then
@@ -585,7 +585,7 @@ Partial Public Class DatalizerApi
         ' one entry, or none, matches an open document.
         For i = 0 To AppClass.cMDoc.GetMultiInfoFileListCount - 1
             mfi = AppClass.cMDoc.GetMultiInfoFileList(i)
-            If mfi.Execute.Equals(CStr(1)) Then
+            If mfi.Execute.Equals("1") Then
                 For j = 0 To AppClass.GetDocumentCount - 1
                     dObj(i) = AppClass.GetDocument(j)
                     If mfi.FileName.Equals(dObj(i).GetFileId) Then

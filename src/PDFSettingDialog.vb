@@ -108,7 +108,7 @@ Public Class PDFSettingDialog
       ' whose name matches supplies the code. Sheet "1" is the MDI guide and "2" the DBI guide.
       Select Case PropertyDescriptor.Name
         Case "PdfMDITemplate"
-          strSheet = CStr(1)
+          strSheet = "1"
           For iLoop = 0 To appclass.cSub.GuidePtnPdfMdiList.Count - 1
             If appclass.cSub.GuidePtnPdfMdiList(iLoop).ToString().Length > 0 Then
               strpara = Split(CStr(appclass.cSub.GuidePtnPdfMdiList(iLoop)), "*@/-*")
@@ -121,7 +121,7 @@ Public Class PDFSettingDialog
             End If
           Next
         Case "PdfDBITemplate"
-          strSheet = CStr(2)
+          strSheet = "2"
           For iLoop = 0 To appclass.cSub.GuidePtnPdfDbiList.Count - 1
             If appclass.cSub.GuidePtnPdfDbiList(iLoop).ToString().Length > 0 Then
               strpara = Split(CStr(appclass.cSub.GuidePtnPdfDbiList(iLoop)), "*@/-*")

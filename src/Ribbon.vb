@@ -514,7 +514,7 @@ Public Class Ribbon
         Dim sRet As String = String.Empty
         Select Case control.Id
             Case "dropDown_Filename"
-                sRet = CStr(0)
+                sRet = "0"
         End Select
         Return sRet
     End Function

@@ -43,7 +43,7 @@ Public Class SearchPatternNameDialog
         Else
             Jyoutai = 0
         End If
-        ret = cApi.RsSearchPatternEx(3, CStr(1), searchwher, val, Jyoutai, 0)
+        ret = cApi.RsSearchPatternEx(3, "1", searchwher, val, Jyoutai, 0)
         ' Only an empty return counts as saved; any other return leaves the dialog open with no
         ' message.
         If ret.Length < 1 Then

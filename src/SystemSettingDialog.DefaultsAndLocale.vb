@@ -41,7 +41,7 @@ Partial Public Class SystemSettingDialog
         ' TrackBar.Value throws an ArgumentOutOfRangeException outside Minimum to Maximum, so the
         ' bar's Maximum must be at least 100. The text box below is given the same number so both
         ' show the default.
-        Display_TrackBar_Opacity.Value = CInt("100")
+        Display_TrackBar_Opacity.Value = 100
         Display_TextBox_Opacity.Text = "100"
         ' The colour list must hold at least one item, otherwise this assignment throws.
         Display_ComboBox_Color.SelectedIndex = 0

@@ -296,13 +296,13 @@ Partial Public Class SystemSettingDialog
                     Me.Total_ComboBox_Zoom.Text = CStr(ck) & "%"
                 Else
                     MsgBox(cSub.GetDrsumString("MSG_167"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, cSub.GetDrsumString("MSG_000"))
-                    Me.Total_ComboBox_Zoom.Text = CStr(100) & "%"
+                    Me.Total_ComboBox_Zoom.Text = "100%"
                 End If
             Else
-                Me.Total_ComboBox_Zoom.Text = CStr(100) & "%"
+                Me.Total_ComboBox_Zoom.Text = "100%"
             End If
         Catch ex As Exception
-            Me.Total_ComboBox_Zoom.Text = CStr(100) & "%"
+            Me.Total_ComboBox_Zoom.Text = "100%"
         End Try
     End Sub
 
@@ -331,13 +331,13 @@ Partial Public Class SystemSettingDialog
                         Me.Total_ComboBox_Zoom.Text = CStr(ck) & "%"
                     Else
                         MsgBox(cSub.GetDrsumString("MSG_167"), MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, cSub.GetDrsumString("MSG_000"))
-                        Me.Total_ComboBox_Zoom.Text = CStr(100) & "%"
+                        Me.Total_ComboBox_Zoom.Text = "100%"
                     End If
                 Else
-                    Me.Total_ComboBox_Zoom.Text = CStr(100) & "%"
+                    Me.Total_ComboBox_Zoom.Text = "100%"
                 End If
             Catch ex As Exception
-                Me.Total_ComboBox_Zoom.Text = CStr(100) & "%"
+                Me.Total_ComboBox_Zoom.Text = "100%"
             End Try
         Else
             Exit Sub
@@ -460,9 +460,9 @@ Partial Public Class SystemSettingDialog
         ' This loop only enables buttons and never disables them.
         For Each locW In localCheck
             Select Case locW
-                Case CStr(1041)
+                Case "1041"
                     Me.Language_RadioButton_Japanese.Enabled = True
-                Case CStr(2052)
+                Case "2052"
                     Me.Language_RadioButton_Chinese.Enabled = True
                 ' Any entry other than 1041 or 2052 enables English.
                 Case Else
@@ -502,11 +502,11 @@ Partial Public Class SystemSettingDialog
     Private Sub Save_LanguagePage()
         Dim canno As Integer
         If Me.Language_RadioButton_Japanese.Checked = True Then
-            canno = CInt("1041")
+            canno = 1041
         ElseIf Me.Language_RadioButton_Chinese.Checked = True Then
-            canno = CInt("2052")
+            canno = 2052
         Else
-            canno = CInt("1033")
+            canno = 1033
         End If
         ' The language is applied through cmdutil.Locale rather than written to cClientSettings
         ' here.

@@ -344,9 +344,9 @@ Partial Public Class FileSelectDialog
         ' If the current folder ID contains the private folder ID, the private side is rebuilt
         ' with 1. Otherwise the public side is rebuilt with 0.
         If VBStrings.InStr(Me.TextBox_DirID.Text, comPrivateID) > 0 Then
-            Call InitGeneration(1)
+            Call InitGeneration(OBJ_TYPE_PRIVATE)
         Else
-            Call InitGeneration(0)
+            Call InitGeneration(OBJ_TYPE_PUBLIC)
         End If
 
     End Sub
@@ -380,9 +380,9 @@ Partial Public Class FileSelectDialog
         ' This refreshes whichever tree holds the current folder, the same way as after the public
         ' toggle.
         If VBStrings.InStr(Me.TextBox_DirID.Text, comPrivateID) > 0 Then
-            Call InitGeneration(1)
+            Call InitGeneration(OBJ_TYPE_PRIVATE)
         Else
-            Call InitGeneration(0)
+            Call InitGeneration(OBJ_TYPE_PUBLIC)
         End If
 
     End Sub
@@ -551,7 +551,7 @@ Partial Public Class FileSelectDialog
         e.Node.Text = e.Label
 
         '   ステータスバー更新
-        Call SetStatusbarValue(0, e.Node)
+        Call SetStatusbarValue(OBJ_TYPE_PUBLIC, e.Node)
 
     End Sub
 
@@ -567,7 +567,7 @@ Partial Public Class FileSelectDialog
         Call SetListViewSorter()
 
         ' 保存タイプの時
-        If comType = 0 OrElse comType = 2 Then
+        If comType = GROUP_APPROPRIATE_FILE OrElse comType = GROUP_DEPOSIT_FILE Then
             ' 資料の定義名称と資料ID,説明文を空にする
             Me.TextBox_DefinitionName.Clear()
             ' For save (0) and search (2) the entered definition name, file ID and explanation are
@@ -584,7 +584,7 @@ Partial Public Class FileSelectDialog
         Call fileCtrl.CreateDirectoryFileList1(Me, Me.TreeView_Public, Me.ListView1, e.Node, comType, comMulti, comMode)
 
         ' ステータスバー更新（ディレクトリ作成）
-        Call SetStatusbarValue(0, e.Node)
+        Call SetStatusbarValue(OBJ_TYPE_PUBLIC, e.Node)
     End Sub
 
     ''' <summary>

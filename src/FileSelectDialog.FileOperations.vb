@@ -142,7 +142,7 @@ Partial Public Class FileSelectDialog
             ' comType selects the command: 0 open, 1 save, 2 run.
             Select Case comType
                 'ファイルオープン
-                Case 0
+                Case GROUP_APPROPRIATE_FILE
                     ' Field 5 equal to "1" marks a linked multi-file definition.
                     ' TextBox_FileID.Tag must hold at least six fields.
                     If (tagStr(5) = "1") Then
@@ -153,7 +153,7 @@ Partial Public Class FileSelectDialog
                     End If
 
                     'ファイルセーブ
-                Case 1
+                Case ADD_NEW_FILE
                     If (comMulti = True) Then
                         'マルチファイルモードでセーブ
                         bRet = FileSaveMaruti2()
@@ -162,7 +162,7 @@ Partial Public Class FileSelectDialog
                     End If
 
                     'ファイル実行
-                Case 2
+                Case GROUP_DEPOSIT_FILE
                     ' comMode 2 sends output to the browser. The form is hidden first and shown
                     ' again below if the run fails.
                     If (comMode = 2) Then
@@ -610,7 +610,7 @@ Partial Public Class FileSelectDialog
     Private Sub InitGeneration(ByVal id As Integer)
         Dim item As TreeNode
         Dim tree As TreeView
-        If (id = 0) Then
+        If (id = OBJ_TYPE_PUBLIC) Then
             tree = Me.TreeView_Public
         Else
             tree = Me.TreeView_Private
@@ -856,7 +856,7 @@ Partial Public Class FileSelectDialog
         ' Paste into the public tree (id 0) accepts anything cut or copied from the public tree.
         ' From the private tree it accepts copies, and cuts only when no multi-file definition is
         ' among them.
-        If (id = 0) Then
+        If (id = OBJ_TYPE_PUBLIC) Then
             If ("0").Equals(GetCopyAreaa()(2)) Then ret = True
             If ("1").Equals(GetCopyAreaa()(2)) Then
                 If ("CUT").Equals(GetCopyAreaa()(1)) Then

@@ -108,7 +108,7 @@ Partial Public Class FileSelectDialog
         Dim l_DirName As String = ""
 
         '定義保存ダイアログから起動された場合
-        If comType = 1 Then
+        If comType = ADD_NEW_FILE Then
             l_DirName = appclass.cNowDoc.GetTeiFilePath
         Else
             If cClientSettings.Instance.UserDirectorySave = 1 Then
@@ -132,7 +132,7 @@ Partial Public Class FileSelectDialog
                     ' expanded public root.
                     l_notFound = True
                 'PrivateTreeに追加されているかどうか
-                ElseIf appclass.cSub.GetDatalizerSystemPara(1) = True Then
+                ElseIf appclass.cSub.GetDatalizerSystemPara(APPLIC_INI_PARAFLAG_1) = True Then
                     l_tv = TreeView_Private
                     l_rootname = appclass.cSub.PassUserID + ":/"
 
@@ -178,7 +178,7 @@ Partial Public Class FileSelectDialog
 
     Private Sub TextBox_DefinitionName_TextChanged(sender As Object, e As EventArgs) Handles TextBox_DefinitionName.TextChanged
         '定義フォルダ
-        If comType = 1 Then
+        If comType = ADD_NEW_FILE Then
             If ListView1.SelectedItems.Count > 0 Then
                 ' Typing a name that differs from the selected item deselects it. The save then
                 ' resolves the ID by title instead of using that item.

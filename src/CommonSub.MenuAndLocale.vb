@@ -497,7 +497,7 @@ Partial Public Class CommonSub
                         AppClass.propClass0 = New Property_Definition_Express_ja(AppClass)
                         AppClass.propClass3 = New Property_Summary_Express_ja(AppClass)
                     Else
-                        If AppClass.cSub.GetDatalizerSystemPara(2) Then
+                        If AppClass.cSub.GetDatalizerSystemPara(APPLIC_INI_PARAFLAG_2) Then
                             AppClass.propClass0 = New Property_Definition_Cache_ja(AppClass)
                         Else
                             AppClass.propClass0 = New Property_Definition_ja(AppClass)
@@ -514,7 +514,7 @@ Partial Public Class CommonSub
                         AppClass.propClass0 = New Property_Definition_Express_CHS(AppClass)
                         AppClass.propClass3 = New Property_Summary_Express_CHS(AppClass)
                     Else
-                        If AppClass.cSub.GetDatalizerSystemPara(2) Then
+                        If AppClass.cSub.GetDatalizerSystemPara(APPLIC_INI_PARAFLAG_2) Then
                             AppClass.propClass0 = New Property_Definition_Cache_CHS(AppClass)
                         Else
                             AppClass.propClass0 = New Property_Definition_CHS(AppClass)
@@ -533,7 +533,7 @@ Partial Public Class CommonSub
                         AppClass.propClass0 = New Property_Definition_Express(AppClass)
                         AppClass.propClass3 = New Property_Summary_Express(AppClass)
                     Else
-                        If AppClass.cSub.GetDatalizerSystemPara(2) Then
+                        If AppClass.cSub.GetDatalizerSystemPara(APPLIC_INI_PARAFLAG_2) Then
                             AppClass.propClass0 = New Property_Definition_Cache(AppClass)
                         Else
                             AppClass.propClass0 = New Property_Definition(AppClass)

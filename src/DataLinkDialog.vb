@@ -44,7 +44,7 @@ Public Class DataLinkDialog
 
         ' When cache controls are hidden, Cache_No stays checked from the designer, so links save
         ' with cache "0".
-        If appclass.cSub.GetDatalizerSystemPara(2) = False Then
+        If appclass.cSub.GetDatalizerSystemPara(APPLIC_INI_PARAFLAG_2) = False Then
             Label11.Visible = False
             RadioButton_Cache_Yes.Visible = False
             RadioButton_Cache_No.Visible = False

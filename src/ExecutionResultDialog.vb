@@ -33,7 +33,7 @@ Public Class ExecutionResultDialog
             Me.Label_Cache.Visible = False
         Else
             '帳票モード共通エレメントの表示
-            If appclass.cSub.GetDatalizerSystemPara(2) = False Then
+            If appclass.cSub.GetDatalizerSystemPara(APPLIC_INI_PARAFLAG_2) = False Then
                 Me.Label6.Visible = False
                 Me.Label_Cache.Visible = False
             End If

@@ -42,7 +42,7 @@ Partial Public Class LayoutBase
             Me.Button_CacheClear.Visible = False
             Me.ContextStrip_Layout_WebFormat.Visible = False
         Else
-            If (appclass.cSub.GetDatalizerSystemPara(2) = False) Then   'キャッシュ設定がされていない？
+            If (appclass.cSub.GetDatalizerSystemPara(APPLIC_INI_PARAFLAG_2) = False) Then   'キャッシュ設定がされていない？
                 Me.Button_CacheClear.Visible = False
             End If
 

@@ -254,7 +254,7 @@ Partial Public Class Document
                 .FormSet(ix).PPatternColorIndex = XlColorIndex.xlColorIndexNone
                 .FormSet(ix).IPColorIndex = 15
                 If ii = 4 Then .FormSet(ix).IPColorIndex = 48
-                .FormSet(ix).IPPattern = 1
+                .FormSet(ix).IPPattern = xlSolid
                 .FormSet(ix).IPPatternColorIndex = XlColorIndex.xlColorIndexAutomatic
                 .KetaSuu(ii) = -1
             Next

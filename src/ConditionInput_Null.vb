@@ -50,8 +50,7 @@ Public Class ConditionInput_Null
     ' 条件文字列取得
     Public Function Data() As String
         ' Always returns the same marker; columnId plays no part in it.
-        Dim cnds As String = "/@*null*-/"
-        Return cnds
+        Return "/@*null*-/"
     End Function
 
 #End Region

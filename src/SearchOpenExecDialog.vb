@@ -371,8 +371,7 @@ Public Class SearchOpenExecDialog
     End Sub
 
     Private Function GetSearchNodeTag(ByVal nd As TreeNode) As String()
-        Dim resdata As String() = Split(CStr(nd.Tag), "*@/-*-*")
-        Return resdata
+        Return Split(CStr(nd.Tag), "*@/-*-*")
     End Function
 
     Private Sub SetSearchDocument()

@@ -87,7 +87,7 @@ Partial Public Class SheetDisplay
 
                         ' The arguments are CInt expressions, so even a ByRef parameter cannot
                         ' change StartRow or StartCol.
-                        CellOffset(CInt(StartRow), CInt(StartCol))
+                        CellOffset(StartRow, StartCol)
 
                         vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(StartRow, StartCol)
 
@@ -98,7 +98,7 @@ Partial Public Class SheetDisplay
 
                         'ベース行「」項目名セル
 
-                        CellOffset(CInt(StartRow), CInt(StartCol))
+                        CellOffset(StartRow, StartCol)
 
                         vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(StartRow, StartCol)
 
@@ -132,12 +132,12 @@ Partial Public Class SheetDisplay
                             ' On cancel the sub returns at once. Merges already made stay, and a
                             ' run still open is not merged.
                             If DisplayCancelPro() Then Exit Sub
-                            CellOffset(CInt(DspRows), CInt(StartCol))
+                            CellOffset(DspRows, StartCol)
 
 
                             vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(DspRows, StartCol)
 
-                            CellOffset(CInt(DspRows), CInt(StartCol))
+                            CellOffset(DspRows, StartCol)
 
                             ' With no parent level vCell2 stays the current cell, and the parent
                             ' checks are skipped while KcStartRow is 1.
@@ -147,7 +147,7 @@ Partial Public Class SheetDisplay
 
                                 vCell2 = Nothing
 
-                                CellOffset(CInt(DspRows), CInt(KcStartRow - 1))
+                                CellOffset(DspRows, KcStartRow - 1)
 
                                 vCell2 = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(DspRows, KcStartRow - 1)
 
@@ -159,7 +159,7 @@ Partial Public Class SheetDisplay
                                 vCell2 = Nothing
                                 vOldCell = Nothing
 
-                                CellOffset(CInt(DspRows), CInt(KcStartRow - 1))
+                                CellOffset(DspRows, KcStartRow - 1)
 
                                 vOldCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(DspRows, KcStartRow - 1)
                                 vOldCell = vOldCell.MergeArea
@@ -362,7 +362,7 @@ Partial Public Class SheetDisplay
 
                         StartCol = KcStartCol
 
-                        CellOffset(CInt(StartRow), CInt(StartCol))
+                        CellOffset(StartRow, StartCol)
 
 
                         vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(StartRow, StartCol)
@@ -371,7 +371,7 @@ Partial Public Class SheetDisplay
                         vOldText = OldText
 
                         'ベース行「」項目名セル
-                        CellOffset(CInt(StartRow), CInt(StartCol))
+                        CellOffset(StartRow, StartCol)
 
 
                         vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(StartRow, StartCol)
@@ -381,7 +381,7 @@ Partial Public Class SheetDisplay
 
                             ' KcStartCol - 1 here names the same column as KcStartRow - 1 in the
                             ' forward branch, because both counters hold the same value.
-                            CellOffset(CInt(StartRow), CInt(KcStartCol - 1))
+                            CellOffset(StartRow, KcStartCol - 1)
 
 
                             vCell2 = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(StartRow, KcStartCol - 1)
@@ -408,11 +408,11 @@ Partial Public Class SheetDisplay
 
                             '中止処理
                             If DisplayCancelPro() Then Exit Sub
-                            CellOffset(CInt(DspRows), CInt(StartCol))
+                            CellOffset(DspRows, StartCol)
 
                             vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(DspRows, StartCol)
 
-                            CellOffset(CInt(DspRows), CInt(StartCol))
+                            CellOffset(DspRows, StartCol)
 
 
                             vCell2 = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(DspRows, StartCol)
@@ -594,7 +594,7 @@ PROCBREAK:
                         Else
                             StartCol = DocClass.GetJigenJituDispSuu(1) + 1 + 1
                         End If
-                        CellOffset(CInt(KcStartRow), CInt(StartCol))
+                        CellOffset(KcStartRow, StartCol)
 
                         vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartRow, StartCol)
 
@@ -602,12 +602,12 @@ PROCBREAK:
                         vOldText = OldText
 
                         'ベース行「」項目名セル
-                        CellOffset(CInt(KcStartRow), CInt(StartCol))
+                        CellOffset(KcStartRow, StartCol)
 
                         vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartRow, StartCol)
 
                         If KcStartCol <> 1 Then
-                            CellOffset(CInt(KcStartCol - 1), CInt(StartCol))
+                            CellOffset(KcStartCol - 1, StartCol)
 
                             vCell2 = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartCol - 1, StartCol)
 
@@ -632,16 +632,16 @@ PROCBREAK:
 
                             '中止処理
                             If DisplayCancelPro() Then Exit Sub
-                            CellOffset(CInt(KcStartRow), CInt(DspCols))
+                            CellOffset(KcStartRow, DspCols)
                             vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartRow, DspCols)
 
-                            CellOffset(CInt(KcStartRow), CInt(DspCols))
+                            CellOffset(KcStartRow, DspCols)
                             vCell2 = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartRow, DspCols)
 
                             If KcStartCol <> 1 Then
 
                                 vCell2 = Nothing
-                                CellOffset(CInt(KcStartCol - 1), CInt(DspCols))
+                                CellOffset(KcStartCol - 1, DspCols)
                                 vCell2 = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartCol - 1, DspCols)
                                 vCell2 = vCell2.MergeArea
                                 MergeAdd = vCell2.Address(False, False, Excel.XlReferenceStyle.xlA1)
@@ -650,7 +650,7 @@ PROCBREAK:
 
                                 vCell2 = Nothing
                                 vOldCell = Nothing
-                                CellOffset(CInt(KcStartCol - 1), CInt(DspCols))
+                                CellOffset(KcStartCol - 1, DspCols)
                                 vOldCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartCol - 1, DspCols)
                                 vOldCell = vOldCell.MergeArea
                                 vOldCell = ThisApplication.ActiveSheet.Range(PreKoumokuAdd(0))
@@ -798,7 +798,7 @@ PROCBREAK:
                             StartCol = DocClass.GetJigenJituDispSuu(1) + 1 + 1
                         End If
 
-                        CellOffset(CInt(KcStartRow), CInt(StartCol))
+                        CellOffset(KcStartRow, StartCol)
                         vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartRow, StartCol)
 
                         OldText = vCell.Text
@@ -806,12 +806,12 @@ PROCBREAK:
 
                         'ベース行「」項目名セル
 
-                        CellOffset(CInt(KcStartRow), CInt(StartCol))
+                        CellOffset(KcStartRow, StartCol)
                         vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartRow, StartCol)
 
                         If KcStartCol <> 1 Then
 
-                            CellOffset(CInt(KcStartCol - 1), CInt(StartCol))
+                            CellOffset(KcStartCol - 1, StartCol)
                             vCell2 = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartCol - 1, StartCol)
 
 
@@ -838,13 +838,13 @@ PROCBREAK:
                             If DisplayCancelPro() Then Exit Sub
                             vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartRow, DspCols)
 
-                            CellOffset(CInt(KcStartRow), CInt(DspCols))
+                            CellOffset(KcStartRow, DspCols)
                             vCell2 = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartRow, DspCols)
 
                             If KcStartCol <> 1 Then
                                 vCell2 = Nothing
 
-                                CellOffset(CInt(KcStartCol - 1), CInt(DspCols))
+                                CellOffset(KcStartCol - 1, DspCols)
                                 vCell2 = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartCol - 1, DspCols)
 
 
@@ -856,7 +856,7 @@ PROCBREAK:
                                 vCell2 = Nothing
                                 vOldCell = Nothing
 
-                                CellOffset(CInt(KcStartCol - 1), CInt(DspCols))
+                                CellOffset(KcStartCol - 1, DspCols)
                                 vOldCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(KcStartCol - 1, DspCols)
 
                                 vOldCell = vOldCell.MergeArea

@@ -1143,7 +1143,7 @@ Public Class AddinDatalizerClass
 
         ' LoginStatus 2 is the only state in which shutdown logs out. Both branches then remove
         ' the menu only when GetExcelVersion returns 0, set LoginStatus to -1 and dispose cSub.
-        If cSub.LoginStatus = 2 Then
+        If cSub.LoginStatus = DrsumLoginStatus.Login Then
             frmUtility.AllFormClose(1)
 
             ' Forms are closed before logout, and the API object is disposed straight after its
@@ -1181,7 +1181,7 @@ Public Class AddinDatalizerClass
     Public Sub ThisWorkbook_SheetSelectionChange(ByVal Sh As Object, ByVal Target As excel.Range)
         ' Sheet events are handled only when LoginStatus is 2 and RunSheetUpdate is 0. Otherwise
         ' they are ignored.
-        If cSub.LoginStatus = 2 And cSub.RunSheetUpdate = 0 Then
+        If cSub.LoginStatus = DrsumLoginStatus.Login And cSub.RunSheetUpdate = 0 Then
             'drillpatterndialogが開いていれば、選択範囲をtextboxに入れ込む
             If frmDrillThrough IsNot Nothing Then
                 If (cNowDoc.GetDspBookName.Equals(ThisApplication.ActiveWorkbook.Name)) And (cNowDoc.GetDspSheetName.Equals(ThisApplication.ActiveSheet.name)) Then
@@ -1202,7 +1202,7 @@ Public Class AddinDatalizerClass
     End Sub
 
     Public Sub ThisWorkbook_SheetChange(ByVal Sh As Object, ByVal Target As excel.Range)
-        If cSub.LoginStatus = 2 And cSub.RunSheetUpdate = 0 Then
+        If cSub.LoginStatus = DrsumLoginStatus.Login And cSub.RunSheetUpdate = 0 Then
             cEvent = New WorkBookEvent(Me, cNowDoc)
             cEvent.App_SheetChange(Sh, Target)
             cEvent.Dispose()
@@ -1212,7 +1212,7 @@ Public Class AddinDatalizerClass
 
 
     Public Sub ThisWorkbook_SheetBeforeRightClick(ByVal Sh As Object, ByVal Target As excel.Range, ByRef Cancel As Boolean)
-        If cSub.LoginStatus = 2 And cSub.RunSheetUpdate = 0 Then
+        If cSub.LoginStatus = DrsumLoginStatus.Login And cSub.RunSheetUpdate = 0 Then
             If frmDrillThrough Is Nothing Then
 
                 cEvent = New WorkBookEvent(Me, cNowDoc)
@@ -1228,7 +1228,7 @@ Public Class AddinDatalizerClass
     End Sub
 
     Public Sub ThisWorkbook_SheetBeforeDoubleClick(ByVal Sh As Object, ByVal Target As excel.Range, ByRef Cancel As Boolean)
-        If cSub.LoginStatus = 2 And cSub.RunSheetUpdate = 0 Then
+        If cSub.LoginStatus = DrsumLoginStatus.Login And cSub.RunSheetUpdate = 0 Then
             If frmDrillThrough Is Nothing Then
                 cEvent = New WorkBookEvent(Me, cNowDoc)
                 ' Mirrors the right-click handler: when ClickStatus is 0, the right-click result
@@ -1244,7 +1244,7 @@ Public Class AddinDatalizerClass
     End Sub
 
     Public Sub ThisWorkbook_SheetActivate(ByVal Sh As Object)
-        If cSub.LoginStatus = 2 And cSub.RunSheetUpdate = 0 Then
+        If cSub.LoginStatus = DrsumLoginStatus.Login And cSub.RunSheetUpdate = 0 Then
             cEvent = New WorkBookEvent(Me, cNowDoc)
             cEvent.App_SheetActivate(Sh)
             cEvent.Dispose()

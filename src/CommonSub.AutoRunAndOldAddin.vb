@@ -89,7 +89,7 @@ Partial Public Class CommonSub : Implements IDisposable
                 ' The property is read again after login, and the documents run only when
                 ' cmLoginStatus is 2.
                 If GetCustomDocumentEx("DsmAutoRun").Equals("1") Then
-                    If cmLoginStatus = 2 Then
+                    If cmLoginStatus = DrsumLoginStatus.Login Then
                         AppClass.cMDoc.MultiDocumentAutoRun()
                         loginFlg = True
                         nowdoc = AppClass.cNowDoc

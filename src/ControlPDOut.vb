@@ -269,7 +269,7 @@ Partial Class CommonSub
         GetConnectServerInfo = ""
         ' Text is produced only when cmLoginStatus is 2, otherwise the result is "". With edition
         ' 0 it reads "Datalizer Express Server Ver" followed by cmApiUseVersion.
-        If cmLoginStatus = 2 Then
+        If cmLoginStatus = DrsumLoginStatus.Login Then
             GetConnectServerInfo = "Datalizer"
             If cmDatalizerServerEdition = 0 Then
                 GetConnectServerInfo = GetConnectServerInfo & " Express"

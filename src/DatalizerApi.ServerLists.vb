@@ -29,7 +29,7 @@ Partial Public Class DatalizerApi
 		Cursor.Current = Cursors.WaitCursor
 
 		ret = 0
-		If AppClass.cSub.LoginStatus = 2 Then
+		If AppClass.cSub.LoginStatus = DrsumLoginStatus.Login Then
 			ApiRcnt = 0	' 20120712Debug RsLogout 20120624 Debug
 ' When RsApiErrorMsgDisplay returns True, the request is rebuilt and sent again. ApiRcnt is reset
 ' only once, before this label, not on each retry.

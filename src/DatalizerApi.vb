@@ -639,7 +639,7 @@ Partial Public Class DatalizerApi
                     err = "P0040"
                 End If
             Else
-                AppClass.cSub.LoginStatus = 2
+                AppClass.cSub.LoginStatus = DrsumLoginStatus.Login
             End If
 
             '１）シートの表示・非表示状態の復元（非表示の場合）

@@ -417,7 +417,7 @@ DCondCopy_Click_End:
     End Sub
     Public Sub App_SheetChange(ByVal Sh As Object, ByVal Target As Microsoft.Office.Interop.Excel.Range) '[Change]シートイベント対応ルーチン
         Try
-            If Me.AppClass.cSub.LoginStatus = 2 Then      'ログイン済なら実行
+            If Me.AppClass.cSub.LoginStatus = DrsumLoginStatus.Login Then      'ログイン済なら実行
                 ' Re-entry guard: while this handler is running, any nested Change event returns
                 ' here. The flag must be cleared on every exit path, including the Catch below, or
                 ' all later changes would be ignored.
@@ -567,7 +567,7 @@ DCondCopy_Click_End:
                 End If
                 Me.DocClass.SetShChEvent(False)                               '[Change]イベント動作中フラグリセット
                 Me.DocClass.SetSheetBusy(False)
-            End If                                          'end of If Me.AppClass.cSub.LoginStatus = 2 Then
+            End If                                          'end of If Me.AppClass.cSub.LoginStatus = DrsumLoginStatus.Login Then
         Catch ex As Exception
             MsgBox(AppClass.cSub.GetDrsumString("MSG_035") & Environment.NewLine & AppClass.cSub.GetDrsumString("MSG_027") _
                                                 , MsgBoxStyle.Exclamation, AppClass.cSub.GetDrsumString("MSG_000"))

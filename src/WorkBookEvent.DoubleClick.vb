@@ -99,7 +99,7 @@ Partial Public Class WorkBookEvent
 
         Try
 
-            If (AppClass.cSub.LoginStatus <> 2) Then
+            If (AppClass.cSub.LoginStatus <> DrsumLoginStatus.Login) Then
                 Return bReturnCode
             End If
 

@@ -39,7 +39,7 @@ Partial Public Class WorkBookEvent
         AppClass.ClickStatus = 0
 
         Try
-            If AppClass.cSub.LoginStatus <> 2 Then Exit Function
+            If AppClass.cSub.LoginStatus <> DrsumLoginStatus.Login Then Exit Function
             ' The flag set below stays on while a click is being handled, so a second click that
             ' arrives meanwhile leaves at once and returns False.
             If DocClass.GetShDfDbEvent Then Exit Function

@@ -219,7 +219,7 @@ Namespace Microsoft.Office.Interop.Excel
                 Case "Font.Size" : Return App.StandardFontSize
                 Case "Font.FontStyle" : Return App.RegularStyle
                 Case "Font.Underline", "LineStyle", "Pattern" : Return -4142
-                Case "ColorIndex", "Font.ColorIndex", "PatternColorIndex" : Return If(key.StartsWith("Interior.ColorIndex"), -4142, -4105)
+                Case "ColorIndex", "Font.ColorIndex", "PatternColorIndex" : Return If(key.StartsWith("Interior.ColorIndex"), CInt(XlColorIndex.xlColorIndexNone), CInt(XlColorIndex.xlColorIndexAutomatic))
                 Case "Weight" : Return CInt(XlBorderWeight.xlThin)
                 Case "HorizontalAlignment" : Return CInt(XlHAlign.xlHAlignGeneral)
                 Case "VerticalAlignment" : Return CInt(Constants.xlBottom)

@@ -166,14 +166,14 @@ Namespace Microsoft.Office.Interop.Excel
         Protected Overrides Sub SetP(name As String, value As Object)
             Dim r1 = Rng.R1, c1 = Rng.C1, r2 = Rng.R2, c2 = Rng.C2
             Select Case Index
-                Case 7 : Put(7, name, value, {r1, c1, r2, c1})
-                Case 10 : Put(10, name, value, {r1, c2, r2, c2})
-                Case 8 : Put(8, name, value, {r1, c1, r1, c2})
-                Case 9 : Put(9, name, value, {r2, c1, r2, c2})
-                Case 11
-                    If c2 > c1 Then Put(10, name, value, {r1, c1, r2, c2 - 1}) : Put(7, name, value, {r1, c1 + 1, r2, c2})
-                Case 12
-                    If r2 > r1 Then Put(9, name, value, {r1, c1, r2 - 1, c2}) : Put(8, name, value, {r1 + 1, c1, r2, c2})
+                Case XlBordersIndex.xlEdgeLeft : Put(XlBordersIndex.xlEdgeLeft, name, value, {r1, c1, r2, c1})
+                Case XlBordersIndex.xlEdgeRight : Put(XlBordersIndex.xlEdgeRight, name, value, {r1, c2, r2, c2})
+                Case XlBordersIndex.xlEdgeTop : Put(XlBordersIndex.xlEdgeTop, name, value, {r1, c1, r1, c2})
+                Case XlBordersIndex.xlEdgeBottom : Put(XlBordersIndex.xlEdgeBottom, name, value, {r2, c1, r2, c2})
+                Case XlBordersIndex.xlInsideVertical
+                    If c2 > c1 Then Put(XlBordersIndex.xlEdgeRight, name, value, {r1, c1, r2, c2 - 1}) : Put(XlBordersIndex.xlEdgeLeft, name, value, {r1, c1 + 1, r2, c2})
+                Case XlBordersIndex.xlInsideHorizontal
+                    If r2 > r1 Then Put(XlBordersIndex.xlEdgeBottom, name, value, {r1, c1, r2 - 1, c2}) : Put(XlBordersIndex.xlEdgeTop, name, value, {r1 + 1, c1, r2, c2})
                 Case Else : Put(Index, name, value, Rng.Area)
             End Select
         End Sub
@@ -184,10 +184,10 @@ Namespace Microsoft.Office.Interop.Excel
 
         Private Function Read(name As String) As Object
             Select Case Index
-                Case 10 : Return New Range(Rng.Sheet, {Rng.R1, Rng.C2, Rng.R1, Rng.C2}).GetFmt("B10." & name)
-                Case 9 : Return New Range(Rng.Sheet, {Rng.R2, Rng.C1, Rng.R2, Rng.C1}).GetFmt("B9." & name)
-                Case 11 : Return Rng.GetFmt("B10." & name)
-                Case 12 : Return Rng.GetFmt("B9." & name)
+                Case XlBordersIndex.xlEdgeRight : Return New Range(Rng.Sheet, {Rng.R1, Rng.C2, Rng.R1, Rng.C2}).GetFmt("B10." & name)
+                Case XlBordersIndex.xlEdgeBottom : Return New Range(Rng.Sheet, {Rng.R2, Rng.C1, Rng.R2, Rng.C1}).GetFmt("B9." & name)
+                Case XlBordersIndex.xlInsideVertical : Return Rng.GetFmt("B10." & name)
+                Case XlBordersIndex.xlInsideHorizontal : Return Rng.GetFmt("B9." & name)
                 Case Else : Return GetP(name)
             End Select
         End Function

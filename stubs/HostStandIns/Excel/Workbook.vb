@@ -268,7 +268,6 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         Private Sub Write(file As String)
-            Dim inv = CultureInfo.InvariantCulture
             Using x = XmlWriter.Create(file, New XmlWriterSettings With {.Indent = True, .CheckCharacters = False})
                 x.WriteStartElement("workbook")
                 x.WriteAttributeString("format", CInt(FileFormat).ToString())
@@ -280,7 +279,7 @@ Namespace Microsoft.Office.Interop.Excel
                     x.WriteStartElement("sheet")
                     x.WriteAttributeString("name", ws.Name)
                     x.WriteAttributeString("visible", CInt(ws.Visible).ToString())
-                    x.WriteAttributeString("width", ws.DefaultWidth.ToString("R", inv))
+                    x.WriteAttributeString("width", ws.DefaultWidth.ToString("R", CultureInfo.InvariantCulture))
                     x.WriteAttributeString("selection", Nums(ws.SelArea))
                     x.WriteAttributeString("cell", Nums(ws.ActiveRC))
                     x.WriteAttributeString("hiddenRows", Nums(ws.HiddenRows))

@@ -178,10 +178,10 @@ Namespace Microsoft.Office.Core
                     Dim cb As CommandBarComboBox = DirectCast(c, CommandBarComboBox)
                     For i As Integer = 1 To cb.ListCount
                         Dim n As Integer = i
-                        Dim sub1 As New ToolStripMenuItem(cb.List(i))
-                        sub1.Checked = (cb.ListIndex = i)
-                        AddHandler sub1.Click, Sub(s, e) pick(Sub() cb.Choose(n))
-                        mi.DropDownItems.Add(sub1)
+                        Dim choice As New ToolStripMenuItem(cb.List(i))
+                        choice.Checked = (cb.ListIndex = i)
+                        AddHandler choice.Click, Sub(s, e) pick(Sub() cb.Choose(n))
+                        mi.DropDownItems.Add(choice)
                     Next
                     If cb.ListCount = 0 Then mi.Enabled = False
                 Else

@@ -173,9 +173,9 @@ Partial Public Class QueryEngine
         copy.Layout(43) = String.Join(",", IntList(doc.LayoutItem(43)).Concat(own.Select(Function(c) cols(c).Field)))
         Dim x As Table = WithCalcItems(t, copy)
         Dim columnOf As Dictionary(Of Integer, Integer) = IntList(doc.LayoutItem(43)).Concat(own.Select(Function(c) cols(c).Field)).Zip(IntList(copy.LayoutItem(43)), Function(a, b) New KeyValuePair(Of Integer, Integer)(a, b - 1)).GroupBy(Function(p) p.Key).ToDictionary(Function(p) p.Key, Function(p) p.First().Value)
-        Dim n1 As Integer = AxisIds(t, doc, 34, 0).Count
-        Dim gIds As List(Of Integer) = keyIds.Take(n1).ToList()
-        Dim rIds As List(Of Integer) = keyIds.Skip(n1).ToList()
+        Dim gFieldCount As Integer = AxisIds(t, doc, 34, 0).Count
+        Dim gIds As List(Of Integer) = keyIds.Take(gFieldCount).ToList()
+        Dim rIds As List(Of Integer) = keyIds.Skip(gFieldCount).ToList()
         Dim calc As New Dictionary(Of String, Group)
         For Each row As Object() In Filter(x, doc.Item("RS_WHERE"), doc.Item("RS_LINK"), session)
             Dim key As String = KeyOf(x, row, gIds) & ChrW(2) & KeyOf(x, row, rIds)

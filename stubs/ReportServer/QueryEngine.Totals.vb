@@ -128,7 +128,7 @@ Partial Public Class QueryEngine
     ''' axis 1, or across axis 2 when axis 1 has no field. Totals keep their value for a running
     ''' total, get their share for a ratio and no rank.
     ''' </summary>
-    Private Shared Sub FinishTotals(ByVal x As CrossResult, ByVal req As Request, ByVal gLevels As List(Of Integer), ByVal rLevels As List(Of Integer), ByVal mX As List(Of Integer), ByVal mY As List(Of Integer), ByVal n1 As Integer, ByVal headRows As Integer, ByVal lead As Integer, ByVal perRow As Integer, ByVal perCol As Integer)
+    Private Shared Sub FinishTotals(ByVal x As CrossResult, ByVal req As Request, ByVal gLevels As List(Of Integer), ByVal rLevels As List(Of Integer), ByVal mX As List(Of Integer), ByVal mY As List(Of Integer), ByVal gFieldCount As Integer, ByVal headRows As Integer, ByVal lead As Integer, ByVal perRow As Integer, ByVal perCol As Integer)
         Dim code = Function(levels As List(Of Integer), e As Integer, old As String)
                        If e >= levels.Count Then Return old
                        If levels(e) = 0 Then Return "-99"
@@ -150,7 +150,7 @@ Partial Public Class QueryEngine
             If how = 1 Then Continue For
             m += 1
             If how < 2 OrElse how > 4 OrElse m >= mX.Count Then Continue For
-            Dim down As Boolean = n1 > 0
+            Dim down As Boolean = gFieldCount > 0
             Dim lines As Integer = If(down, (x.ColIndex.Count - lead) \ perCol, (x.RowIndex.Count - headRows) \ perRow)
             Dim steps As Integer = If(down, (x.RowIndex.Count - headRows) \ perRow, (x.ColIndex.Count - lead) \ perCol)
             Dim levels As List(Of Integer) = If(down, gLevels, rLevels)

@@ -702,8 +702,8 @@ Partial Public Class QueryEngine
                 mY(i) = If(down > 0, i \ down, i Mod across)
             Next
         End If
-        Dim n1 As Integer = gIds.Count
-        Dim n2 As Integer = rIds.Count
+        Dim gFieldCount As Integer = gIds.Count
+        Dim rFieldCount As Integer = rIds.Count
         Dim n4 As Integer = 1
         Dim n5 As Integer = 1
         For i As Integer = 0 To mIds.Count - 1
@@ -818,18 +818,18 @@ Partial Public Class QueryEngine
         ' The chosen filter pattern's row filter keeps axis-1 groups, its column filter axis-2 groups.
         If mIds.Count > 0 Then ApplyFilter(t, req, 1, gKeys, gIds, kept, mIds, mHow)
         If mIds.Count > 0 Then ApplyFilter(t, req, 2, rKeys, rIds, kept, mIds, mHow)
-        If gKeys.Count = 0 AndAlso n1 = 0 AndAlso kept.Count <> 0 Then gKeys.Add(rows(0))
+        If gKeys.Count = 0 AndAlso gFieldCount = 0 AndAlso kept.Count <> 0 Then gKeys.Add(rows(0))
         ' Totals and subtotals join the axis values, their groups join kept (QueryEngine.Totals.vb).
         Dim gLevels As List(Of Integer) = AddTotals(t, req, gKeys, gIds, 34, 0)
         Dim rLevels As List(Of Integer) = AddTotals(t, req, rKeys, rIds, 37, 64)
         TotalGroups(t, req, kept, gKeys, gLevels, gIds, rKeys, rLevels, rIds)
 
         ' Geometry of the block.
-        Dim lead As Integer = If(layout1, Math.Max(n1, 1), n1 + n5)
-        Dim headRows As Integer = If(layout1, n2 + n4, Math.Max(n2, 1))
+        Dim lead As Integer = If(layout1, Math.Max(gFieldCount, 1), gFieldCount + n5)
+        Dim headRows As Integer = If(layout1, rFieldCount + n4, Math.Max(rFieldCount, 1))
         Dim perCol As Integer = n5
         Dim perRow As Integer = n4
-        Dim rCount As Integer = Math.Max(rKeys.Count, If(n2 = 0, 1, 0))
+        Dim rCount As Integer = Math.Max(rKeys.Count, If(rFieldCount = 0, 1, 0))
         Dim x As New CrossResult()
         x.FullRows = headRows + gKeys.Count * perRow
         x.FullCols = lead + rCount * perCol
@@ -850,22 +850,22 @@ Partial Public Class QueryEngine
         Next
 
         ' Axis-2 titles and values.
-        For i As Integer = 0 To n2 - 1
+        For i As Integer = 0 To rFieldCount - 1
             grid(i, lead - 1) = Cell(t.Names(rIds(i) - 1))
             For c As Integer = 0 To rShown - 1
                 grid(i, lead + c * perCol) = CellText(rKeys(c)(rIds(i) - 1), t.Types(rIds(i) - 1), nullText)
             Next
         Next
         ' Axis-1 titles.
-        Dim titleRow As Integer = If(layout1, headRows - 1, Math.Max(n2 - 1, 0))
-        For j As Integer = 0 To n1 - 1
+        Dim titleRow As Integer = If(layout1, headRows - 1, Math.Max(rFieldCount - 1, 0))
+        For j As Integer = 0 To gFieldCount - 1
             grid(titleRow, j) = Cell(t.Names(gIds(j) - 1))
         Next
         ' Measure titles (layout 1: header rows per axis-2 value; otherwise a column in each row group).
         If layout1 Then
             For c As Integer = 0 To rShown - 1
                 For m As Integer = 0 To mIds.Count - 1
-                    grid(n2 + mX(m), lead + c * perCol + mY(m)) = mName(m)
+                    grid(rFieldCount + mX(m), lead + c * perCol + mY(m)) = mName(m)
                 Next
             Next
         End If
@@ -873,11 +873,11 @@ Partial Public Class QueryEngine
         For g As Integer = 0 To gShown - 1
             Dim top As Integer = headRows + g * perRow
             Dim gk As String = KeyOf(t, gKeys(g), gIds)
-            For j As Integer = 0 To n1 - 1
+            For j As Integer = 0 To gFieldCount - 1
                 grid(top, j) = CellText(gKeys(g)(gIds(j) - 1), t.Types(gIds(j) - 1), nullText)
             Next
             For m As Integer = 0 To mIds.Count - 1
-                If Not layout1 Then grid(top + mX(m), n1 + mY(m)) = mName(m)
+                If Not layout1 Then grid(top + mX(m), gFieldCount + mY(m)) = mName(m)
                 For c As Integer = 0 To rShown - 1
                     Dim grp As Group = Nothing
                     Dim rk As String = If(rKeys.Count = 0, KeyOf(t, gKeys(g), rIds), KeyOf(t, rKeys(c), rIds))
@@ -900,7 +900,7 @@ Partial Public Class QueryEngine
         For j As Integer = 0 To width - 1
             x.ColIndex.Add(If(j < lead, "0", CStr((j - lead) \ perCol + 1)))
         Next
-        FinishTotals(x, req, gLevels, rLevels, mX, mY, n1, headRows, lead, perRow, perCol)
+        FinishTotals(x, req, gLevels, rLevels, mX, mY, gFieldCount, headRows, lead, perRow, perCol)
         x.SortMark = SortMark(t, req, x, sMark, gKeys, gIds, rKeys, rIds, mX, mY)
         Return x
     End Function

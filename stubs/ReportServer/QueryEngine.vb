@@ -704,11 +704,11 @@ Partial Public Class QueryEngine
         End If
         Dim gFieldCount As Integer = gIds.Count
         Dim rFieldCount As Integer = rIds.Count
-        Dim n4 As Integer = 1
-        Dim n5 As Integer = 1
+        Dim perRow As Integer = 1
+        Dim perCol As Integer = 1
         For i As Integer = 0 To mIds.Count - 1
-            n4 = Math.Max(n4, mX(i) + 1)
-            n5 = Math.Max(n5, mY(i) + 1)
+            perRow = Math.Max(perRow, mX(i) + 1)
+            perCol = Math.Max(perCol, mY(i) + 1)
         Next
         Dim nullText As String = req.Item("RS_REPLACE_NULL")
         Dim layout1 As Boolean = req.LayoutItem(701) <> "0"
@@ -825,10 +825,8 @@ Partial Public Class QueryEngine
         TotalGroups(t, req, kept, gKeys, gLevels, gIds, rKeys, rLevels, rIds)
 
         ' Geometry of the block.
-        Dim lead As Integer = If(layout1, Math.Max(gFieldCount, 1), gFieldCount + n5)
-        Dim headRows As Integer = If(layout1, rFieldCount + n4, Math.Max(rFieldCount, 1))
-        Dim perCol As Integer = n5
-        Dim perRow As Integer = n4
+        Dim lead As Integer = If(layout1, Math.Max(gFieldCount, 1), gFieldCount + perCol)
+        Dim headRows As Integer = If(layout1, rFieldCount + perRow, Math.Max(rFieldCount, 1))
         Dim rCount As Integer = Math.Max(rKeys.Count, If(rFieldCount = 0, 1, 0))
         Dim x As New CrossResult()
         x.FullRows = headRows + gKeys.Count * perRow

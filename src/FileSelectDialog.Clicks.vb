@@ -570,7 +570,7 @@ Partial Public Class FileSelectDialog
         If comType = GROUP_APPROPRIATE_FILE OrElse comType = GROUP_DEPOSIT_FILE Then
             ' 資料の定義名称と資料ID,説明文を空にする
             Me.TextBox_DefinitionName.Clear()
-            ' For save (0) and search (2) the entered definition name, file ID and explanation are
+            ' For open (0) and run (2) the entered definition name, file ID and explanation are
             ' cleared, so values from the previous folder do not carry over.
             TextBox_FileID.Clear()
             TextBox_Explanation.Clear()

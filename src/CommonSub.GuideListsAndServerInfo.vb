@@ -748,19 +748,15 @@ Partial Public Class CommonSub
         ' A name of 32 or more characters is cut to 31, and each listed character is replaced
         ' by "_", e.g. "a:b/c" becomes "a_b_c". An empty name is returned as is.
         If name.Length <> 0 Then
-            If name.Length < 32 Then
-                '使用不可文字チェック
-                For i = 0 To targetString.Length - 1
-                    If InStr(res, targetString(i), CompareMethod.Text) <> 0 Then
-                        res = Replace(res, targetString(i), "_", 1, -1, CompareMethod.Text)
-                    End If
-                Next
-            Else
+            If name.Length >= 32 Then
                 res = VB.Left(name, 31)
-                For i = 0 To targetString.Length - 1
-                    res = Replace(res, targetString(i), "_", 1, -1, CompareMethod.Text)
-                Next
             End If
+            '使用不可文字チェック
+            For i = 0 To targetString.Length - 1
+                If InStr(res, targetString(i), CompareMethod.Text) <> 0 Then
+                    res = Replace(res, targetString(i), "_", 1, -1, CompareMethod.Text)
+                End If
+            Next
         End If
 
         Return res

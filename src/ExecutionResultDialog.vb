@@ -62,13 +62,14 @@ Public Class ExecutionResultDialog
         If Me.Label_DisplayTime.Text.Length < 1 Then
             Exit Sub
         End If
+        Dim doc As Document = If(Me.docIndex >= 0, appclass.GetDocument(Me.docIndex), appclass.cNowDoc)
         If boolTime = True Then
-            Me.Label_ServerTime.Text = If(Me.docIndex >= 0, appclass.GetDocument(Me.docIndex).GetDRunTime(), appclass.cNowDoc.GetDRunTime())
-            Me.Label_DisplayTime.Text = If(Me.docIndex >= 0, appclass.GetDocument(Me.docIndex).GetDDispTime(), appclass.cNowDoc.GetDDispTime())
+            Me.Label_ServerTime.Text = doc.GetDRunTime()
+            Me.Label_DisplayTime.Text = doc.GetDDispTime()
             boolTime = False
         Else
-            Me.Label_ServerTime.Text = CStr(Me.ChangeHHMMSS(CInt(If(Me.docIndex >= 0, appclass.GetDocument(Me.docIndex).GetDRunTime(), appclass.cNowDoc.GetDRunTime()))))
-            Me.Label_DisplayTime.Text = CStr(Me.ChangeHHMMSS(CInt(If(Me.docIndex >= 0, appclass.GetDocument(Me.docIndex).GetDDispTime(), appclass.cNowDoc.GetDDispTime()))))
+            Me.Label_ServerTime.Text = CStr(Me.ChangeHHMMSS(CInt(doc.GetDRunTime)))
+            Me.Label_DisplayTime.Text = CStr(Me.ChangeHHMMSS(CInt(doc.GetDDispTime)))
             boolTime = True
         End If
     End Sub

@@ -85,8 +85,8 @@ Partial Public Class SheetDisplay
 
                         StartCol = KcStartCol
 
-                        ' The arguments are CInt expressions, so even a ByRef parameter cannot
-                        ' change StartRow or StartCol.
+                        ' CellOffset takes its arguments ByVal, so it cannot change StartRow or
+                        ' StartCol.
                         CellOffset(StartRow, StartCol)
 
                         vCell = ThisApplication.ActiveSheet.Range(KitenCellAdd).Cells(StartRow, StartCol)

@@ -42,7 +42,7 @@ Public Class CancelDialog
 
 
     '電子カルテキャンセルボタン押下POP"中止"ボタン
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cancel.Click, Button_Cancel.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cancel.Click
         If crunflg = False Then
             Dim swapikeisyo As Boolean
             Dim soft As Integer

@@ -94,9 +94,9 @@ Public Class CancelDialog
         Do
             If Not cSheet.CancelFlag Then
                 ' 時計表示更新処理
-                If Now.ToString("G").CompareTo(rundate.ToString("G")) > 0 Then
+                If Now.Ticks \ TimeSpan.TicksPerSecond > rundate.Ticks \ TimeSpan.TicksPerSecond Then
                     timecount = timecount + 1
-                    ' When the formatted second changes for the second time, the window is brought
+                    ' When the clock's second changes for the second time, the window is brought
                     ' back to the front, but only while RsApiReturn is still empty.
                     If timecount = 2 Then
                         If cApi.RsApiReturn.Length = 0 Then
@@ -195,7 +195,7 @@ Public Class CancelDialog
                     End If
                 End If
                 ' 時計表示更新処理
-                If Now.ToString("G").CompareTo(rundate.ToString("G")) > 0 Then
+                If Now.Ticks \ TimeSpan.TicksPerSecond > rundate.Ticks \ TimeSpan.TicksPerSecond Then
                     rundate = Now
                     If cSheet.RsInpPara5 = 0 Then
                         ' 経過時間表示

@@ -87,7 +87,8 @@ Public Class CancelDialog
         ' Both loops run on worker threads, so every control update goes through Invoke.
         Me.Invoke(New SetLabeldelegate(AddressOf SetLabelStatus))
         capwork = cSheet.RsInpPara4
-        crunflg = False
+        ' The Invoke above waits for the Load; the crunflg it sets for RsInpPara1 = 3 is kept.
+        If cSheet.RsInpPara1 <> 3 Then crunflg = False
         ' フォーム作成時の時刻を保持
         rundate = Now
         Dim timecount As Integer = 0

@@ -656,21 +656,20 @@ Partial Public Class MultiLayoutDailog
             multiInfoSearchLink = appclass.cMDoc.GetMultiInfoSearchLink(i)
 
 
-            ' Search links whose FileId maps to no file id in the file list get no row.
+            ' A search link whose FileId maps to no file id in the file list still gets its row,
+            ' as row i must stay link i for the grid's handlers; its name shows as "?????".
             multiItemId = appclass.cMDoc.GetMultiInfoFileListFileId(multiInfoSearchLink.FileId)
-            If multiItemId.Length < 1 Then
-                Continue For
+            If multiItemId.Length > 0 Then
+                ' The current document must be switched before GetJigen2 below, which reads from
+                ' cNowDoc.
+                Call appclass.SetNowDocumentObjectFileId(multiItemId)
             End If
-
-            ' The current document must be switched before GetJigen2 below, which reads from
-            ' cNowDoc.
-            Call appclass.SetNowDocumentObjectFileId(multiItemId)
 
             Dim objectData As String = String.Empty
 
             ' The cell reads FileId-SearchId[name]. For example, FileId "1", SearchId "3" and name
             ' "Sales" give "1-3[Sales]". With no ItemId the name shows as "?????".
-            If multiInfoSearchLink.ItemId.Length > 0 Then
+            If multiInfoSearchLink.ItemId.Length > 0 And multiItemId.Length > 0 Then
                 objectData = multiInfoSearchLink.FileId & "-" & multiInfoSearchLink.SearchId & "[" & appclass.cNowDoc.GetJigen2(CInt(multiInfoSearchLink.ItemId)) & "]"
             Else
                 objectData = multiInfoSearchLink.FileId & "-" & multiInfoSearchLink.SearchId & "[?????]"

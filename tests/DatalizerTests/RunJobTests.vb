@@ -274,6 +274,28 @@ Public Class RunJobTests
         Assert.Equal("Region|Quantity|Amount", host.SheetText("Ordered amounts")(0))
     End Sub
 
+    ' Job 47 (search links): a search link of a file no longer in the list still gets its row, so each row edits its own link.
+    <Fact>
+    Public Sub SearchLinkRowsMatchTheLinks()
+        SavePart(host.NewDefinition("Region", {1, 1}, {1, 2}), "Linked part")
+        NewCompound("Linked part")
+        Try
+            Dim grid = host.Run(Function() AddinHost.Find(Of DataGridView)(host.App.frmMultiLayout, "DataGridView2"))
+            Dim title = host.Run(Function()
+                                     For Each fileId In {"9", "1"}
+                                         host.App.cMDoc.SetMultiInfoSearchLink(999, New CommonTypeDef.MultiSearchLinkInfo With {.DataPattern = "", .FileId = fileId, .Hidden = "false", .Id = CStr(host.App.cMDoc.GetMultiInfoSearchLinkCount() + 1), .LinkId = "", .SearchId = "Q1", .Title = "", .ItemId = "", .SearchNumber = "0", .Comment = ""})
+                                     Next
+                                     host.App.frmMultiLayout.Reload()
+                                     grid.Rows(1).Cells(2).Value = "Second"
+                                     Return host.App.cMDoc.GetMultiInfoSearchLink(1).Title
+                                 End Function)
+            Assert.Equal({"9-Q1[?????]", "1-Q1[?????]"}, host.Run(Function() grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray()))
+            Assert.Equal("Second", title)
+        Finally
+            CloseCompound()
+        End Try
+    End Sub
+
     ' Job 39: the web library lists the definitions saved for the web, not the others, and opens the one picked in view mode.
     <Fact>
     Public Sub WebOpenListsAndOpensWebDefinitions()

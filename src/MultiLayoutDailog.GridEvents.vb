@@ -59,11 +59,17 @@ Partial Public Class MultiLayoutDailog
 
             'ファイル情報
             If e.ColumnIndex = 3 Then
-                If DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.Equals(appclass.cMDoc.GetMultiInfoFileList(e.RowIndex).DispCells) = False Then
-                    multiFileInfo = appclass.cMDoc.GetMultiInfoFileList(e.RowIndex)
-                    multiFileInfo.DispCells = DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
-                    'テーブル用データの設定
-                    appclass.cMDoc.SetMultiInfoFileList(e.RowIndex, multiFileInfo)
+                If DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value Is Nothing = False Then
+                    If DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.Equals(appclass.cMDoc.GetMultiInfoFileList(e.RowIndex).DispCells) = False Then
+                        multiFileInfo = appclass.cMDoc.GetMultiInfoFileList(e.RowIndex)
+                        multiFileInfo.DispCells = DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
+                        'テーブル用データの設定
+                        appclass.cMDoc.SetMultiInfoFileList(e.RowIndex, multiFileInfo)
+                    End If
+                Else
+                    ' An emptied display cells cell is refilled from the document, as the sheet
+                    ' name cell is.
+                    DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = appclass.cMDoc.GetMultiInfoFileList(e.RowIndex).DispCells
                 End If
             End If
 

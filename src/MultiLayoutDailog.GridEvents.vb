@@ -39,9 +39,11 @@ Partial Public Class MultiLayoutDailog
             'ファイル情報
             If e.ColumnIndex = 2 Then
                 If DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value Is Nothing = False Then
-                    ' The document is written only when the cell differs from the stored value.
-                    ' Re-raised events from restoring a cell therefore change nothing.
-                    If DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.Equals(appclass.cMDoc.GetMultiInfoFileList(e.RowIndex).SheetName) = False Then
+                    ' The document is written only when the cell differs from the stored value
+                    ' and passes the sheet name check (here without a message: CellEndEdit, raised
+                    ' after this event, shows it and puts the stored name back). Re-raised events
+                    ' from restoring a cell therefore change nothing.
+                    If DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.Equals(appclass.cMDoc.GetMultiInfoFileList(e.RowIndex).SheetName) = False And appclass.cSub.SheetNameCheck(0, CStr(DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)) Then
                         ' Changes reach the document only through SetMultiInfoFileList. Editing
                         ' the fetched value alone is not enough.
                         multiFileInfo = appclass.cMDoc.GetMultiInfoFileList(e.RowIndex)

@@ -274,6 +274,35 @@ Public Class RunJobTests
         Assert.Equal("Region|Quantity|Amount", host.SheetText("Ordered amounts")(0))
     End Sub
 
+    ' Job 47 (file grid): an output sheet name typed with a character a sheet name can't hold is refused (the grid and the compound keep the old name), a good one is taken; an emptied cell range cell gets the stored range back.
+    <Fact>
+    Public Sub FileGridKeepsValidValues()
+        SavePart(host.NewDefinition("Region", {1, 1}, {1, 2}), "Grid part")
+        NewCompound("Grid part")
+        Try
+            Dim grid = host.Run(Function() AddinHost.Find(Of DataGridView)(host.App.frmMultiLayout, "DataGridView1"))
+            Dim names = New List(Of String)
+            For Each typed In {"Bad/name", "Good name"}
+                host.Run(Sub()
+                             grid.CurrentCell = grid.Rows(0).Cells(2)
+                             grid.BeginEdit(True)
+                             grid.EditingControl.Text = typed
+                             grid.EndEdit()
+                             names.Add(host.App.cMDoc.GetMultiInfoFileList(0).SheetName & "|" & CStr(grid.Rows(0).Cells(2).Value))
+                         End Sub)
+            Next
+            Assert.Equal({"Grid part|Grid part", "Good name|Good name"}, names.ToArray())
+            Dim cells = host.Run(Function()
+                                     grid.Rows(0).Cells(3).Value = Nothing
+                                     Return {host.App.cMDoc.GetMultiInfoFileList(0).DispCells, CStr(grid.Rows(0).Cells(3).Value)}
+                                 End Function)
+            Assert.NotEmpty(cells(0))
+            Assert.Equal(cells(0), cells(1))
+        Finally
+            CloseCompound()
+        End Try
+    End Sub
+
     ' Job 47 (search links): a search link of a file no longer in the list still gets its row, so each row edits its own link.
     <Fact>
     Public Sub SearchLinkRowsMatchTheLinks()

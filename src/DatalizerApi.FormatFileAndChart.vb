@@ -1250,6 +1250,7 @@ Err_return:
         While (True)
             data = "RS_MODE:=WRITE" & vbCrLf
             data = data & RS_VARCODE & VarCode & Environment.NewLine
+            data = data & RS_VALUE & Value & Environment.NewLine
 
             Try
                 rtnXml = Rsexecute(1, cClientSettings.Instance.Address & RS_SVC, CMD_USERVAR, data)

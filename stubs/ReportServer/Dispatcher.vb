@@ -1167,7 +1167,7 @@ Partial Public Class Dispatcher
     ''' The user's own lists, "key, value" under _store: FAVCTL favourites (ADD RS_RUNFILE, DELETE
     ''' RS_FILEID; LIST lines "name TAB fileId TAB path" of those still stored), CHARTCTL charts
     ''' (ADD and COPY of RS_CHARYPATH give a new chartPath, DELETE) and USERVAR variables (WRITE
-    ''' and DELETE RS_VARCODE; LIST lines "code TAB value"). LIST answers "data".
+    ''' RS_VARCODE with RS_VALUE, DELETE RS_VARCODE; LIST lines "code TAB value"). LIST answers "data".
     ''' </summary>
     Private Function UserStore(ByVal req As Request, ByVal session As Session) As Reply
         Dim mode As String = req.Item("RS_MODE")
@@ -1193,7 +1193,7 @@ Partial Public Class Dispatcher
                 End If
             Case "USERVAR"
                 key = req.Item("RS_VARCODE")
-                value = req.Item("RS_VARVALUE")
+                value = req.Item("RS_VALUE")
         End Select
         Dim r As Reply = WithCode(session)
         Dim at As Integer = rows.FindIndex(1, Function(row) row(0) = key)

@@ -63,6 +63,21 @@ Public Class JobTests
         Assert.Single(host.Messages)
     End Sub
 
+    ' A user variable written with a value is listed with that value.
+    <Fact>
+    Public Sub UserVariableIsWrittenWithItsValue()
+        Assert.Equal("", host.Login())
+        Dim r = host.Run(Function()
+                             Dim api As New DatalizerApi(host.App, host.App.cNowDoc)
+                             Dim rc = api.RsWriteUserVar("Area", "East")
+                             Dim list = api.RsGetUserVarList()
+                             api.RsDeleteUserVar("Area", "")
+                             api.Dispose()
+                             Return {CStr(rc), list}
+                         End Function)
+        Assert.Equal({"0", "Area" & vbTab & "East" & vbCrLf}, r)
+    End Sub
+
     ' Job 36, list mode (CLDBI): fields on the row area only, one sheet column each, rows as the table holds them.
     <Fact>
     Public Sub RunListIntoTheSheet()

@@ -485,8 +485,9 @@ Public Class ToolBarCustomDialog
             buff = buff & ",1"
         End If
 
-        ' This is another constant field, so the system and later fields keep their count.
-        buff = buff & ",0"
+        ' ExcelCommandBar has no accessor for the data management button, so, as for the expansion
+        ' items, only the choice is saved.
+        buff = buff & "," & dict.Item("datamanagement")
 
         If dict.Item("system").Equals("0") Then
             appclass.ExcelCommandBar.TBSystem().Visible = False

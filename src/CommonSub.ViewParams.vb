@@ -190,7 +190,10 @@ Partial Public Class CommonSub
             End If
 
         Catch ex As Exception
-
+            ' A workbook that fails to open, or a sheet that fails to be renamed or copied, goes
+            ' back to the caller, which shows the error and returns -909 instead of success. A PDF
+            ' that no program opens is still passed over, as the file is written.
+            If Mtype <> "application/pdf" Then Throw
         End Try
 
 

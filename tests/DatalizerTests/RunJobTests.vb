@@ -219,6 +219,27 @@ Public Class RunJobTests
         Assert.Equal({"Region|RegionName", "East|Eastern area", "West|Western area", "North|Northern area", "South|Southern area"}, host.SheetText("Compound to run"))
     End Sub
 
+    ' Job 48 (view mode): a compound report of two definitions on one sheet, run in view mode: the second result's sheet cannot take the name the first one's copy holds, and the run says so.
+    <Fact>
+    Public Sub CompoundViewModeReportsAFailedCopy()
+        For Each part In {"Viewed regions", "Viewed regions too"}
+            SavePart(host.NewDefinition("Region", {1, 1}, {1, 2}), part)
+        Next
+        NewCompound("Viewed regions", "Viewed regions too")
+        Try
+            host.Run(Sub()
+                         host.App.cMDoc.SetMultViewParamOutMode(1)
+                         Dim file = host.App.cMDoc.GetMultiInfoFileList(1)
+                         file.SheetName = "Viewed regions"
+                         host.App.cMDoc.SetMultiInfoFileList(1, file)
+                     End Sub)
+            host.Click("button_ExcuteMulti")
+        Finally
+            CloseCompound()
+        End Try
+        Assert.Contains("MessageBoxForm: That name is already taken: Viewed regions", host.Messages)
+    End Sub
+
     ' Job 48 (joined): a compound report of two definitions run as a join, the first's Region linked to an outside master, the second with an SQL calculated item: the master's column stands beside Region, the item is worked out per region and, in the grand total, over all rows.
     <Fact>
     Public Sub JoinedCompoundShowsTheMasterColumn()

@@ -90,8 +90,7 @@ Public Class DataReferenceDialog
             selectorder = "DESC"
         End If
 
-        ' InputCheck only ensures this box is non-empty, so non-numeric text makes CInt throw
-        ' here.
+        ' InputCheck has made sure this box holds a number.
         Dim datalist() As String = dataUtility.GetDataLink(TextBox_Server.Text, TextBox_DataBase.Text, TextBox_Table.Text, TextBox_Field.Text, TextBox_SortField.Text, selectorder, "", CInt(TextBox_GetCol.Text), TextBox_StringSearch.Text, 0)
         If datalist.Length > 0 Then
             ' Shown modeless and owned by this dialog, so it stays in front of it and closes with
@@ -125,9 +124,10 @@ Public Class DataReferenceDialog
         '-------------------------------------------------------------
         Dim errstring As String = String.Empty
 
-        ' Every missing input adds its own text and a space, so all gaps are reported in one
-        ' message. For example, missing table and field gives "<004> <005> <257>".
-        If TextBox_GetCol.Text.Length < 1 Then
+        ' Every missing input, or a count that is not a number, adds its own text and a space, so
+        ' all gaps are reported in one message. For example, missing table and field gives
+        ' "<004> <005> <257>".
+        If Not IsNumeric(TextBox_GetCol.Text) Then
             errstring &= appclass.cSub.GetDrsumString("DataDialog_002") & " "
         End If
 

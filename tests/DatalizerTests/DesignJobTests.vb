@@ -271,6 +271,44 @@ Public Class DesignJobTests
         Assert.Equal({"EastNorth(Eastern and northern regions)"}, listed)
     End Sub
 
+    ''' <summary>A new data pattern's window with this list, whose reference button opens the reference window: the fields are filled, act clicks; returns the list after.</summary>
+    Private Function Reference(ByVal list As String, ByVal field As String, ByVal count As String, ByVal act As Action(Of Form)) As String
+        host.NewDefinition("Sales", {1, 2}, {3, 5})
+        Dim text As String = Nothing
+        host.Dialog = Sub(f)
+                          If TypeOf f Is DataListDialog Then
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Datalist").Text = list
+                              AddinHost.Find(Of ToolStripItem)(f, "ToolStrip_DataLink").PerformClick()
+                              text = AddinHost.Find(Of TextBox)(f, "TextBox_Datalist").Text
+                              f.Close()
+                          Else
+                              AddinHost.Find(Of TextBox)(f, "TextBox_DataBase").Text = "SalesDB"
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Table").Text = "Region"
+                              AddinHost.Find(Of TextBox)(f, "TextBox_Field").Text = field
+                              AddinHost.Find(Of TextBox)(f, "TextBox_GetCol").Text = count
+                              act(f)
+                          End If
+                      End Sub
+        host.Run(Sub()
+                     Using f As New DataListDialog(host.App, 1, "")
+                         f.ShowDialog()
+                     End Using
+                 End Sub)
+        Return text
+    End Function
+
+    ' Job 28 (reference): a count that is not a number shows the count's message at preview and at OK.
+    <Fact>
+    Public Sub ReferenceCountMustBeANumber()
+        Dim list = Reference("a", "Region", "ten", Sub(f)
+                                                       AddinHost.Find(Of Button)(f, "Button_View").PerformClick()
+                                                       AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                                                   End Sub)
+        Dim count = "MessageBoxForm: " & host.Run(Function() host.App.cSub.GetDrsumString("DataDialog_002") & " " & host.App.cSub.GetDrsumString("MSG_257"))
+        Assert.Equal({count, count}, host.Messages.Where(Function(m) Not m.StartsWith("Data")).ToArray())
+        Assert.Equal("a", list)
+    End Sub
+
     ' Job 29: a data group made of one of the definition's data patterns is listed among its data groups.
     <Fact>
     Public Sub DataGroupIsMadeFromAPattern()

@@ -46,10 +46,9 @@ Public Class DataReferenceDialog
     End Sub
 
     Private Sub Button_Ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Ok.Click
-        ' Close runs even when InputCheck rejects the inputs, so the dialog shuts after showing
-        ' its message.
-        SetDataList()
-        Me.Close()
+        ' SetDataList returns False when InputCheck rejects the inputs, so the dialog stays open
+        ' after its message for the user to mend them.
+        If SetDataList() Then Me.Close()
     End Sub
 
     Private Sub Button_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Cancel.Click
@@ -102,8 +101,8 @@ Public Class DataReferenceDialog
         End If
     End Sub
 
-    Private Sub SetDataList()
-        If InputCheck.Length > 0 Then Return
+    Private Function SetDataList() As Boolean
+        If InputCheck.Length > 0 Then Return False
 
         Dim selectorder As String
         If RadioButton_Sort1.Checked = True Then
@@ -116,7 +115,8 @@ Public Class DataReferenceDialog
         ' Items are joined by line breaks and added straight after the existing text, with no
         ' break before the first new item; an empty result leaves the text unchanged.
         comForm.TextBox_Datalist.Text &= String.Join(Environment.NewLine, datalist)
-    End Sub
+        Return True
+    End Function
 
     Private Function InputCheck() As String
         '-------------------------------------------------------------

@@ -112,9 +112,11 @@ Public Class DataReferenceDialog
         End If
 
         Dim datalist() As String = dataUtility.GetDataLink(TextBox_Server.Text, TextBox_DataBase.Text, TextBox_Table.Text, TextBox_Field.Text, TextBox_SortField.Text, selectorder, "", CInt(TextBox_GetCol.Text), TextBox_StringSearch.Text, 0)
-        ' Items are joined by line breaks and added straight after the existing text, with no
-        ' break before the first new item; an empty result leaves the text unchanged.
-        comForm.TextBox_Datalist.Text &= String.Join(Environment.NewLine, datalist)
+        ' Items are joined by line breaks and added after the existing text, with a break first
+        ' when that text does not end in one; an empty result leaves the text unchanged.
+        Dim addtext As String = String.Join(Environment.NewLine, datalist)
+        If addtext.Length > 0 AndAlso comForm.TextBox_Datalist.Text.Length > 0 AndAlso Not comForm.TextBox_Datalist.Text.EndsWith(vbLf) Then addtext = Environment.NewLine & addtext
+        comForm.TextBox_Datalist.Text &= addtext
         Return True
     End Function
 

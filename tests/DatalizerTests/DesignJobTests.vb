@@ -297,6 +297,22 @@ Public Class DesignJobTests
         Return text
     End Function
 
+    ' Job 28 (reference): OK with the field left empty shows the message and keeps the window open; filled in, the values fetched follow the list's last line on lines of their own.
+    <Fact>
+    Public Sub ReferenceValuesAreAddedOnLinesOfTheirOwn()
+        Dim closed As Boolean, stayed As Boolean
+        Dim list = Reference("a", "", "2", Sub(f)
+                                               AddHandler f.FormClosing, Sub(s, e) closed = True
+                                               AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                                               stayed = Not closed
+                                               AddinHost.Find(Of TextBox)(f, "TextBox_Field").Text = "Region"
+                                               AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                                           End Sub)
+        Assert.True(stayed)
+        Assert.Contains("MessageBoxForm: " & host.Run(Function() host.App.cSub.GetDrsumString("DataDialog_005") & " " & host.App.cSub.GetDrsumString("MSG_257")), host.Messages)
+        Assert.Equal({"a", "East", "North"}, list.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+    End Sub
+
     ' Job 28 (reference): a count that is not a number shows the count's message at preview and at OK.
     <Fact>
     Public Sub ReferenceCountMustBeANumber()

@@ -168,7 +168,7 @@ Public Class DataLinkDialog
         End If
 
         ' The row count must parse as an integer, or no preview is shown; InputCheck only checks
-        ' that it is not empty.
+        ' that it is a number.
         Dim getCol As Integer
         Try
             getCol = CInt(TextBox_GetCol.Text)
@@ -255,8 +255,8 @@ Public Class DataLinkDialog
     End Sub
 
     ''' <summary>
-    ''' Collects one message per empty required field, so all missing inputs appear in a single box;
-    ''' server, title, sort field and filter are optional.
+    ''' Collects one message per empty required field or a count that is not a number, so all
+    ''' missing inputs appear in a single box; server, title, sort field and filter are optional.
     ''' </summary>
     Private Function InputCheck() As String
         Dim errMsg As String = String.Empty
@@ -264,7 +264,7 @@ Public Class DataLinkDialog
         If TextBox_Id.Text.Length < 1 Then
             errMsg &= appclass.cSub.GetDrsumString("DataDialog_001") & " "
         End If
-        If TextBox_GetCol.Text.Length < 1 Then
+        If Not IsNumeric(TextBox_GetCol.Text) Then
             errMsg &= appclass.cSub.GetDrsumString("DataDialog_002") & " "
         End If
         If TextBox_DataBase.Text.Length < 1 Then

@@ -325,6 +325,24 @@ Public Class DesignJobTests
         Assert.Equal("a", list)
     End Sub
 
+    ' Job 28 (data link): a link whose count is not a number is not kept (its previews would fail on it); OK shows the count's message.
+    <Fact>
+    Public Sub DataLinkCountMustBeANumber()
+        host.NewDefinition("Sales", {1, 2}, {3, 5})
+        host.Dialog = Sub(f)
+                          For Each box In {"TextBox_DataBase:SalesDB", "TextBox_Table:Region", "TextBox_Field:Region", "TextBox_GetCol:ten"}
+                              AddinHost.Find(Of TextBox)(f, box.Split(":"c)(0)).Text = box.Split(":"c)(1)
+                          Next
+                          AddinHost.Find(Of Button)(f, "Button_Ok").PerformClick()
+                      End Sub
+        host.Run(Sub()
+                     Using f As New DataLinkDialog(host.App, 1, "")
+                         f.ShowDialog()
+                     End Using
+                 End Sub)
+        Assert.Equal({"MessageBoxForm: " & host.Run(Function() host.App.cSub.GetDrsumString("DataDialog_002") & " " & host.App.cSub.GetDrsumString("MSG_257"))}, host.Messages.Skip(1).ToArray())
+    End Sub
+
     ' Job 29: a data group made of one of the definition's data patterns is listed among its data groups.
     <Fact>
     Public Sub DataGroupIsMadeFromAPattern()
